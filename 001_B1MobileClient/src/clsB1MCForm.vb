@@ -1,0 +1,9 @@
+Imports B1MobileClient.modB1MobileClient
+
+''' <summary>
+''' Adds no members of its own to Form.
+''' </summary>
+Public Class clsB1MCForm
+    Inherits Form
+
+End Class

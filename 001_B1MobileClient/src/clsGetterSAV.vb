@@ -1,0 +1,29 @@
+Imports ObsaTix.Tools
+Imports ObsaTix.Crypto
+Imports ObsaTix.Objets
+Imports ObsaTix.Serveur
+Imports IXVINOR_GZip
+
+Public Class clsGetterSAV
+    Inherits clsDefaultGetter
+
+    Private PBGlobale As ProgressBar
+    Private PBEtape As ProgressBar
+
+    Public Sub New()
+        MyBase.New("SAV")
+    End Sub
+
+    Protected Overrides Function DoIntegreData(Optional pPrgBarGlobale As ProgressBar = Nothing, Optional pPrgBarEtape As ProgressBar = Nothing, Optional lInfos As TextBox = Nothing) As Boolean
+        Dim ATables() As String = {"OSCL", "OSCT"}
+        ' Each key column matches the table at the same index: callID for OSCL, callTypeID for
+        ' OSCT.
+        Dim ATablesPK() As String = {"callID", "callTypeID"}
+
+        ' No draft cleanup follows for service calls, so the import result is returned unchanged.
+        Dim lRes As Boolean = IntegreAutoTables(ATables, ATablesPK, Nothing, pPrgBarGlobale, pPrgBarEtape, Nothing)
+
+        Return lRes
+    End Function
+
+End Class

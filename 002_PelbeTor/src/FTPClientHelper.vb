@@ -167,9 +167,11 @@ Public Class FTPClientHelper
                     End If
                     FtpTransferertOK = cnFTP.FtpRename(pRepDestination & "/" & Fichier & ".sndtmp", pRepDestination & "/" & Fichier, False)
                 End If
+                LastErrorMessage = cnFTP.LastErrorMessage
                 Return FtpTransferertOK
             Else
-                Return cnFTP.Upload(pFichier, pRepDestination & "/" & Fichier)
+                FTPSend = cnFTP.Upload(pFichier, pRepDestination & "/" & Fichier)
+                LastErrorMessage = cnFTP.LastErrorMessage
             End If
         End If
     End Function
@@ -219,7 +221,7 @@ Public Class FTPClientHelper
             Dim Repertoire As String = pRepDestination
             If Repertoire = "" Then Repertoire = Local_CurrentDirectory
             ' The local folder always ends with a separator before the file name is appended.
-            If Not Repertoire.EndsWith("\") AndAlso Not Repertoire.EndsWith("/") Then Repertoire &= "\"
+            If Not Repertoire.EndsWith("\") AndAlso Not Repertoire.EndsWith("/") Then Repertoire &= IO.Path.DirectorySeparatorChar
 
             If Fichier.LastIndexOf("/") > 0 Then Fichier = Fichier.Substring(Fichier.LastIndexOf("/") + 1)
             If Fichier.LastIndexOf("\") > 0 Then Fichier = Fichier.Substring(Fichier.LastIndexOf("\") + 1)

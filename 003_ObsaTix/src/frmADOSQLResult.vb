@@ -25,7 +25,7 @@ Public Class frmADOSQLResult
 
             ' The query runs at load time, not in the constructor, so a failure shows in the
             ' message box below and the form still opens with an empty grid.
-            dgvSQLResult.DataSource = QueryToDataTable(SQLRequest, ADOcn, "")
+            dgvSQLResult.DataSource = ADOTools.QueryToDataTable(SQLRequest, ADOcn, "")
             If AutoResize = True Then
                 dgvSQLResult.AutoResizeColumns()
             End If

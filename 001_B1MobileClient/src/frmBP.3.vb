@@ -94,7 +94,7 @@ Partial Public Class frmBP
         ' For an unknown code the form is closed and False is returned before any control is
         ' filled.
         If tbLoad.EOF Then
-            frmMessageBoxOO.ShowMsg("Partenaire '" & pCardCode & "' inaccessible.", 1, "OK", Nothing, Nothing, "Chagement d'un partenaire", frmMessageBoxOO.en_TypeMsg.tmmsgERR)
+            frmMessageBoxOO.ShowMsg("Partenaire '" & pCardCode & "' inaccessible.", 1, "OK", Nothing, Nothing, "Chagement d'un partenaire", frmMessageBoxOO.en_TypeMsg.erreur)
             Me.Close()
             tbLoad.Close()
             Return (False)

@@ -58,7 +58,7 @@ Partial Public Class frmBP
         Dim err As String = ""
 
         If IsWANConnected(err, False) = False Then
-            frmMessageBoxOO.ShowMsg("La connexion internet doit être active.", 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.Error)
+            frmMessageBoxOO.ShowMsg("La connexion internet doit être active.", 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.erreur)
             Exit Sub
         End If
 
@@ -82,7 +82,7 @@ Partial Public Class frmBP
                 frmMessageBoxOO.ShowMsg("L'envoi de la demande de livrabilité a échoué.", 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.Information)
             End If
         Catch ex As Exception
-            frmMessageBoxOO.ShowMsg("L'envoi de la demande de livrabilité a échoué.", 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.Error)
+            frmMessageBoxOO.ShowMsg("L'envoi de la demande de livrabilité a échoué.", 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.erreur)
         End Try
     End Sub
 #End Region

@@ -60,7 +60,7 @@ Partial Public Class frmDoc
             If _BC_SlpCode.ToString = "" Then
                 ObsaTix.frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.strSlpCodeNotExistingInDoc_Msg,
                             1, "OK", Nothing, Nothing, B1MTranslate.Resources.strSlpCodeNotExistingInDoc_Title, _
-                            ObsaTix.frmMessageBoxOO.en_TypeMsg.msgError)
+                            ObsaTix.frmMessageBoxOO.en_TypeMsg.erreur)
                 Me.tCommercial.Text = "-"
                 _BC_SlpCode = -1
             Else

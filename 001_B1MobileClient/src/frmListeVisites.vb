@@ -90,7 +90,7 @@ Public Class frmListeVisites
                 rs.MoveNext()
             Loop
         Catch ex As Exception
-            frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strFrmListeVisites_LoadErr & " " & ex.Message & vbNewLine & ex.StackTrace, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.msgError)
+            frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strFrmListeVisites_LoadErr & " " & ex.Message & vbNewLine & ex.StackTrace, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.erreur)
         End Try
         rs.Close()
     End Sub
@@ -144,7 +144,7 @@ Public Class frmListeVisites
                 frm.Show()
             End If
         Catch ex As Exception
-            frmMessageBoxOO.ShowMsg(ex.Message & vbNewLine & ex.StackTrace, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.msgBug)
+            frmMessageBoxOO.ShowMsg(ex.Message & vbNewLine & ex.StackTrace, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.erreur)
         End Try
     End Sub
 

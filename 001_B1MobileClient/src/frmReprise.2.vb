@@ -66,7 +66,7 @@ Partial Public Class frmReprise
                 Me.Text = Translate.strRetourDeMonturesSortiesDeCollection
                 lClient.Text = Translate.strRetourDeMonturesSortiesDeCollection
             Case Else
-                frmMessageBoxOO.ShowMsg(Translate.strTypeDeDocumentInattendu, frmMessageBoxOO.MsgBoxStyle.OKOnly, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.eERROR)
+                frmMessageBoxOO.ShowMsg(Translate.strTypeDeDocumentInattendu, MsgBoxStyle.OkOnly, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.erreur)
                 Me.Close()
         End Select
     End Sub
@@ -207,7 +207,7 @@ Partial Public Class frmReprise
         Catch ex As Exception
             ExecuteQuery("ROLLBACK TRANSACTION")
             AddLog("Echec d'enregistrement d'une commande : " & ex.Message & ex.StackTrace, True)
-            frmMessageBoxOO.ShowMsg("L'enregistrement de la commande a échoué : " & ex.Message, frmMessageBoxOO.MsgBoxStyle.OKOnly, "OK", Nothing, Nothing, Nothing, en_TypeMsg.eWARNING)
+            frmMessageBoxOO.ShowMsg("L'enregistrement de la commande a échoué : " & ex.Message, MsgBoxStyle.OkOnly, "OK", Nothing, Nothing, Nothing, en_TypeMsg.avertissement)
             Return False
         End Try
     End Function
@@ -310,7 +310,7 @@ Partial Public Class frmReprise
         Catch ex As Exception
             ExecuteQuery("ROLLBACK TRANSACTION")
             AddLog("Echec d'enregistrement d'une reprise : " & ex.Message & ex.StackTrace, True)
-            frmMessageBoxOO.ShowMsg("L'enregistrement de la reprise a échoué : " & ex.Message, frmMessageBoxOO.MsgBoxStyle.OKOnly, "OK", Nothing, Nothing, Nothing, en_TypeMsg.eWARNING)
+            frmMessageBoxOO.ShowMsg("L'enregistrement de la reprise a échoué : " & ex.Message, MsgBoxStyle.OkOnly, "OK", Nothing, Nothing, Nothing, en_TypeMsg.avertissement)
             Return False
         End Try
     End Function

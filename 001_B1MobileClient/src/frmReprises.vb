@@ -53,7 +53,7 @@ Partial Public Class frmReprise
         Dim rs As New ADODB.Recordset
 
         If Not Me.TypeDoc = enTypeDoc.RetourMarmotte AndAlso Me.tCardCode2.Text.Trim = "" Then
-            frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strDabordSelectionnerClient, 1, "OK", , , , ObsaTix.frmMessageBoxOO.en_TypeMsg.Err_)
+            frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strDabordSelectionnerClient, 1, "OK", , , , ObsaTix.frmMessageBoxOO.en_TypeMsg.erreur)
             Exit Sub
         End If
 
@@ -190,12 +190,12 @@ Partial Public Class frmReprise
 
     Private Sub bOk_Click(ByVal sender As Object, ByVal e As EventArgs) Handles bOk.Click
         If Not TypeDoc = enTypeDoc.RetourMarmotte AndAlso Me.tCardCode2.Text.Trim = "" Then
-            frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strLeClientDoitEtreRenseigné, 1, "OK", , , , ObsaTix.frmMessageBoxOO.en_TypeMsg.Err_)
+            frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strLeClientDoitEtreRenseigné, 1, "OK", , , , ObsaTix.frmMessageBoxOO.en_TypeMsg.erreur)
             Exit Sub
         End If
 
         If Me.LVLignes.Items.Count < 1 Then
-            frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strAucuneLigne, 1, "OK", , , , ObsaTix.frmMessageBoxOO.en_TypeMsg.Err_)
+            frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strAucuneLigne, 1, "OK", , , , ObsaTix.frmMessageBoxOO.en_TypeMsg.erreur)
             Exit Sub
         End If
 
@@ -210,7 +210,7 @@ Partial Public Class frmReprise
             ' Both addresses are checked after the request, since the request may have filled
             ' them.
             If Me.tAdrLiv.Text.Trim = "" Or Me.tAdrFact.Text.Trim = "" Then
-                frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strLesAdressesDeLivraisonEtFacturationSontObligatoiresLorsDeLutilisationDuClientComptoir, 1, "OK", , , , ObsaTix.frmMessageBoxOO.en_TypeMsg.Err_)
+                frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strLesAdressesDeLivraisonEtFacturationSontObligatoiresLorsDeLutilisationDuClientComptoir, 1, "OK", , , , ObsaTix.frmMessageBoxOO.en_TypeMsg.erreur)
                 Me.TabControl1.SelectedTab = Me.TabLogistique
                 Exit Sub
             End If
@@ -220,7 +220,7 @@ Partial Public Class frmReprise
 
         If Me.tReprCmde.Text = "" AndAlso Not TypeDoc = enTypeDoc.RetourMarmotte Then
             ' Any answer other than OK abandons saving.
-            If frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strReprCmdeNonRens, 1, "OK", B1MTranslate.Resources.Resources.str_Annuler, , , ObsaTix.frmMessageBoxOO.en_TypeMsg.Err_) <> 1 Then Exit Sub
+            If frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strReprCmdeNonRens, 1, "OK", B1MTranslate.Resources.Resources.str_Annuler, , , ObsaTix.frmMessageBoxOO.en_TypeMsg.erreur) <> 1 Then Exit Sub
         End If
 
         If SaveDoc() Then

@@ -574,7 +574,7 @@ Public Class frmVisite
         modB1MobileClient.MySyncQuerying.RollbackTrans()
       Catch rex As Exception
       End Try
-      ObsaTix.frmMessageBoxOO.ShowMsg("L'enregistrement a échoué : " & ex.Message & vbCrLf & vbCrLf & ex.StackTrace, 1, "OK", Nothing, Nothing, Nothing, Global.ObsaTix.frmMessageBoxOO.en_TypeMsg.Error)
+      ObsaTix.frmMessageBoxOO.ShowMsg("L'enregistrement a échoué : " & ex.Message & vbCrLf & vbCrLf & ex.StackTrace, 1, "OK", Nothing, Nothing, Nothing, Global.ObsaTix.frmMessageBoxOO.en_TypeMsg.erreur)
       Save = False
     End Try
   End Function

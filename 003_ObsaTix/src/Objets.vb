@@ -268,39 +268,52 @@ Public Module Objets
     '######################################################
     ' Réglages persistants (registre ; sous Mono : ~/.mono/registry et /etc/mono/registry)
 
-    ''' <summary>Réglage de l'utilisateur (GetSetting de VB) ; pDefaut s'il n'existe pas.</summary>
+    ''' <summary>Réglage de l'utilisateur (HKEY_CURRENT_USER\Software\pApp\pSection) ; pDefaut s'il n'existe pas.</summary>
     Public Function LocalGetSetting(ByVal pApp As String, ByVal pSection As String, ByVal pCle As String, Optional ByVal pDefaut As Object = "") As Object
-        Dim v As String = Interaction.GetSetting(pApp, pSection, GetStr(pCle), Nothing)
-        If v Is Nothing Then Return pDefaut
-        Return v
+        Return LireRegistre(Microsoft.Win32.Registry.CurrentUser, pApp, pSection, pCle, pDefaut)
     End Function
 
     Public Sub LocalSaveSetting(ByVal pApp As String, ByVal pSection As String, ByVal pCle As String, ByVal pValeur As Object)
-        Interaction.SaveSetting(pApp, pSection, GetStr(pCle), GetStr(pValeur))
+        EcrireRegistre(Microsoft.Win32.Registry.CurrentUser, pApp, pSection, pCle, pValeur)
     End Sub
 
     ''' <summary>Réglage commun à tous les utilisateurs de la machine (HKEY_LOCAL_MACHINE\Software\pApp\pSection) ; pDefaut s'il n'existe pas.</summary>
     Public Function GlobalGetSetting(ByVal pApp As String, ByVal pSection As String, ByVal pCle As String, Optional ByVal pDefaut As Object = "", Optional ByVal pInutilise As Object = Nothing) As Object
-        Using k = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\" & pApp & "\" & pSection)
+        Return LireRegistre(Microsoft.Win32.Registry.LocalMachine, pApp, pSection, pCle, pDefaut)
+    End Function
+
+    Public Sub GlobalSaveSetting(ByVal pApp As String, ByVal pSection As String, ByVal pCle As String, ByVal pValeur As Object, Optional ByVal pInutilise As Object = Nothing)
+        EcrireRegistre(Microsoft.Win32.Registry.LocalMachine, pApp, pSection, pCle, pValeur)
+    End Sub
+
+    Private Function LireRegistre(ByVal pRacine As Microsoft.Win32.RegistryKey, ByVal pApp As String, ByVal pSection As String, ByVal pCle As String, ByVal pDefaut As Object) As Object
+        Using k = pRacine.OpenSubKey("Software\" & pApp & "\" & pSection)
             Dim v As Object = If(k Is Nothing, Nothing, k.GetValue(GetStr(pCle)))
             If v Is Nothing Then Return pDefaut
             Return v
         End Using
     End Function
 
-    Public Sub GlobalSaveSetting(ByVal pApp As String, ByVal pSection As String, ByVal pCle As String, ByVal pValeur As Object, Optional ByVal pInutilise As Object = Nothing)
-        Using k = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\" & pApp & "\" & pSection)
+    Private Sub EcrireRegistre(ByVal pRacine As Microsoft.Win32.RegistryKey, ByVal pApp As String, ByVal pSection As String, ByVal pCle As String, ByVal pValeur As Object)
+        Using k = pRacine.CreateSubKey("Software\" & pApp & "\" & pSection)
             k.SetValue(GetStr(pCle), GetStr(pValeur))
         End Using
     End Sub
 
-    Private Function LireReglage(ByVal pGlobal As Boolean, ByVal pSection As String, ByVal pCle As String) As String
+    ''' <summary>Nom du programme pour les réglages de fenêtres.</summary>
+    Private Function NomAppli() As String
         Dim app As String = Application.ProductName
+        If String.IsNullOrEmpty(app) Then app = "ObsaTix"
+        Return app
+    End Function
+
+    Private Function LireReglage(ByVal pGlobal As Boolean, ByVal pSection As String, ByVal pCle As String) As String
+        Dim app As String = NomAppli()
         Return GetStr(If(pGlobal, GlobalGetSetting(app, pSection, pCle, ""), LocalGetSetting(app, pSection, pCle, "")))
     End Function
 
     Private Sub EcrireReglage(ByVal pGlobal As Boolean, ByVal pSection As String, ByVal pCle As String, ByVal pValeur As Object)
-        Dim app As String = Application.ProductName
+        Dim app As String = NomAppli()
         If pGlobal Then GlobalSaveSetting(app, pSection, pCle, pValeur) Else LocalSaveSetting(app, pSection, pCle, pValeur)
     End Sub
 

@@ -63,7 +63,7 @@ Public MustInherit Class clsDefaultGetter
         DS.SchemaSerializationMode = SchemaSerializationMode.IncludeSchema
         Dim formatter As New BinaryFormatter()
         Objets.MaximizeRam(True)
-        Dim bytes As Byte() = MG2S_GZip.MG2S_GZip.GzFileToBytes(TEMP & NomFic, "CLE_CHIFFREMENT_A_DEFINIR" & B1MLogin & _HK)
+        Dim bytes As Byte() = IXVINOR_GZip.GzFileToBytes(TEMP & NomFic, "CLE_CHIFFREMENT_A_DEFINIR" & B1MLogin & _HK)
         Dim stream As New MemoryStream(bytes)
         Objets.MaximizeRam(True)
         DS = formatter.Deserialize(stream)

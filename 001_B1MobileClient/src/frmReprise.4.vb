@@ -331,7 +331,7 @@ Partial Public Class frmReprise
         ChannlBP.Text = tRS.Fields("ChannlBP").Value
         CBPCardName.Text = tRS.Fields("CBPCardName").Value
         ' On orders, only the counter customer may edit the discount; the comparison ignores case.
-        If TypeDoc = enTypeDoc.Commande Then tDiscPrcnt.Enabled = (tCardCode2.Text.Trim.ToUpper = ClientComptoir.ToUpper)
+        If TypeDoc = enTypeDoc.BC Then tDiscPrcnt.Enabled = (tCardCode2.Text.Trim.ToUpper = ClientComptoir.ToUpper)
 
         EMailClient = tRS.Fields("E_Mail").Value
         FaxClient = tRS.Fields("Fax").Value

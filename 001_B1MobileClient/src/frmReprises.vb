@@ -58,8 +58,8 @@ Partial Public Class frmReprise
         End If
 
         If Me.tItemCode.Text.Trim <> "" Then
-            If Me.TypeDoc = enTypeDoc.BP Then
-                ' For BP the item must pass this query or the line is dropped silently, with no
+            If Me.TypeDoc = enTypeDoc.RetourMarmotte Then
+                ' For RetourMarmotte the item must pass this query or the line is dropped silently, with no
                 ' message.
                 rs.Open("SELECT 1 FROM OITM WHERE ItemCode='" & Objets.StrClean(Me.tItemCode.Text, False) & "' AND ((OnHandMarmotte>0 OR U_TYPEPRODUIT='PLV') OR ItemCode IN (SELECT Code FROM ITT1))", ADOcn)
                 If rs.EOF Then

@@ -491,7 +491,7 @@ Partial Public Class frmBP
 #Region "Reprr ouvrir docs"
     Private Sub LVCommandes_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles LVCommandes.DoubleClick
         If LVCommandes.SelectedItems.Count > 0 Then
-            Dim myDocForm As New frmDoc
+            Dim myDocForm As New frmReprise
             myDocForm.SetTypeDoc(clsFrmDocBase.enTypeDoc.BC)
             ' The first column text must be a whole-number document number, or CInt throws.
             myDocForm.LoadDoc(CInt(LVCommandes.SelectedItems(0).Text), False)
@@ -526,18 +526,18 @@ Partial Public Class frmBP
 
 #Region "Ouverture nouveau docs"
     Private Sub bCommande_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bCommande.Click
-        Dim myDocForm As New frmDoc
+        Dim myDocForm As New frmReprise
         myDocForm.SetTypeDoc(clsFrmDocBase.enTypeDoc.BC)
         ' The new order takes its customer from the CardCode box on this form, and the code is
-        ' checked before the form is shown. DoAfterShow and SetNewBC run only after Show.
-        myDocForm.tCardCode.Text = CardCode.Text
-        myDocForm.CheckCardCode(True)
+        ' checked before the form is shown. DoAfterShow and SetNewID run only after Show.
+        myDocForm.tCardCode2.Text = CardCode.Text
+        myDocForm.CheckCardCode()
         myDocForm.MdiParent = frmMasterInstance
         myDocForm.StartPosition = FormStartPosition.Manual
         Objets.WinFormLoadSizePos(myDocForm, "", False)
         myDocForm.Show()
         myDocForm.DoAfterShow()
-        myDocForm.SetNewBC()
+        myDocForm.SetNewID()
     End Sub
     ''' <summary>
     ''' Shared by both return buttons. Only the return type passed in differs: for credit or against

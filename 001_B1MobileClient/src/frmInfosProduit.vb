@@ -75,7 +75,7 @@ Public Class frmInfosProduit
 
     Private Sub LVListeDocs_DoubleClick(sender As Object, e As EventArgs) Handles LVListeDocs.DoubleClick
         If LVListeDocs.SelectedItems.Count > 0 Then
-            Dim Vfrm As New frmDoc
+            Dim Vfrm As New frmReprise
             Vfrm.SetTypeDoc(clsFrmDocBase.enTypeDoc.BC)
             ' The item text is the DocEntry, and the order opens as a BC document.
             Vfrm.LoadDoc(LVListeDocs.SelectedItems(0).Text, False)

@@ -21,6 +21,8 @@ Partial Public Class frmReprise
 
             Case enTypeDoc.BC
                 Me.Text = Translate.strCommande
+            Case enTypeDoc.Inventaire
+                Me.Text = Translate.strSaisiedInventaire
 
             Case enTypeDoc.RetourMarmotte
                 iBP2.Visible = False

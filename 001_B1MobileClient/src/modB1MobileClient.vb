@@ -1,0 +1,219 @@
+Imports ObsaTix
+
+''' <summary>
+''' État global de l'application et fonctions communes : réglages lus au démarrage, base locale,
+''' serveur FTP, journal et polices.
+''' </summary>
+Public Module modB1MobileClient
+
+#Region "Réglages et état global"
+    Public B1MLogin As String = ""
+    Public SlpCode As String = ""
+    Public SlpName As String = ""
+    Public SlpCodesSupervised As String = ""
+    Public AdvisedSlpCodes As String = ""
+    Public AuthModBP As Boolean
+    Public AuthModDetailBP As Boolean
+    Public AuthModContactBP As Boolean
+    Public AuthModAddressBP As Boolean
+    Public ClientComptoir As String = ""
+    Public FontSizePt As Single = 8.25
+
+    ''' <summary>Secret propre à l'installation, ajouté aux clés une fois acquitté (HKACK).</summary>
+    Public HK As String = ""
+    Public HKACK As Boolean
+
+    ''' <summary>Dossier local des données ; TEMP (avec séparateur final) reçoit les fichiers échangés.</summary>
+    Public DossierDonnees As String = ""
+    Public TEMP As String = ""
+
+    Public FTP As PelbeTor.FTPClientHelper
+    Public FTPDirSend As String = ""
+    Public FTPDirNotif As String = ""
+    Public FTPDirSendLivrabilite As String = ""
+    Public NomFicNotif As String = ""
+    Public SyncInterruptReQuested As Boolean
+
+    Public frmMasterInstance As Form
+
+    ''' <summary>Dépôt d'où vient le stock d'un article (index de la liste des dépôts).</summary>
+    Public Enum enTypeDepot
+        Entrepot = 0
+        Commercial = 1
+    End Enum
+#End Region
+
+#Region "Base locale"
+    Public ADOcn As ADODB.Connection
+    Public ADOcnSynchro As ADODB.Connection
+    Public MySyncQuerying As ADOTools.SynchroQuerying
+
+    Public Const NomBaseLocale As String = "B1MobileClient.db"
+    Public Const NomScriptSchema As String = "Schema.sql"
+
+    ''' <summary>
+    ''' Ouvre la base locale ; si le fichier n'existe pas encore, il est créé par le script du schéma
+    ''' livré avec le programme (un échec efface le fichier entamé, pour que le prochain démarrage
+    ''' le recrée).
+    ''' </summary>
+    Public Sub OuvreBaseLocale(pFichier As String)
+        Dim Cnx As String = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & pFichier
+        ADOTools.OptimizationMode = ADOTools.enumModes.ModeAccess
+        If Not IO.File.Exists(pFichier) Then
+            Dim cn As ADODB.Connection = ADOTools.CreateADOCnx(Cnx)
+            Try
+                ADOTools.SqlExecuteScript(cn, IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, NomScriptSchema))
+                cn.Close()
+            Catch
+                cn.Close()
+                IO.File.Delete(pFichier)
+                Throw
+            End Try
+        End If
+        ADOcn = ADOTools.CreateADOCnx(Cnx)
+        ADOcnSynchro = ADOTools.CreateADOCnx(Cnx)
+        MySyncQuerying = New ADOTools.SynchroQuerying(ADOcn)
+    End Sub
+
+    ''' <summary>Exécute un ordre SQL sur ADOcn, sous le même verrou que les transactions de MySyncQuerying.</summary>
+    Public Function ExecuteQuery(pSql As String) As Integer
+        Return MySyncQuerying.ExecuteQuery(pSql)
+    End Function
+#End Region
+
+#Region "Démarrage"
+    ''' <summary>
+    ''' Lit les réglages (B1MobileClient.exe.config), prépare les dossiers locaux, ouvre la base
+    ''' locale et le client FTP.
+    ''' </summary>
+    Public Sub Demarrer()
+        Dim s As My.MySettings = My.Settings
+        B1MLogin = s.Login
+        SlpCode = s.SlpCode
+        SlpName = s.SlpName
+        SlpCodesSupervised = s.SlpCodesSupervised
+        AdvisedSlpCodes = s.AdvisedSlpCodes
+        AuthModBP = s.AuthModBP
+        AuthModDetailBP = s.AuthModDetailBP
+        AuthModContactBP = s.AuthModContactBP
+        AuthModAddressBP = s.AuthModAddressBP
+        ClientComptoir = s.ClientComptoir
+        FontSizePt = s.FontSizePt
+        FTPDirSend = s.FTPDirSend
+        FTPDirNotif = s.FTPDirNotif
+        FTPDirSendLivrabilite = s.FTPDirSendLivrabilite
+        NomFicNotif = s.NomFicNotif
+
+        DossierDonnees = s.DossierDonnees
+        If DossierDonnees = "" Then DossierDonnees = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "B1MobileClient")
+        TEMP = IO.Path.Combine(DossierDonnees, "Temp") & IO.Path.DirectorySeparatorChar
+        IO.Directory.CreateDirectory(TEMP)
+
+        OuvreBaseLocale(IO.Path.Combine(DossierDonnees, NomBaseLocale))
+
+        ' Les fichiers reçus arrivent dans TEMP, où les lecteurs les attendent ; ils sont effacés du
+        ' serveur après réception.
+        FTP = New PelbeTor.FTPClientHelper(s.FTPServeur, s.FTPUtilisateur, s.FTPMotDePasse, True, False, TEMP, s.FTPRepertoire, True)
+
+        ' La HK est tirée une fois par installation et par utilisateur, puis conservée.
+        HK = Objets.LocalGetSetting("B1MC", B1MLogin, "HK", "")
+        If HK = "" Then
+            HK = Guid.NewGuid.ToString("N")
+            Objets.LocalSaveSetting("B1MC", B1MLogin, "HK", HK)
+        End If
+        HKACK = Objets.LocalGetSetting("B1MC", B1MLogin, "HKACK", False)
+    End Sub
+
+    ''' <summary>
+    ''' Réglage fourni par le serveur pour l'utilisateur (filtres de lignes, SlpCode), lu dans le
+    ''' fichier de réglages ; les deux indicateurs des appelants ne changent pas la lecture.
+    ''' </summary>
+    Public Function ReadSetting(pName As String, pX As Boolean, Optional pY As Boolean = False) As String
+        Return CStr(My.Settings(pName))
+    End Function
+
+    Public Function IsBelriLorMode() As Boolean
+        Return String.Equals(My.Settings.ModeClient, "BelriLor", StringComparison.OrdinalIgnoreCase)
+    End Function
+
+    Public Function IsRenleroMode() As Boolean
+        Return String.Equals(My.Settings.ModeClient, "Renlero", StringComparison.OrdinalIgnoreCase)
+    End Function
+#End Region
+
+#Region "Journal et affichage"
+    ''' <summary>
+    ''' Ajoute une ligne au journal (B1MobileClient.log du dossier des données) si son niveau ne
+    ''' dépasse pas le réglage NiveauLog ; 0 (ou False) pour une erreur, jusqu'à 6 pour le détail.
+    ''' </summary>
+    Public Sub AddLog(pMsg As String, pLevel As Integer)
+        If Math.Abs(pLevel) > My.Settings.NiveauLog OrElse DossierDonnees = "" Then Exit Sub
+        SyncLock GetType(modB1MobileClient)
+            IO.File.AppendAllText(IO.Path.Combine(DossierDonnees, "B1MobileClient.log"), Now.ToString("yyyy-MM-dd HH:mm:ss") & " [" & Math.Abs(pLevel).ToString & "] " & pMsg & Environment.NewLine)
+        End SyncLock
+    End Sub
+
+    ''' <summary>Applique la police de l'application (taille FontSizePt) au contrôle et à ses enfants.</summary>
+    Public Sub SetFont(pCtrl As Control, Optional pStyle As FontStyle = FontStyle.Regular)
+        pCtrl.Font = New Font(pCtrl.Font.FontFamily, FontSizePt, pStyle)
+    End Sub
+
+    ''' <summary>Affiche en grand, dans le bandeau de la fenêtre principale, le titre de la fenêtre.</summary>
+    Public Sub BigTitle(pFrm As Form)
+        If frmMasterInstance IsNot Nothing Then CType(frmMasterInstance, frmMaster).lTitre.Text = pFrm.Text
+    End Sub
+#End Region
+
+#Region "Fonctions écrites avec d'autres tickets"
+    Public Sub GetACK()
+        ' TODO issue 7 : télécharger et appliquer le fichier d'acquittement du serveur
+        Throw New NotImplementedException("GetACK")
+    End Sub
+
+    Public Sub ScanDownloadAndRunDataUpdate()
+        ' TODO issue 7 : télécharger et intégrer les fichiers pour:<login>:<TYPE> présents sur le serveur
+        Throw New NotImplementedException("ScanDownloadAndRunDataUpdate")
+    End Sub
+
+    Public Function IsWANConnected(ByRef pErr As String, pX As Boolean) As Boolean
+        ' TODO issue 8 : vérifier l'accès au réseau
+        Throw New NotImplementedException("IsWANConnected")
+    End Function
+
+    Public Sub ShowPDVliés(pCardCode As String, pParent As Form, pModal As Boolean)
+        ' TODO issue 8 : afficher les points de vente liés au client
+        Throw New NotImplementedException("ShowPDVliés")
+    End Sub
+
+    Public Function GetItemPriceBefDi(pItemCode As String, pCardCode As String) As Double
+        ' TODO issue 9 : prix de l'article pour le client (ITM1/OPLN)
+        Throw New NotImplementedException("GetItemPriceBefDi")
+    End Function
+
+    Public Function GetItemDiscPrcnt(pItemCode As String, pCardCode As String) As Double
+        ' TODO issue 9 : remise de l'article pour le client (OSPG)
+        Throw New NotImplementedException("GetItemDiscPrcnt")
+    End Function
+
+    Public Function CalculAncienneteJours(pItemCode As String) As Integer
+        ' TODO issue 9 : ancienneté de l'article en jours
+        Throw New NotImplementedException("CalculAncienneteJours")
+    End Function
+
+    Public Function CalculDecote(pJours As Integer) As Double
+        ' TODO issue 9 : décote (%) selon l'ancienneté
+        Throw New NotImplementedException("CalculDecote")
+    End Function
+
+    Public Function GetItemStock(pItemCode As String, pDepot As enTypeDepot) As Double
+        ' TODO issue 9 : stock de l'article dans le dépôt
+        Throw New NotImplementedException("GetItemStock")
+    End Function
+
+    Public Function IsArticleBrillantToolsOK(ByRef rs As ADODB.Recordset, pItemCode As String, pCardCode As String) As String
+        ' TODO issue 9 : "" si le client peut commander l'article, sinon le texte de l'erreur
+        Throw New NotImplementedException("IsArticleBrillantToolsOK")
+    End Function
+#End Region
+
+End Module

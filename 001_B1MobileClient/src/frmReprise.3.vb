@@ -338,11 +338,12 @@ Partial Public Class frmReprise
                     .SubItems.Add(lRS.Fields("Quantity").Value)
                     .SubItems.Add(Format(lRS.Fields("PriceBefDi").Value, "0.00 €"))
                     .SubItems.Add(lRS.Fields("DiscPrcnt").Value.ToString & " %")
+                    ' Colonnes de la liste (ic*) : ancienneté et taux sont sans objet pour une commande.
+                    .SubItems.Add("")
+                    .SubItems.Add("")
+                    .SubItems.Add("0 %")
                     .SubItems.Add(Format(lRS.Fields("Price").Value, "0.00 €"))
                     .SubItems.Add(Format(lRS.Fields("LineTotal").Value, "0.00 €"))
-                    .SubItems.Add(lRS.Fields("U_TYPE").Value)
-                    .SubItems.Add(Format(lRS.Fields("ShipDate").Value, "dd/MM/yyyy"))
-                    .SubItems.Add(CStr(GetVal(lRS.Fields("OpenQty").Value, 0)))
                 End With
 
                 ' 3.1.4 Traitement des textes libres

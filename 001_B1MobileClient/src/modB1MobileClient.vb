@@ -185,29 +185,89 @@ Public Module modB1MobileClient
         Throw New NotImplementedException("ShowPDVliés")
     End Sub
 
+    ''' <summary>
+    ''' Prix de l'article dans la liste de prix du client (OCRD.ListNum, prix ITM1). Une liste sans
+    ''' prix pour l'article le tire de sa liste de base (OPLN.BASE_NUM) multiplié par son
+    ''' coefficient (OPLN.Factor), comme dans l'ERP. 0 si aucun prix n'est connu.
+    ''' </summary>
     Public Function GetItemPriceBefDi(pItemCode As String, pCardCode As String) As Double
-        ' TODO issue 9 : prix de l'article pour le client (ITM1/OPLN)
-        Throw New NotImplementedException("GetItemPriceBefDi")
+        Dim rs As ADODB.Recordset = OuvreRequete("SELECT ListNum FROM OCRD WHERE CardCode=?", pCardCode)
+        Dim Liste As String = If(rs.EOF, "", GetStr(rs.Fields(0).Value, True))
+        rs.Close()
+        Dim Facteur As Double = 1
+        Dim Vues As New List(Of String)
+        Do While Liste <> "" AndAlso Not Vues.Contains(Liste)
+            Vues.Add(Liste)
+            rs = OuvreRequete("SELECT Price FROM ITM1 WHERE ItemCode=? AND PriceList=?", pItemCode, CInt(xVal(Liste)))
+            If Not rs.EOF AndAlso Not IsDBNull(rs.Fields(0).Value) Then
+                Facteur *= GetVal(rs.Fields(0).Value, 0)
+                rs.Close()
+                Return Facteur
+            End If
+            rs.Close()
+            rs = OuvreRequete("SELECT BASE_NUM, Factor FROM OPLN WHERE ListNum=?", CInt(xVal(Liste)))
+            Liste = ""
+            If Not rs.EOF Then
+                Liste = GetStr(rs.Fields("BASE_NUM").Value, True)
+                Facteur *= GetVal(rs.Fields("Factor").Value, 1)
+            End If
+            rs.Close()
+        Loop
+        Return 0
     End Function
 
+    ''' <summary>
+    ''' Remise (%) accordée au client sur l'article : groupe de remise OSPG du client pour cet article
+    ''' (ObjType 4 = article). 0 sans remise.
+    ''' </summary>
     Public Function GetItemDiscPrcnt(pItemCode As String, pCardCode As String) As Double
-        ' TODO issue 9 : remise de l'article pour le client (OSPG)
-        Throw New NotImplementedException("GetItemDiscPrcnt")
+        Dim rs As ADODB.Recordset = OuvreRequete("SELECT Discount FROM OSPG WHERE CardCode=? AND ObjType='4' AND ObjKey=?", pCardCode, pItemCode)
+        GetItemDiscPrcnt = If(rs.EOF, 0, GetVal(rs.Fields(0).Value, 0))
+        rs.Close()
     End Function
 
+    ''' <summary>Ancienneté de l'article en jours depuis sa création (OITM.CreateDate) ; 0 si inconnue.</summary>
     Public Function CalculAncienneteJours(pItemCode As String) As Integer
-        ' TODO issue 9 : ancienneté de l'article en jours
-        Throw New NotImplementedException("CalculAncienneteJours")
+        Dim rs As ADODB.Recordset = OuvreRequete("SELECT CreateDate FROM OITM WHERE ItemCode=?", pItemCode)
+        Dim Creation As Date = If(rs.EOF, Date.Today, GetDate(rs.Fields(0).Value, Date.Today))
+        rs.Close()
+        Return Math.Max(0, CInt((Date.Today - Creation.Date).TotalDays))
     End Function
 
+    ''' <summary>
+    ''' Décote (%) d'une reprise selon l'ancienneté, d'après le barème du réglage BaremeDecote :
+    ''' paliers "jours:taux" séparés par des points-virgules, le taux du plus haut palier atteint
+    ''' s'applique (ex. "365:20;730:50" : 0 % avant un an, 20 % jusqu'à deux ans, 50 % ensuite).
+    ''' </summary>
     Public Function CalculDecote(pJours As Integer) As Double
-        ' TODO issue 9 : décote (%) selon l'ancienneté
-        Throw New NotImplementedException("CalculDecote")
+        Dim Palier As Integer = -1
+        For Each p As String In ReadSetting("BaremeDecote", True, False).Split(";"c)
+            If p.Contains(":") AndAlso pJours >= xVal(p.Split(":"c)(0)) AndAlso xVal(p.Split(":"c)(0)) >= Palier Then
+                Palier = xVal(p.Split(":"c)(0))
+                CalculDecote = xVal(p.Split(":"c)(1))
+            End If
+        Next
     End Function
 
+    ''' <summary>
+    ''' Stock de l'article : en entrepôt (OITM.OnHand) ou dans la marmotte du commercial
+    ''' (OITM.OnHandMarmotte).
+    ''' </summary>
     Public Function GetItemStock(pItemCode As String, pDepot As enTypeDepot) As Double
-        ' TODO issue 9 : stock de l'article dans le dépôt
-        Throw New NotImplementedException("GetItemStock")
+        Dim rs As ADODB.Recordset = OuvreRequete("SELECT " & If(pDepot = enTypeDepot.Commercial, "OnHandMarmotte", "OnHand") & " FROM OITM WHERE ItemCode=?", pItemCode)
+        GetItemStock = If(rs.EOF, 0, GetVal(rs.Fields(0).Value, 0))
+        rs.Close()
+    End Function
+
+    ''' <summary>Requête sur ADOcn dont les valeurs sont passées en paramètres (?), dans l'ordre.</summary>
+    Private Function OuvreRequete(pSql As String, ParamArray pValeurs() As Object) As ADODB.Recordset
+        Dim cmd As New ADODB.Command
+        cmd.ActiveConnection = ADOcn
+        cmd.CommandText = pSql
+        For i As Integer = 0 To pValeurs.Length - 1
+            cmd.Parameters(i).Value = pValeurs(i)
+        Next
+        Return cmd.Execute()
     End Function
 
     Public Function IsArticleBrillantToolsOK(ByRef rs As ADODB.Recordset, pItemCode As String, pCardCode As String) As String

@@ -249,6 +249,15 @@ Namespace My
             End Get
         End Property
 
+        ''' <summary>Barème de décote des reprises : paliers jours:taux séparés par des points-virgules</summary>
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("")>
+        Public ReadOnly Property BaremeDecote() As String
+            Get
+                Return CType(Me("BaremeDecote"), String)
+            End Get
+        End Property
+
     End Class
 
     <Global.Microsoft.VisualBasic.HideModuleNameAttribute(),

@@ -21,10 +21,16 @@ Partial Public Class frmReprise
 
             Case enTypeDoc.BC
                 Me.Text = Translate.strCommande
-            Case enTypeDoc.Inventaire
-                Me.Text = Translate.strSaisiedInventaire
+                ' Une commande n'a ni commande reprise, ni ancienneté, ni décote.
+                tReprCmde.Visible = False
+                lReprCmd.Visible = False
+                bSelCmde.Visible = False
+                LVLignes.Columns(5).Width = 0
+                LVLignes.Columns(6).Width = 0
+                LVLignes.Columns(7).Width = 0
+                RedimTextBoxs()
 
-            Case enTypeDoc.RetourMarmotte
+            Case enTypeDoc.RetourMarmotte, enTypeDoc.Inventaire
                 iBP2.Visible = False
                 tCardCode2.Visible = False
                 bSelClient2.Visible = False
@@ -67,6 +73,12 @@ Partial Public Class frmReprise
                 TabControl1.TabPages.Remove(TabCommentaire)
                 Me.Text = Translate.strRetourDeMonturesSortiesDeCollection
                 lClient.Text = Translate.strRetourDeMonturesSortiesDeCollection
+                ' L'inventaire n'a pas de client non plus, mais sa quantité se saisit.
+                If pTypeDoc = enTypeDoc.Inventaire Then
+                    tQte.Enabled = True
+                    Me.Text = Translate.strSaisiedInventaire
+                    lClient.Text = Translate.strSaisiedInventaire
+                End If
             Case Else
                 frmMessageBoxOO.ShowMsg(Translate.strTypeDeDocumentInattendu, MsgBoxStyle.OkOnly, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.erreur)
                 Me.Close()

@@ -242,7 +242,7 @@ Partial Public Class frmReprise
         Dim tTotalDoc As Double = 0
 
         ' Every row is summed, including padded text rows.
-        If TypeDoc <> enTypeDoc.RetourMarmotte Then
+        If TypeDoc <> enTypeDoc.RetourMarmotte AndAlso TypeDoc <> enTypeDoc.Inventaire Then
             For i As Integer = 0 To LVLignes.Items.Count - 1
                 tTotalDoc = tTotalDoc + xVal(LVLignes.Items(i).SubItems(9).Text)
             Next

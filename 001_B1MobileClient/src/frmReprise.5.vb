@@ -45,7 +45,7 @@ Partial Public Class frmReprise
         ' A new Id is computed and the form unlocked only when the code field is editable and
         ' non-empty.
         If tCardCode2.Enabled AndAlso tCardCode2.Text <> "" Then
-            tId.Text = CalculID()
+            If TypeDoc <> enTypeDoc.BC Then tId.Text = CalculID()
             SetReadOnly(False, True)
         End If
 
@@ -278,7 +278,7 @@ Partial Public Class frmReprise
         ' An empty code means nothing was chosen in the selector.
         If tItemCode.Text = "" Then Exit Sub
 
-        tQte.Text = F.tQte.Value
+        tQte.Value = F.tQte.Value
         LoadDscription()
         ' Orders use the prices the selector computed; other types recompute them through
         ' LoadPrice.
@@ -308,7 +308,7 @@ Partial Public Class frmReprise
             If Not rs.EOF Then
                 If F.Calibre AndAlso GetStr(rs.Fields("U_Calib").Value, False) <> "" Then
                     tItemCode.Text = rs.Fields("U_Calib").Value
-                    tQte.Text = F.tQte.Value
+                    tQte.Value = F.tQte.Value
                     If Me.TypeDoc = clsFrmDocBase.enTypeDoc.BC Then
                         LoadPrice()
                         ' Only Gratuit zeroes the calibre or case line; UP does not, unlike the
@@ -327,7 +327,7 @@ Partial Public Class frmReprise
                 End If
                 If F.Etui AndAlso GetStr(rs.Fields("U_Etui").Value, False) <> "" Then
                     tItemCode.Text = rs.Fields("U_Etui").Value
-                    tQte.Text = F.tQte.Value
+                    tQte.Value = F.tQte.Value
                     If Me.TypeDoc = clsFrmDocBase.enTypeDoc.BC Then
                         LoadPrice()
                         If F.Gratuit Then
@@ -353,7 +353,7 @@ Partial Public Class frmReprise
         Dim Qte As Double = xVal(F.tQte.Value)
         Do While Not rs.EOF
             tItemCode.Text = GetStr(rs.Fields("Code").Value, False)
-            tQte.Text = Qte * GetVal(rs.Fields("Quantity").Value, 0)
+            tQte.Value = Qte * GetVal(rs.Fields("Quantity").Value, 0)
             LoadDscription()
             LoadPrice()
             F.lbDerniersAjouts.Items.Add(tItemCode.Text)
@@ -436,9 +436,10 @@ Partial Public Class frmReprise
         Dim w As String, i As Integer
 
         For i = 0 To Me.LVLignes.Columns.Count - 1
-            ' "*" marks a width that was never saved; the designer width is then kept.
+            ' "*" marks a width that was never saved; the designer width is then kept. A column
+            ' hidden by SetTypeDoc (width 0) stays hidden.
             w = LocalGetSetting("B1MC", "RColsWidth_" & TypeDoc.ToString, LVLignes.Columns(i).Tag, "*")
-            If w <> "*" Then
+            If w <> "*" AndAlso LVLignes.Columns(i).Width > 0 Then
                 LVLignes.Columns(i).Width = CInt(w)
             End If
         Next
@@ -499,7 +500,7 @@ Partial Public Class frmReprise
     End Sub
 
     Public Overrides Sub DoAfterShow()
-        If Me.TypeDoc = clsFrmDocBase.enTypeDoc.RetourMarmotte Then
+        If Me.TypeDoc = clsFrmDocBase.enTypeDoc.RetourMarmotte OrElse Me.TypeDoc = clsFrmDocBase.enTypeDoc.Inventaire Then
             ' Returns show only code, description and quantity, so the description takes the rest
             ' of the width, less a 4-pixel margin.
             LVLignes.Columns(1).Width = LVLignes.Width - (LVLignes.Columns(0).Width + LVLignes.Columns(2).Width + 4)

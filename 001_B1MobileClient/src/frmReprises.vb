@@ -52,7 +52,7 @@ Partial Public Class frmReprise
         Dim ALI As ListViewItem
         Dim rs As New ADODB.Recordset
 
-        If Not Me.TypeDoc = enTypeDoc.RetourMarmotte AndAlso Me.tCardCode2.Text.Trim = "" Then
+        If Not Me.TypeDoc = enTypeDoc.RetourMarmotte AndAlso Not Me.TypeDoc = enTypeDoc.Inventaire AndAlso Me.tCardCode2.Text.Trim = "" Then
             frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strDabordSelectionnerClient, 1, "OK", , , , ObsaTix.frmMessageBoxOO.en_TypeMsg.erreur)
             Exit Sub
         End If
@@ -128,8 +128,8 @@ Partial Public Class frmReprise
 
         Me.tItemCode.Text = ALI.SubItems(0).Text
         Me.tDscription.Text = ALI.SubItems(1).Text
-        Me.tQte.Text = ALI.SubItems(2).Text
-        If Not Me.TypeDoc = enTypeDoc.RetourMarmotte Then
+        Me.tQte.Value = xVal(ALI.SubItems(2).Text)
+        If Not Me.TypeDoc = enTypeDoc.RetourMarmotte AndAlso Not Me.TypeDoc = enTypeDoc.Inventaire Then
             Me.tPriceBefDi.Text = ALI.SubItems(3).Text
             Me.tDiscPrcnt.Text = ALI.SubItems(4).Text
             Me.tU_ANCIENNETE.Text = ALI.SubItems(5).Text
@@ -189,7 +189,7 @@ Partial Public Class frmReprise
     End Sub
 
     Private Sub bOk_Click(ByVal sender As Object, ByVal e As EventArgs) Handles bOk.Click
-        If Not TypeDoc = enTypeDoc.RetourMarmotte AndAlso Me.tCardCode2.Text.Trim = "" Then
+        If Not TypeDoc = enTypeDoc.RetourMarmotte AndAlso Not TypeDoc = enTypeDoc.Inventaire AndAlso Me.tCardCode2.Text.Trim = "" Then
             frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strLeClientDoitEtreRenseigné, 1, "OK", , , , ObsaTix.frmMessageBoxOO.en_TypeMsg.erreur)
             Exit Sub
         End If
@@ -218,7 +218,7 @@ Partial Public Class frmReprise
         End If
 
 
-        If Me.tReprCmde.Text = "" AndAlso Not TypeDoc = enTypeDoc.RetourMarmotte Then
+        If Me.tReprCmde.Text = "" AndAlso TypeDoc = enTypeDoc.Avoir Then
             ' Any answer other than OK abandons saving.
             If frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strReprCmdeNonRens, 1, "OK", B1MTranslate.Resources.Resources.str_Annuler, , , ObsaTix.frmMessageBoxOO.en_TypeMsg.erreur) <> 1 Then Exit Sub
         End If

@@ -214,6 +214,7 @@ Partial Class frmSelArticle
         '
         'lPrixValeur
         '
+        Me.lPrixValeur.AutoSize = True
         Me.lPrixValeur.Location = New System.Drawing.Point(90, 40)
         Me.lPrixValeur.Size = New System.Drawing.Size(420, 13)
         Me.lPrixValeur.TabIndex = 2
@@ -235,7 +236,6 @@ Partial Class frmSelArticle
         Me.tQte.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.tQte.Size = New System.Drawing.Size(80, 20)
         Me.tQte.TabIndex = 4
-        Me.tQte.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.tQte.Value = New Decimal(New Integer() {1, 0, 0, 0})
         Me.tQte.Name = "tQte"
         '

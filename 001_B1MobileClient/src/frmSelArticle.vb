@@ -53,13 +53,13 @@ Public Class frmSelArticle
         FeuJaune.Visible = tBC
         FeuRouge.Visible = tBC
         lPrix.Visible = (Mode <> enMode.RETOURMARMOTTE)
-        lPrixValeur.Visible = lPrix.Visible
+        lPrixValeur.Visible = (Mode <> enMode.RETOURMARMOTTE)
     End Sub
 
     Public Sub SetModeSaisie(ByVal pModeSaisie As enModeSaisie)
         ModeSaisie = pModeSaisie
         lDerniersAjouts.Visible = (ModeSaisie = enModeSaisie.Persiste)
-        lbDerniersAjouts.Visible = lDerniersAjouts.Visible
+        lbDerniersAjouts.Visible = (ModeSaisie = enModeSaisie.Persiste)
         bFermer.Text = IIf(ModeSaisie = enModeSaisie.Persiste, "Fermer", "Annuler")
     End Sub
 

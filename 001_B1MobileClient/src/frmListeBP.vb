@@ -35,21 +35,18 @@ Public Class frmListeBP
     ''' écartés, comme le font les formulaires appelants lorsqu'ils contrôlent le code rendu.
     ''' </summary>
     Public Sub LoadListe()
-        Dim rs As New ADODB.Recordset
+        Dim rs As ADODB.Recordset
         Dim SQL As String
-        Dim Recherche As String = StrClean(Me.tRecherche.Text.Trim, False)
+        Dim Recherche As String = "%" & Me.tRecherche.Text.Trim & "%"
         Dim li As ListViewItem
 
-        SQL = "SELECT CardCode, CardName, MailZipCod, MailCity, Phone1, GroupName FROM OCRD WHERE 1=1"
-        If Recherche <> "" Then
-            SQL &= " AND (CardCode LIKE '%" & Recherche & "%' OR CardName LIKE '%" & Recherche & "%')"
-        End If
+        SQL = "SELECT CardCode, CardName, MailZipCod, MailCity, Phone1, GroupName FROM OCRD WHERE (CardCode LIKE ? OR CardName LIKE ?)"
         If Mode = enMode.Selection Then SQL &= " AND Actif<>'N'"
         SQL &= " ORDER BY CardName, CardCode"
 
         Me.LVClients.BeginUpdate()
         Me.LVClients.Items.Clear()
-        rs.Open(SQL, ADOcn)
+        rs = Requete(SQL, Recherche, Recherche)
         Do While Not rs.EOF
             li = Me.LVClients.Items.Add(GetStr(rs.Fields("CardCode").Value, False))
             For Each col As ColumnHeader In Me.LVClients.Columns
@@ -71,6 +68,17 @@ Public Class frmListeBP
         Next
         Me.lNbClients.Text = Me.LVClients.Items.Count.ToString & " client(s)"
     End Sub
+
+    ' Requête paramétrée sur la base locale : un ? par valeur, dans l'ordre.
+    Private Function Requete(ByVal pSql As String, ByVal ParamArray pValeurs() As Object) As ADODB.Recordset
+        Dim cmd As New ADODB.Command
+        cmd.ActiveConnection = ADOcn
+        cmd.CommandText = pSql
+        For i As Integer = 0 To pValeurs.Length - 1
+            cmd.Parameters(i).Value = pValeurs(i)
+        Next
+        Return cmd.Execute()
+    End Function
 
     Private Sub Valider()
         If Me.LVClients.SelectedItems.Count = 0 Then

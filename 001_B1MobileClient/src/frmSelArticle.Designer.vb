@@ -235,7 +235,6 @@ Partial Class frmSelArticle
         Me.tQte.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.tQte.Size = New System.Drawing.Size(80, 20)
         Me.tQte.TabIndex = 4
-        Me.tQte.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.tQte.Value = New Decimal(New Integer() {1, 0, 0, 0})
         Me.tQte.Name = "tQte"
         '

@@ -53,13 +53,12 @@ Public Class frmSelArticle
         FeuJaune.Visible = tBC
         FeuRouge.Visible = tBC
         lPrix.Visible = (Mode <> enMode.RETOURMARMOTTE)
-        lPrixValeur.Visible = lPrix.Visible
+        lPrixValeur.Visible = (Mode <> enMode.RETOURMARMOTTE)
     End Sub
 
     Public Sub SetModeSaisie(ByVal pModeSaisie As enModeSaisie)
         ModeSaisie = pModeSaisie
-        lDerniersAjouts.Visible = (ModeSaisie = enModeSaisie.Persiste)
-        lbDerniersAjouts.Visible = lDerniersAjouts.Visible
+        pDerniersAjouts.Visible = (ModeSaisie = enModeSaisie.Persiste)
         bFermer.Text = IIf(ModeSaisie = enModeSaisie.Persiste, "Fermer", "Annuler")
     End Sub
 
@@ -69,15 +68,12 @@ Public Class frmSelArticle
     ''' sont proposés (même condition que ValideLigne).
     ''' </summary>
     Public Sub LoadListe()
-        Dim rs As New ADODB.Recordset
+        Dim rs As ADODB.Recordset
         Dim SQL As String
-        Dim Recherche As String = StrClean(Me.tRecherche.Text.Trim, False)
+        Dim Recherche As String = "%" & Me.tRecherche.Text.Trim & "%"
         Dim li As ListViewItem
 
-        SQL = "SELECT ItemCode, ItemName FROM OITM WHERE 1=1"
-        If Recherche <> "" Then
-            SQL &= " AND (ItemCode LIKE '%" & Recherche & "%' OR ItemName LIKE '%" & Recherche & "%')"
-        End If
+        SQL = "SELECT ItemCode, ItemName FROM OITM WHERE (ItemCode LIKE ? OR ItemName LIKE ?)"
         If Mode = enMode.RETOURMARMOTTE Then
             SQL &= " AND ((OnHandMarmotte>0 OR U_TYPEPRODUIT='PLV') OR ItemCode IN (SELECT Code FROM ITT1))"
         End If
@@ -85,7 +81,7 @@ Public Class frmSelArticle
 
         Me.lvArticles.BeginUpdate()
         Me.lvArticles.Items.Clear()
-        rs.Open(SQL, ADOcn)
+        rs = Requete(SQL, Recherche, Recherche)
         Do While Not rs.EOF
             li = Me.lvArticles.Items.Add(GetStr(rs.Fields("ItemCode").Value, False))
             li.SubItems.Add(GetStr(rs.Fields("ItemName").Value, False))
@@ -110,7 +106,7 @@ Public Class frmSelArticle
     ''' Charge l'article en cours : désignation, prix du client, calibre/étui possibles, stock.
     ''' </summary>
     Private Sub LoadArticle(ByVal pItemCode As String)
-        Dim rs As New ADODB.Recordset
+        Dim rs As ADODB.Recordset
 
         ItemCode = pItemCode
         PriceBefDi = 0
@@ -127,7 +123,7 @@ Public Class frmSelArticle
 
         If ItemCode <> "" Then
             ' SELECT * : la colonne de stock OnHand n'existe pas dans toutes les bases locales.
-            rs.Open("SELECT * FROM OITM WHERE ItemCode='" & StrClean(ItemCode, False) & "'", ADOcn)
+            rs = Requete("SELECT * FROM OITM WHERE ItemCode=?", ItemCode)
             If Not rs.EOF Then
                 Me.lArticle.Text = ItemCode & " - " & GetStr(rs.Fields("ItemName").Value, False)
                 Me.bCalibreOui.Enabled = GetStr(rs.Fields("U_Calib").Value, False) <> ""
@@ -164,12 +160,13 @@ Public Class frmSelArticle
     End Sub
 
     ''' <summary>
-    ''' Feu vert : le stock couvre la quantité ; jaune : stock insuffisant ou nul avec une prochaine
-    ''' disponibilité connue (ProchainesDispos) ; rouge : ni stock ni date. Sans colonne de stock
-    ''' dans OITM, seule la date est indiquée et aucun feu ne s'allume.
+    ''' Avec une colonne de stock (OnHand) dans OITM : feu vert si le stock couvre la quantité, jaune
+    ''' s'il est insuffisant ou nul avec une prochaine disponibilité connue (ProchainesDispos), rouge
+    ''' sinon. Sans cette colonne, seul ProchainesDispos renseigne : un article attendu à une date
+    ''' à venir est en jaune, les autres en vert.
     ''' </summary>
     Private Sub AfficheStock()
-        Dim rs As New ADODB.Recordset
+        Dim rs As ADODB.Recordset
         Dim ProchaineDispo As Date = Date.MinValue
 
         Me.FeuVert.BackColor = Color.DarkGray
@@ -179,7 +176,7 @@ Public Class frmSelArticle
         If ItemCode = "" OrElse Mode <> enMode.BC Then Exit Sub
 
         ' La plus proche date à venir.
-        rs.Open("SELECT ShipDate FROM ProchainesDispos WHERE ItemCode='" & StrClean(ItemCode, False) & "'", ADOcn)
+        rs = Requete("SELECT ShipDate FROM ProchainesDispos WHERE ItemCode=?", ItemCode)
         Do While Not rs.EOF
             Dim d As Date = GetDate(rs.Fields("ShipDate").Value, Date.MinValue)
             If d >= Date.Today AndAlso (ProchaineDispo = Date.MinValue OrElse d < ProchaineDispo) Then ProchaineDispo = d
@@ -187,7 +184,13 @@ Public Class frmSelArticle
         Loop
         rs.Close()
 
-        If Not Double.IsNaN(Stock) Then
+        If Double.IsNaN(Stock) Then
+            If ProchaineDispo <> Date.MinValue Then
+                Me.FeuJaune.BackColor = Color.Gold
+            Else
+                Me.FeuVert.BackColor = Color.LimeGreen
+            End If
+        Else
             Me.lStockInfo.Text = "Stock : " & Stock.ToString
             If Stock >= CDbl(Me.tQte.Value) Then
                 Me.FeuVert.BackColor = Color.LimeGreen
@@ -225,6 +228,17 @@ Public Class frmSelArticle
         AfficheOptions()
         AffichePrix()
     End Sub
+
+    ' Requête paramétrée sur la base locale : un ? par valeur, dans l'ordre.
+    Private Function Requete(ByVal pSql As String, ByVal ParamArray pValeurs() As Object) As ADODB.Recordset
+        Dim cmd As New ADODB.Command
+        cmd.ActiveConnection = ADOcn
+        cmd.CommandText = pSql
+        For i As Integer = 0 To pValeurs.Length - 1
+            cmd.Parameters(i).Value = pValeurs(i)
+        Next
+        Return cmd.Execute()
+    End Function
 
     Private Sub Valider()
         If ItemCode = "" Then

@@ -105,9 +105,9 @@ Namespace My
             End Get
         End Property
 
-        ''' <summary>Code du commercial</summary>
+        ''' <summary>Code du commercial (-1 : aucun)</summary>
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),
-         Global.System.Configuration.DefaultSettingValueAttribute("")>
+         Global.System.Configuration.DefaultSettingValueAttribute("-1")>
         Public ReadOnly Property SlpCode() As String
             Get
                 Return CType(Me("SlpCode"), String)

@@ -171,7 +171,7 @@ Partial Class frmListeBP
         Me.Controls.Add(Me.pRecherche)
         Me.MinimumSize = New System.Drawing.Size(480, 300)
         Me.Name = "frmListeBP"
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Liste des clients"
         Me.pRecherche.ResumeLayout(False)
         Me.pRecherche.PerformLayout()

@@ -436,7 +436,7 @@ Partial Class frmSelArticle
         Me.MinimumSize = New System.Drawing.Size(760, 420)
         Me.Name = "frmSelArticle"
         Me.ShowInTaskbar = False
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Sélection d'articles"
         Me.pRecherche.ResumeLayout(False)
         Me.pRecherche.PerformLayout()

@@ -379,7 +379,9 @@ Partial Public Class frmReprise
         ' discount and 20 % rate gives 100 × 0.90 × 0.80 = 72.00, not 70.00, and a quantity of 3
         ' gives 216.00.
         Dim NewPrice As Double = PrxBefDi * ((100 - PrcntRemise) / 100) * ((100 - xVal(Me.tU_TX_APPLI.Text)) / 100)
-        Dim Total As Double = NewPrice * Convert.ToDouble(Me.tQte.Value)
+        ' La quantité est lue dans le texte : une saisie au clavier n'est pas toujours encore validée
+        ' dans Value quand la ligne est validée.
+        Dim Total As Double = NewPrice * xVal(Me.tQte.Text)
 
         ' Setting tPrice raises tPrice_TextChanged, which may write tTotal itself. tTotal is
         ' therefore assigned last so this method's total is what remains.

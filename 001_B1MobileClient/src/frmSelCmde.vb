@@ -10,13 +10,13 @@ Public Class frmSelCmde
         Dim strSQL As String
         Dim liLW As ListViewItem
 
-        strSQL = "SELECT IIF(DocNum=-1,'['+T0.U_MG2S_B1M_DATES+']',STR(DocNum)) AS cDocNum, FORMAT(DocDate,'dd/mm/yyyy') AS cDocDate, NumAtCard, IIF(T0.DocStatus='O','En cours','Terminé') AS strDocStatus,  "
+        strSQL = "SELECT IIF(DocNum=-1,'['+T0.U_IXVINOR_B1M_DATES+']',STR(DocNum)) AS cDocNum, FORMAT(DocDate,'dd/mm/yyyy') AS cDocDate, NumAtCard, IIF(T0.DocStatus='O','En cours','Terminé') AS strDocStatus,  "
         strSQL &= " STR(IIF(ISNULL(SUM(T1.Quantity)-SUM(T1.OpenQty)),0,SUM(T1.Quantity)-SUM(T1.OpenQty)))+'/'+STR(IIF(ISNULL(SUM(T1.Quantity)),0,SUM(T1.Quantity))) AS QteLivTotal, T0.B1MStatut AS Synchro "
         strSQL &= " FROM (ORDR T0 LEFT JOIN RDR1 T1 ON T1.DocEntry=T0.DocEntry) LEFT JOIN OCRD T2 ON T2.CardCode=T0.CardCode"
         strSQL &= " WHERE CANCELED='N' "
         strSQL &= " AND SeriesName<>'SAV' "
         strSQL &= " AND T0.CardCode='" & Objets.StrClean(CardCode, False) & "' "
-        strSQL &= " GROUP BY T0.DocEntry, IIF(DocNum=-1,'['+T0.U_MG2S_B1M_DATES+']',STR(DocNum)), SeriesName, DocNum, T0.CardCode, T2.CardName, T2.MailAddres, T2.MailZipCod, T2.MailCity, DocDate, NumAtCard, IIF(DocStatus='O','En cours','Terminé'), T0.B1MStatut "
+        strSQL &= " GROUP BY T0.DocEntry, IIF(DocNum=-1,'['+T0.U_IXVINOR_B1M_DATES+']',STR(DocNum)), SeriesName, DocNum, T0.CardCode, T2.CardName, T2.MailAddres, T2.MailZipCod, T2.MailCity, DocDate, NumAtCard, IIF(DocStatus='O','En cours','Terminé'), T0.B1MStatut "
         strSQL &= " ORDER BY DocDate DESC, 1 DESC"
         lvDocs.Items.Clear()
         rs.Open(strSQL, ADOcn)

@@ -3,8 +3,9 @@ Public Class frmInfosClientComptoir
     Public DocAppelant As Form
 
     Private Sub bValider_Click(sender As Object, e As EventArgs) Handles bValider.Click
-        ' Hidden rather than closed, so the caller can still read the entered fields.
-        Me.Hide()
+        ' Fin de la saisie modale : la fenêtre est masquée sans être libérée, l'appelant lit encore
+        ' les champs saisis.
+        Me.DialogResult = DialogResult.OK
     End Sub
 
     Private Sub frmInfosClientComptoir_Load(sender As Object, e As EventArgs) Handles MyBase.Load

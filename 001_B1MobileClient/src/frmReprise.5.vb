@@ -233,12 +233,19 @@ Partial Public Class frmReprise
             End If
         End If
 
-        Ancien = CalculAncienneteJours(tItemCode.Text)
-        ' Age is shown in years to one decimal: 400 days gives 1.1.
-        tU_ANCIENNETE.Text = Math.Round(Ancien / 365, 1)
-        tU_TX_CALCUL.Text = CalculDecote(Ancien).ToString & " %"
-        ' The applied rate starts equal to the calculated rate.
-        tU_TX_APPLI.Text = tU_TX_CALCUL.Text
+        If TypeDoc = clsFrmDocBase.enTypeDoc.Avoir Then
+            Ancien = CalculAncienneteJours(tItemCode.Text)
+            ' Age is shown in years to one decimal: 400 days gives 1.1.
+            tU_ANCIENNETE.Text = Math.Round(Ancien / 365, 1)
+            tU_TX_CALCUL.Text = CalculDecote(Ancien).ToString & " %"
+            ' The applied rate starts equal to the calculated rate.
+            tU_TX_APPLI.Text = tU_TX_CALCUL.Text
+        Else
+            ' Ancienneté et décote ne valent que pour les reprises.
+            tU_ANCIENNETE.Text = ""
+            tU_TX_CALCUL.Text = ""
+            tU_TX_APPLI.Text = ""
+        End If
 
         tPriceBefDi.Text = Format(PriceBefDi, "0.00 €")
         tDiscPrcnt.Text = DiscPrcnt.ToString & " %"

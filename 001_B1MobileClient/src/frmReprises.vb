@@ -339,7 +339,7 @@ Partial Public Class frmReprise
                     Me.tTotal.Text = ""
                     Exit Sub
                 End If
-                Me.tTotal.Text = Format(CDbl(Me.tPrice.Text) * Convert.ToDouble(Me.tQte.Value), "0.00 €")
+                Me.tTotal.Text = Format(xVal(Me.tPrice.Text) * Convert.ToDouble(Me.tQte.Value), "0.00 €")
             Case enTypeDoc.Avoir
                 If Me.tPriceBefDi.Text.Trim = "" Then
                     Me.tTotal.Text = ""

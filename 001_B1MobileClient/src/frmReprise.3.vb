@@ -269,8 +269,8 @@ Partial Public Class frmReprise
             tAdrFact.Text = lRS.Fields("Address").Value.ToString.Replace(vbCrLf, vbCr).Replace(vbCr, vbCrLf)
             tAdrLiv.Text = lRS.Fields("Address2").Value.ToString.Replace(vbCrLf, vbCr).Replace(vbCr, vbCrLf)
             tNumAtCard.Text = CType(lRS.Fields("NumAtCard").Value, String)
-            dDocDate.Text = CType(lRS.Fields("DocDate").Value, String)
-            dDocDueDate.Text = CType(lRS.Fields("DocDueDate").Value, String)
+            dDocDate.Value = lRS.Fields("DocDate").Value
+            dDocDueDate.Value = lRS.Fields("DocDueDate").Value
 
             tCommentaire.Text = GetStr(lRS.Fields("Comments").Value, False).ToString.Replace(vbCrLf, vbCr).Replace(vbCr, vbCrLf)
 

@@ -48,8 +48,8 @@ Partial Public Class frmReprise
             tAdrFact.Text = tRS.Fields("Address").Value.ToString.Replace(vbCrLf, vbCr).Replace(vbCr, vbCrLf)
             tAdrLiv.Text = tRS.Fields("Address2").Value.ToString.Replace(vbCrLf, vbCr).Replace(vbCr, vbCrLf)
             tNumAtCard.Text = tRS.Fields("NumAtCard").Value
-            dDocDate.Text = tRS.Fields("DocDate").Value
-            dDocDueDate.Text = tRS.Fields("DocDueDate").Value
+            dDocDate.Value = tRS.Fields("DocDate").Value
+            dDocDueDate.Value = tRS.Fields("DocDueDate").Value
             tCommentaire.Text = GetStr(tRS.Fields("Comments").Value, False).ToString.Replace(vbCrLf, vbCr).Replace(vbCr, vbCrLf)
 
             tReprCmde.Text = GetStr(tRS.Fields("U_IXVINOR_B1M_REPRCMD").Value, False)
@@ -196,8 +196,8 @@ Partial Public Class frmReprise
                 DATES = GetStr(tRS.Fields("U_IXVINOR_B1M_DATES").Value, False)
             End If
             cTransmettre.Checked = (GetStr(tRS.Fields("Transmettre").Value, False) = "O")
-            dDocDate.Text = tRS.Fields("DocDate").Value
-            dDocDueDate.Text = tRS.Fields("DocDueDate").Value
+            dDocDate.Value = tRS.Fields("DocDate").Value
+            dDocDueDate.Value = tRS.Fields("DocDueDate").Value
             tReprCmde.Text = GetStr(tRS.Fields("U_IXVINOR_B1M_REPRCMD").Value, False)
             tId.Text = GetStr(tRS.Fields("U_IXVINOR_B1M_REPRID").Value, False)
 

@@ -63,4 +63,27 @@ Public Class frmSelCmde
     Private Sub lvDocs_DoubleClick(sender As Object, e As EventArgs) Handles lvDocs.DoubleClick
         ValideEtFerme()
     End Sub
+
+    ''' <summary>
+    ''' Ouvre la commande choisie. La liste montre son numéro, ou [U_IXVINOR_B1M_DATES] pour une
+    ''' commande saisie ici et pas encore numérotée (DocNum -1).
+    ''' </summary>
+    Private Sub bConsult_Click(sender As Object, e As EventArgs) Handles bConsult.Click
+        If lvDocs.SelectedItems.Count <> 1 Then
+            frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strSelectionnerLigne, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.Information)
+            Exit Sub
+        End If
+        Dim Num As String = lvDocs.SelectedItems(0).Text.Trim
+        Dim cmd As New ADODB.Command With {.ActiveConnection = ADOcn, .CommandText = "SELECT DocEntry FROM ORDR WHERE CardCode=? AND " & IIf(Num.StartsWith("["), "U_IXVINOR_B1M_DATES=?", "DocNum=?")}
+        cmd.Parameters(0).Value = CardCode
+        cmd.Parameters(1).Value = IIf(Num.StartsWith("["), Num.Trim("["c, "]"c), xVal(Num))
+        Dim rs As ADODB.Recordset = cmd.Execute()
+        If Not rs.EOF Then
+            Dim f As New frmReprise
+            f.SetTypeDoc(clsFrmDocBase.enTypeDoc.BC)
+            f.LoadDoc(CInt(rs.Fields(0).Value), False)
+            f.ShowDialog()
+        End If
+        rs.Close()
+    End Sub
 End Class

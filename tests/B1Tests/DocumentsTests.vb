@@ -16,6 +16,8 @@ Public Class DocumentsTests
     Public Sub New()
         Thread.CurrentThread.CurrentCulture = New CultureInfo("fr-FR")
         modB1MobileClient.OuvreBaseLocale(Fichier)
+        ' Réglages lus au démarrage : le commercial 7 et le barème de décote.
+        Reglages("SlpCode") = "7"
         modB1MobileClient.SlpCode = "7"
         modB1MobileClient.B1MLogin = "TestsDocuments"
         Reglages("BaremeDecote") = "365:20;730:50"
@@ -36,7 +38,7 @@ Public Class DocumentsTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Reglages("BaremeDecote") = ""
+        Reglages.Reload()
         ADOcn.Close()
         ADOcnSynchro.Close()
         File.Delete(Fichier)
@@ -119,6 +121,12 @@ Public Class DocumentsTests
         Assert.Equal({1.1, 20.0, 20.0, 51.84, 51.84}, Enumerable.Range(0, 5).Select(Function(i) Math.Round(CDbl(rs.Fields(i).Value), 4)).ToArray())
         rs.Close()
         Assert.Equal("RA", Valeur("SELECT TypeReprise FROM ORIN WHERE DocEntry=1000000"))
+        Using f As New frmReprise
+            f.SetTypeDoc(clsFrmDocBase.enTypeDoc.Avoir)
+            f.LoadDoc(1000000)
+            Assert.Equal("4501", Ctl(Of TextBox)(f, "tReprCmde").Text)
+            Assert.Equal("51,84 €", Ctl(Of TextBox)(f, "tDocTotal").Text)
+        End Using
 
         Using f As frmReprise = Document(clsFrmDocBase.enTypeDoc.Avoir, "C001")
             f.SetTypeReprise(frmReprise.enTypeReprise.ContreGratuite)

@@ -148,7 +148,7 @@ Public Class frmListeVisites
         End Try
     End Sub
 
-    Private Sub lvVisites_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lvVisites.SelectedIndexChanged
+    Private Sub lvVisites_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lvVisites.SelectedIndexChanged, lvVisitesWeek.SelectedIndexChanged
         Dim lv As ListView = sender
 
         If lv.SelectedItems.Count > 0 Then
@@ -178,11 +178,10 @@ Public Class frmListeVisites
             Dim State As String = Lv.SelectedItems(0).SubItems(Lv.SelectedItems(0).SubItems.Count - 1).Text
             ' The rule is checked again here so it holds whichever list is active.
             If ClgCode >= 1000000 And State <> "Envoyé" And State <> "Ok" Then
-                ' Both deletes are keyed by ClgCode. Only the active list loses the item; the
-                ' other list keeps it until LoadListe runs again.
+                ' Both deletes are keyed by ClgCode. Both lists are then reloaded.
                 modB1MobileClient.ExecuteQuery("DELETE FROM OCLG WHERE ClgCode=" & ClgCode.ToString)
                 modB1MobileClient.ExecuteQuery("DELETE FROM IXVINOR_B1M_QCM_ANSWERS WHERE ClgCode=" & ClgCode.ToString)
-                Lv.Items.Remove(Lv.SelectedItems(0))
+                LoadListe()
             End If
         End If
     End Sub

@@ -239,7 +239,7 @@ Public Class frmVisite
         ElseIf ctrl.[GetType]().ToString() = GetType(System.Windows.Forms.ComboBox).ToString Then
           DirectCast(ctrl, ComboBox).Text = GetStr(Tb.Fields(yCtrlName).Value, False)
         ElseIf ctrl.[GetType]().ToString() = GetType(System.Windows.Forms.DateTimePicker).ToString Then
-          DirectCast(ctrl, DateTimePicker).Text = GetStr(Tb.Fields(yCtrlName).Value, False)
+          DirectCast(ctrl, DateTimePicker).Value = GetDate(Tb.Fields(yCtrlName).Value, Now)
         ElseIf ctrl.[GetType]().ToString() = GetType(ctrlHourSelect).ToString Then
           DirectCast(ctrl, ctrlHourSelect).Text = GetStr(Tb.Fields(yCtrlName).Value, False)
         ElseIf ctrl.[GetType]() Is GetType(System.Windows.Forms.TableLayoutPanel) Then

@@ -596,7 +596,6 @@ Public Class ADONETTools
             ' connection failure, is reported as False.
             s.Open("SELECT * FROM " & NameSearch & " WHERE 1=2", pADONETcn, Nothing)
             s.Close()
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(s)
 
             TableExists = True
         Catch ex As Exception
@@ -747,6 +746,10 @@ Public Class ADONETTools
                             LesChamps &= ", " & NomChamp.Trim & " "
                         End If
                         LesChamps &= " " & tb.Fields(NumChamp).Type
+                        ' Le nom de type ODBC n'a ni longueur ni précision : elles viennent du schéma du lecteur.
+                        Dim Col As DataRow = tb.DataReader.GetSchemaTable.Rows(NumChamp)
+                        If tb.Fields(NumChamp).Type.ToUpper.Contains("CHAR") Then LesChamps &= "(" & Col("ColumnSize") & ")"
+                        If {"DECIMAL", "NUMERIC"}.Contains(tb.Fields(NumChamp).Type.ToUpper) Then LesChamps &= "(" & Col("NumericPrecision") & "," & Col("NumericScale") & ")"
                     End If
                 Next
                 ' Mid drops the leading comma from ", [A] type, [B] type".
@@ -773,10 +776,10 @@ Public Class ADONETTools
             ListeFieldsInsert.Append(") VALUES (")
             'On rempli la chaine VALUES
             For NumChamp = 0 To Nombrechamps
-                ' Fields of type 128 or 204 are left out of both the column list and the VALUES
+                ' Binary fields are left out of both the column list and the VALUES
                 ' list, which keeps the two lists aligned. CREATE TABLE still declares those
                 ' columns, so in the destination they keep their default.
-                If Not tb.Fields(NumChamp).Type = 128 And Not tb.Fields(NumChamp).Type = 204 Then
+                If Not tb.Fields(NumChamp).Type.ToUpper.Contains("BINARY") Then
 
                     NomChamp = CleanNomChamp(tb.Fields(NumChamp).Name)
                     objVal = tb.Fields(NumChamp).Value
@@ -797,7 +800,7 @@ Public Class ADONETTools
                         ' The type is tested as text: names containing CHAR are quoted, names
                         ' containing DATE are formatted, and everything else is written as a
                         ' number. A NULL becomes '' for text, NULL for dates and 0 for numbers.
-                        Dim TypeChamp As String = tb.Fields(NumChamp).Type
+                        Dim TypeChamp As String = tb.Fields(NumChamp).Type.ToUpper
                         If TypeChamp.Contains("CHAR") Then
                             If IsDBNull(objVal) Then
                                 ListeFieldsInsert.Append("'',")
@@ -815,7 +818,7 @@ Public Class ADONETTools
                                 ListeFieldsInsert.Append(Format(objVal, "MM/dd/yyyy"))
                                 ListeFieldsInsert.Append("#,")
                             Else
-                                ListeFieldsInsert.Append(Format(objVal, "dd/MM/yyyy"))
+                                ListeFieldsInsert.Append("{ts '" & Format(objVal, "yyyy-MM-dd HH:mm:ss") & "'}")
                                 ListeFieldsInsert.Append(",")
                             End If
                         ElseIf IsDBNull(objVal) Then
@@ -928,7 +931,7 @@ CouldNotCopy:
     ''' <summary>
     ''' Runs on the calling thread, so the status is final when this returns.
     ''' </summary>
-    Public Shared Sub Background_Execute(ByRef ADOdestination As ADODB.Connection, ReqSql As String)
+    Public Shared Sub Background_Execute(ByRef ADOdestination As Data.Odbc.OdbcConnection, ReqSql As String)
         Dim dest As Data.Odbc.OdbcConnection = ADOdestination
         Proc_Background_Execute(dest, ReqSql)
         ADOdestination = dest

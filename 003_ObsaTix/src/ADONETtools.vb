@@ -897,7 +897,9 @@ CouldNotCopy:
             dt.TableName = pTableName
         End If
         ' Load reads the reader forward to its end.
-        dt.Load(pTb.DataReader)
+        ' Open a déjà lu la première ligne : la requête est relancée sur un nouveau lecteur pour la garder.
+        pTb.Close()
+        dt.Load(pTb.Command.ExecuteReader)
 
         Return dt
     End Function

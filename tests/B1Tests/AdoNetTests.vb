@@ -37,6 +37,12 @@ Public Class AdoNetTests
             Assert.Equal(2, dt.Rows.Count)
             Assert.Equal(2.5D, CDec(dt.Rows(0)("prix")))
             Assert.Equal("B2", ADONETTools.GetSelect(cn, "SELECT code FROM v_art"))
+            Dim rs As New ADONET_ODBCRecordset
+            rs.Open("SELECT code FROM art ORDER BY code", cn)
+            Assert.Equal(2L, rs.RecordCount)
+            dt = ADONETTools.RecordSetToDataTable(rs)
+            Assert.Equal(2, dt.Rows.Count)
+            Assert.Equal("A1", dt.Rows(0)("code"))
 
             Assert.True(ADONETTools.TableExists(cn, """art"""))
             Assert.False(ADONETTools.TableExists(cn, """absente"""))

@@ -166,8 +166,9 @@ Public Class DataGridViewTools
             'Si le DT n'a aucune colonne, on sort
             If returnDT.Columns.Count = 0 Then Return Nothing
 
-            'Mise en place des données
+            'Mise en place des données (sans la ligne de nouvelle saisie)
             For Each row As DataGridViewRow In pDGV.Rows
+                If row.IsNewRow Then Continue For
                 Dim dr As DataRow = returnDT.NewRow()
                 For Each dc As DataColumn In returnDT.Columns
                     dr(dc.ColumnName) = row.Cells(dc.ColumnName).Value
@@ -260,7 +261,8 @@ Public Class DataGridViewTools
         )
 
             Dim clipBrd As String = Clipboard.GetDataObject.GetData(DataFormats.Text)
-            Dim splitter As String() = {vbCrLf}
+            ' Lignes séparées par CR LF sous Windows, par LF sous Mono
+            Dim splitter As String() = {vbCrLf, vbLf}
             Dim lines As String() = clipBrd.Split(splitter, StringSplitOptions.None)
             Dim rowIndex As Integer = -1
 
@@ -289,7 +291,8 @@ Public Class DataGridViewTools
                     ' Drops everything up to and including the first tab. For a grid with 3
                     ' visible columns, a line must look like "x<TAB>a<TAB>b<TAB>c".
                     Dim cells As String() = line.Substring((line.IndexOf(vbTab) + 1)).Split(vbTab)
-                    If cells.Length <> pDataGridView.Columns.GetColumnCount(DataGridViewElementStates.Visible) Then
+                    ' Colonnes visibles comptées une à une : GetColumnCount(Visible) donne 0 sous Mono
+                    If cells.Length <> pDataGridView.Columns.Cast(Of DataGridViewColumn).Count(Function(c) c.Visible) Then
                         MsgBox("Impossible de coller les données du presse papier. Nombre de colones incorrectes", MsgBoxStyle.Exclamation, "Coller")
                         ' Stops at the first line with the wrong field count. Lines already
                         ' inserted stay in the grid.

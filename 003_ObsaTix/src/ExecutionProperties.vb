@@ -171,8 +171,16 @@ Imports System.Xml.Schema
             If Not IsExecutionPropertiesSoap(sXML) Then
                 Return New ExecutionProperties
             End If
+            ' Le SoapFormatter de Mono ne relit pas un membre typé (xsi:type="xsd:dateTime") d'un objet
+            ' ISerializable : les membres sont relus en texte, que GetDateTime, GetBoolean et GetInt32 convertissent.
+            Dim doc As New XmlDocument() With {.XmlResolver = Nothing}
+            doc.LoadXml(sXML.Trim(ChrW(0), ChrW(&HFEFF)))
+            For Each member As XmlElement In doc.SelectNodes("/*/*/*/*")
+                member.RemoveAttribute("type", XmlSchema.InstanceNamespace)
+            Next
+            sXML = doc.OuterXml
             Dim binReader As New SoapFormatter
-            Dim Bytes(sXML.Length * 2) As Byte
+            Dim Bytes(sXML.Length * 3) As Byte
             System.Text.Encoding.UTF8.GetBytes(sXML, 0, sXML.Length, Bytes, 0)
             Dim byteArray As New MemoryStream(Bytes)
             ' Matches the xsd type attributes that IsExecutionPropertiesSoap allows.
@@ -260,10 +268,9 @@ Imports System.Xml.Schema
                         Dim StartTimeX As New DateTime(1950, 1, 1, StartTime.Substring(0, StartTime.IndexOf(":")), StartTime.Substring(StartTime.IndexOf(":") + 1), 0)
                         Dim endTime As String = plage.Split("-")(1)
                         Dim endTimeX As New DateTime(1950, 1, 1, endTime.Substring(0, endTime.IndexOf(":")), endTime.Substring(endTime.IndexOf(":") + 1), 0)
-                        ' Both bounds are exclusive and NowValue has no seconds. With
-                        ' "08:00-12:00" the job is allowed from 08:01 to 11:59, but not at 08:00
-                        ' or 12:00.
-                        If StartTimeX < NowValue AndAlso NowValue < endTimeX Then
+                        ' The start is included and the end excluded, and NowValue has no seconds.
+                        ' With "08:00-12:00" the job is allowed from 08:00 to 11:59, but not at 12:00.
+                        If StartTimeX <= NowValue AndAlso NowValue < endTimeX Then
                             HeureOK = True
                             Exit For
                         End If
@@ -302,9 +309,8 @@ Imports System.Xml.Schema
                     Lejour = True
                 Case Planif_Type.Chaque_mois
                     For index = 0 To CType(PlanifLe.Split("|").Length, Integer) - 1 Step 1
-                        ' Now.Day has no leading zero, so monthly days must be stored as "5", not
-                        ' "05".
-                        If CStr(PlanifLe.Split("|")(index)) = Now.Day.ToString Then
+                        ' Compared as numbers, so a day stored as "05" or "5" matches the 5th.
+                        If Val(PlanifLe.Split("|")(index)) = Now.Day Then
                             Lejour = True
                             Exit For
                         End If

@@ -17,7 +17,7 @@ Public Class GoogleMap
     End Function
     Public Shared Function XMLGetStatus(pXML As Xml.XmlDocument) As enXMLStatus
         Try
-            ' A missing or empty status node ends in the catch and gives INVALID_XML.
+            ' A missing or empty status node ends in the catch and gives INVALID_XML, like an unknown status.
             Dim lXMLStatus As String = pXML.SelectSingleNode("/GeocodeResponse/status").FirstChild.Value
             Select Case lXMLStatus
                 Case "OK"
@@ -30,6 +30,8 @@ Public Class GoogleMap
                     Return enXMLStatus.REQUEST_DENIED
                 Case "INVALID_REQUEST"
                     Return enXMLStatus.INVALID_REQUEST
+                Case Else
+                    Return enXMLStatus.INVALID_XML
             End Select
         Catch ex As Exception
             Return enXMLStatus.INVALID_XML

@@ -171,7 +171,7 @@ Public Class DataGridViewTools
                 If row.IsNewRow Then Continue For
                 Dim dr As DataRow = returnDT.NewRow()
                 For Each dc As DataColumn In returnDT.Columns
-                    dr(dc.ColumnName) = row.Cells(dc.ColumnName).Value
+                    dr(dc.ColumnName) = If(row.Cells(dc.ColumnName).Value, DBNull.Value)
                 Next
                 returnDT.Rows.Add(dr)
             Next

@@ -5,6 +5,12 @@ Imports EP = ObsaTix.ExecutionProperties
 
 ' Travaux d'ObsaTix que le programme n'appelle pas : planification, grilles, chrono, géocodage.
 Public Class ObsaTixExtrasTests
+    Implements IDisposable
+
+    ' Réglages écrits par les tests de clsPlanifTools
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\ObsaTixTests", False)
+    End Sub
 
     Private Shared ReadOnly JoursFr As String() = {"Dimanche", "Lundi", "Mardi", "Mercredi", "Jeudi", "Vendredi", "Samedi"}
 

@@ -680,7 +680,7 @@ Public Class ADOTools
 
                 TBexist.Open("SELECT * FROM " & newStrTable & " WHERE 1=2", pADOcn)
                 TBexist.Close()
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(TBexist)
+                If System.Runtime.InteropServices.Marshal.IsComObject(TBexist) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(TBexist)
 
                 Return True
             Catch ex As Exception
@@ -736,7 +736,7 @@ Public Class ADOTools
 
                     TBexist.Open("SELECT * FROM " & newStrTable & " WHERE 1=2", pADOcn)
                     TBexist.Close()
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(TBexist)
+                    If System.Runtime.InteropServices.Marshal.IsComObject(TBexist) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(TBexist)
 
                     Return True
                 Catch ex2 As Exception
@@ -1858,7 +1858,7 @@ Public Class ADOTools
         Else
             GetSelect = rs.Fields(0).Value
         End If
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(rs)
+        If System.Runtime.InteropServices.Marshal.IsComObject(rs) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(rs)
         rs = Nothing
 
     End Function
@@ -1876,7 +1876,7 @@ Public Class ADOTools
             rsReturn.MoveNext()
         Loop
 
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(rsReturn)
+        If System.Runtime.InteropServices.Marshal.IsComObject(rsReturn) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(rsReturn)
         rsReturn = Nothing
 
         Return RetVal
@@ -2103,6 +2103,7 @@ Public Class ADOTools
         End If
 
         Dim strInsertValues As Text.StringBuilder = New Text.StringBuilder
+        Dim dernierEnvoi As IAsyncResult = Nothing ' INSERT précédent, attendu avant le suivant
 
         Do While RS.EOF = False 'RS.EOF boucle
 
@@ -2234,7 +2235,8 @@ Public Class ADOTools
             Else
                 ' BeginInvoke returns before the insert runs. The shared lock makes the inserts
                 ' run one at a time.
-                Background_Execute.BeginInvoke(ADOdestination, sReqSql, Nothing, Nothing)
+                Do While dernierEnvoi IsNot Nothing AndAlso Not dernierEnvoi.IsCompleted : System.Windows.Forms.Application.DoEvents() : Loop
+                dernierEnvoi = Background_Execute.BeginInvoke(ADOdestination, sReqSql, Nothing, Nothing)
             End If
 
 
@@ -2251,6 +2253,7 @@ Public Class ADOTools
 
         Loop
 
+        Do While dernierEnvoi IsNot Nothing AndAlso Not dernierEnvoi.IsCompleted : System.Windows.Forms.Application.DoEvents() : Loop ' dernier INSERT écrit avant de rendre la main
         'la copie a bien marché
         RS.Close()
         CopyTable = True
@@ -2619,6 +2622,7 @@ ERREUR:
         Dim newTableName As String = ""
 
         Dim nbRows As Integer = 0
+        Dim dernierEnvoi As IAsyncResult = Nothing ' ordre précédent, attendu avant le suivant et avant la fin
 
 
         Try
@@ -3022,7 +3026,7 @@ ERREUR:
                 End If
 
                 'on vérifie que le thread secondaire n'est pas occupé
-                Do While ADOTools.Background_Execute_Return = enBackground_Execute_Return.Running
+                Do While ADOTools.Background_Execute_Return = enBackground_Execute_Return.Running OrElse (dernierEnvoi IsNot Nothing AndAlso Not dernierEnvoi.IsCompleted)
                     ' Before the next statement is queued, this waits while a background statement
                     ' is Running, then reports any earlier failure. The error text carries the
                     ' statement just built, which is not necessarily the one that failed.
@@ -3036,7 +3040,7 @@ ERREUR:
                 End If
 
                 'Execution en deuxième thread
-                Background_Execute.BeginInvoke(pADOcn, strLastQuery, Nothing, Nothing)
+                dernierEnvoi = Background_Execute.BeginInvoke(pADOcn, strLastQuery, Nothing, Nothing)
 
                 If bUseProgressBar AndAlso pPrgBar.Value < progressbarValue Then
                     pPrgBar.Value += 1
@@ -3045,7 +3049,7 @@ ERREUR:
             Next iRow
 
             'on attend la fin du second thread
-            Do While ADOTools.Background_Execute_Return = enBackground_Execute_Return.Running
+            Do While ADOTools.Background_Execute_Return = enBackground_Execute_Return.Running OrElse (dernierEnvoi IsNot Nothing AndAlso Not dernierEnvoi.IsCompleted)
                 'il y a encore des transactions en cours....
                 Application.DoEvents()
             Loop
@@ -3058,7 +3062,7 @@ ERREUR:
 
             'on déstructure ADOtemp
             adoTemp.Close()
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(adoTemp)
+            If System.Runtime.InteropServices.Marshal.IsComObject(adoTemp) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(adoTemp)
 
             'on test si une erreur s'est produite
             If ADOTools.LastErrorString <> "" Then
@@ -3421,7 +3425,7 @@ ERREUR:
             DT.TableName = pTableName
         End If
 
-        DataAdaptaterSQL.Fill(DT, pTB)
+        If System.Runtime.InteropServices.Marshal.IsComObject(pTB) Then DataAdaptaterSQL.Fill(DT, pTB) Else CObj(pTB).Fill(DT) ' hors COM, le Recordset se lit lui-même dans la table
 
         Return DT
 
@@ -3666,7 +3670,7 @@ ERREUR:
         Loop
 
         rs.Close()
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(rs)
+        If System.Runtime.InteropServices.Marshal.IsComObject(rs) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(rs)
 
         If pTryKeepVal AndAlso pComboBox.Items.Contains(ancValue) Then
             pComboBox.Text = ancValue

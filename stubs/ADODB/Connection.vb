@@ -36,12 +36,12 @@ Namespace ADODB
             Next
             If String.IsNullOrEmpty(fichier) Then Throw New ArgumentException("Chaîne de connexion sans Data Source : " & Me.ConnectionString)
             If IO.Path.DirectorySeparatorChar = "/"c Then fichier = fichier.Replace("\"c, "/"c)
-            Dim c As New SqliteConnection("Data Source=" & fichier)
-            c.Open()
-            Cnx = c
             ' Deux connexions sur le même fichier (écrans et synchro) : lecteurs et écrivain ne se
             ' bloquent pas (WAL) et un verrou pris fait attendre au lieu d'échouer.
-            Lire("PRAGMA busy_timeout=" & (CommandTimeout * 1000).ToString & "; PRAGMA journal_mode=WAL", Nothing, 0)
+            Dim c As New SqliteConnection("Data Source=" & fichier & ";Journal Mode=WAL")
+            c.Open()
+            Cnx = c
+            Lire("PRAGMA busy_timeout=" & (CommandTimeout * 1000).ToString, Nothing, 0)
         End Sub
 
         Public Sub Close()

@@ -34,7 +34,7 @@ Public Class frmSelArticle
 
     Private Mode As enMode = enMode.BC
     Private ModeSaisie As enModeSaisie = enModeSaisie.Unique
-    Private Stock As Double = Double.NaN
+    Private Stock As Double
 
     Public Sub SetMode(ByVal pMode As enMode)
         Mode = pMode
@@ -112,7 +112,6 @@ Public Class frmSelArticle
         PriceBefDi = 0
         DiscPrcnt = 0
         Price = 0
-        Stock = Double.NaN
         Me.lArticle.Text = ""
         Me.lPrixValeur.Text = ""
         Me.lStockInfo.Text = ""
@@ -122,18 +121,15 @@ Public Class frmSelArticle
         Me.bValider.Enabled = (ItemCode <> "")
 
         If ItemCode <> "" Then
-            ' SELECT * : la colonne de stock OnHand n'existe pas dans toutes les bases locales.
-            rs = Requete("SELECT * FROM OITM WHERE ItemCode=?", ItemCode)
+            rs = Requete("SELECT ItemName, U_Calib, U_Etui FROM OITM WHERE ItemCode=?", ItemCode)
             If Not rs.EOF Then
                 Me.lArticle.Text = ItemCode & " - " & GetStr(rs.Fields("ItemName").Value, False)
                 Me.bCalibreOui.Enabled = GetStr(rs.Fields("U_Calib").Value, False) <> ""
                 Me.bEtuiOui.Enabled = GetStr(rs.Fields("U_Etui").Value, False) <> ""
-                For i As Integer = 0 To rs.Fields.Count - 1
-                    If rs.Fields(i).Name = "OnHand" Then Stock = GetVal(rs.Fields(i).Value, 0)
-                Next
             End If
             rs.Close()
 
+            If Mode = enMode.BC Then Stock = GetItemStock(ItemCode, enTypeDepot.Entrepot)
             If Mode <> enMode.RETOURMARMOTTE Then
                 PriceBefDi = GetItemPriceBefDi(ItemCode, CardCode)
                 DiscPrcnt = GetItemDiscPrcnt(ItemCode, CardCode)
@@ -153,17 +149,15 @@ Public Class frmSelArticle
         If ItemCode = "" Then
             Me.lPrixValeur.Text = ""
         ElseIf Gratuit OrElse UP Then
-            Me.lPrixValeur.Text = Format(PriceBefDi, "0.00 €") & "   remise 100 %   net 0,00 €"
+            Me.lPrixValeur.Text = "brut " & Format(PriceBefDi, "0.00 €") & "   remise 100 %   net " & Format(0, "0.00 €")
         Else
-            Me.lPrixValeur.Text = Format(PriceBefDi, "0.00 €") & "   remise " & Format(DiscPrcnt / 100, "0.00 %") & "   net " & Format(Price, "0.00 €")
+            Me.lPrixValeur.Text = "brut " & Format(PriceBefDi, "0.00 €") & "   remise " & Format(DiscPrcnt / 100, "0.00 %") & "   net " & Format(Price, "0.00 €")
         End If
     End Sub
 
     ''' <summary>
-    ''' Avec une colonne de stock (OnHand) dans OITM : feu vert si le stock couvre la quantité, jaune
-    ''' s'il est insuffisant ou nul avec une prochaine disponibilité connue (ProchainesDispos), rouge
-    ''' sinon. Sans cette colonne, seul ProchainesDispos renseigne : un article attendu à une date
-    ''' à venir est en jaune, les autres en vert.
+    ''' Feu vert : le stock de l'entrepôt couvre la quantité ; jaune : stock insuffisant, ou nul avec
+    ''' une prochaine disponibilité connue (ProchainesDispos) ; rouge : ni stock ni date.
     ''' </summary>
     Private Sub AfficheStock()
         Dim rs As ADODB.Recordset
@@ -184,21 +178,13 @@ Public Class frmSelArticle
         Loop
         rs.Close()
 
-        If Double.IsNaN(Stock) Then
-            If ProchaineDispo <> Date.MinValue Then
-                Me.FeuJaune.BackColor = Color.Gold
-            Else
-                Me.FeuVert.BackColor = Color.LimeGreen
-            End If
+        Me.lStockInfo.Text = "Stock : " & Stock.ToString
+        If Stock >= CDbl(Me.tQte.Value) Then
+            Me.FeuVert.BackColor = Color.LimeGreen
+        ElseIf Stock > 0 OrElse ProchaineDispo <> Date.MinValue Then
+            Me.FeuJaune.BackColor = Color.Gold
         Else
-            Me.lStockInfo.Text = "Stock : " & Stock.ToString
-            If Stock >= CDbl(Me.tQte.Value) Then
-                Me.FeuVert.BackColor = Color.LimeGreen
-            ElseIf Stock > 0 OrElse ProchaineDispo <> Date.MinValue Then
-                Me.FeuJaune.BackColor = Color.Gold
-            Else
-                Me.FeuRouge.BackColor = Color.Red
-            End If
+            Me.FeuRouge.BackColor = Color.Red
         End If
         If ProchaineDispo <> Date.MinValue Then
             Me.lStockInfo.Text = (Me.lStockInfo.Text & "   Prochaine dispo : " & Format(ProchaineDispo, "dd/MM/yyyy")).Trim
@@ -295,6 +281,8 @@ Public Class frmSelArticle
     Private Sub lvArticles_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lvArticles.SelectedIndexChanged
         If Me.lvArticles.SelectedItems.Count > 0 Then
             LoadArticle(Me.lvArticles.SelectedItems(0).Text)
+        Else
+            LoadArticle("")
         End If
     End Sub
 

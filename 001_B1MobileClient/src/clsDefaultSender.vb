@@ -54,7 +54,7 @@ Public MustInherit Class clsDefaultSender
     Protected Sub CompressEncrypt()
         ' The schema is taken before DS is disposed below.
         Dim lSchema As String = DS.GetXmlSchema
-        IXVINOR_GZip.StrToGzFile(lSchema, TEMP & NomFicXSD, "<encryption-key>" & Login & _HK)
+        IXVINOR_GZip.StrToGzFile(lSchema, TEMP & NomFicXSD, "CLE_CHIFFREMENT_A_DEFINIR" & Login & _HK)
 
         MaximizeRam(True)
         Dim lCont As String = DS.GetXml
@@ -62,14 +62,14 @@ Public MustInherit Class clsDefaultSender
         AddLog("XML.Length=" & lCont.Length.ToString, 6)
         MaximizeRam(True)
         Try
-            IXVINOR_GZip.StrToGzFile(lCont, TEMP & NomFic, "<encryption-key>" & Login & _HK)
+            IXVINOR_GZip.StrToGzFile(lCont, TEMP & NomFic, "CLE_CHIFFREMENT_A_DEFINIR" & Login & _HK)
         Catch ex As Exception
             AddLog("La compression a échouée avec l'exception : " & ex.Message & ex.StackTrace, 2)
             AddLog("Nouvelle tentative...", 3)
             ' There is exactly one retry after a forced collection. A second failure is not caught
             ' and reaches the caller.
             System.GC.Collect()
-            IXVINOR_GZip.StrToGzFile(lCont, TEMP & NomFic, "<encryption-key>" & Login & _HK)
+            IXVINOR_GZip.StrToGzFile(lCont, TEMP & NomFic, "CLE_CHIFFREMENT_A_DEFINIR" & Login & _HK)
             AddLog("Nouvelle tentative réussie.", 3)
         End Try
 

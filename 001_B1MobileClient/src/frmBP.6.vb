@@ -69,12 +69,12 @@ Partial Public Class frmBP
             ' The file name depends only on the card code, so repeated requests for one customer
             ' use the same name.
             Dim FicName As String = SHA1("livrabilite:" & strCardCode, False)
-            Dim s As Object = StrCrypt(strCardCode, "<CRYPT_KEY_PLACEHOLDER>" & B1MLogin & pwd)
+            Dim s As Object = StrCrypt(strCardCode, "CLE_CHIFFREMENT_A_DEFINIR" & B1MLogin & pwd)
             FileWrite(TEMP & FicName, s, False, False, Nothing)
 
             ' The server is notified only after the upload reports success, so it is never told
             ' about a request file it did not receive.
-            If FTP.FTPSend(TEMP & FicName, NomFicNotif & "/" & FTPDirSendLivrabilite, Nothing, True, "", True, Nothing) = True Then
+            If FTP.FTPSend(TEMP & FicName, FTPDirSend & "/" & FTPDirSendLivrabilite, Nothing, True, "", True, Nothing) = True Then
                 'Send notif
                 SendServerNotif()
                 frmMessageBoxOO.ShowMsg("La livrabilité a été demandée au serveur.", 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.Information)

@@ -28,7 +28,7 @@ Module modSender
         ' The file name is derived from the login alone, so it is the same on every call for that
         ' login.
         Dim tmpFic As String = SHA1("de:" + B1MLogin + ":HK", False)
-        FileWrite(tmpFic, StrCrypt(HK, "<ENCRYPTION_KEY>" + B1MLogin), False, False, Nothing)
+        FileWrite(tmpFic, StrCrypt(HK, "CLE_CHIFFREMENT_A_DEFINIR" + B1MLogin), False, False, Nothing)
         FTP.FTPSend(tmpFic, FTPDirSend, Nothing, True, "", True, Nothing)
         SendServerNotif()
     End Sub
@@ -146,7 +146,7 @@ Module modSender
                 End If
             End If
             ' The data and schema files share this key.
-            Dim tmpDataStr As String = "<ENCRYPTION_KEY>" + B1MLogin + StrPassWord
+            Dim tmpDataStr As String = "CLE_CHIFFREMENT_A_DEFINIR" + B1MLogin + StrPassWord
             StrToGzFile(sdMobile.GetXml, TEMP + NomZipData, tmpDataStr)
             ' Reading the archive back checks that it decodes. It is rewritten once, and a second
             ' failure propagates.

@@ -94,7 +94,7 @@ Module B1Server
 
     Sub Receive(pFtp As String, pEtat As String, pLogin As String, pEnvoi As String, pLivrabilite As String)
         Dim envoi As String = Path.Combine(pFtp, pEnvoi)
-        Dim texte As Func(Of String, String, String) = Function(f, k) StrDecrypt(File.ReadAllText(f), k, False)
+        Dim texte As Func(Of String, String, String) = Function(fic, k) StrDecrypt(File.ReadAllText(fic), k, True)
         Directory.CreateDirectory(pEtat)
         Dim f As String = Path.Combine(envoi, SHA1("de:" & pLogin & ":HK", False))
         If File.Exists(f) Then

@@ -39,7 +39,7 @@ Module modSender
         Dim strSQL As String
         Dim rs As New ADODB.Recordset
         Dim sdMobile As New DataSet
-        Dim adp As New OleDb.OleDbDataAdapter
+        Dim adp As New RecordsetAdapter
         Dim NomZipData As String
         Dim NomZipSchema As String
         Dim StrPassWord As String = ""
@@ -188,5 +188,16 @@ Module modSender
         End Try
 
     End Sub
+
+    ''' <summary>
+    ''' Remplit un DataSet depuis un Recordset comme OleDbDataAdapter.Fill(DataSet, Recordset, String),
+    ''' hors COM aussi, et ferme le Recordset.
+    ''' </summary>
+    Private Class RecordsetAdapter
+        Public Sub Fill(pDS As DataSet, pRS As ADODB.Recordset, pTable As String)
+            pDS.Tables.Add(ADOTools.RecordSetToDataTable(pRS, pTable))
+            pRS.Close()
+        End Sub
+    End Class
 
 End Module

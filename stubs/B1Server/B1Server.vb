@@ -11,7 +11,7 @@ Imports ObsaTix.Objets
 
 Module B1Server
     ' Préfixe de clé partagé avec le client
-    Private Const CLE As String = "CLE_CHIFFREMENT_A_DEFINIR"
+    Private Const PREFIXE_CLE As String = "CLE_CHIFFREMENT_A_DEFINIR"
 
     ' Tables de chaque type de téléchargement, dans l'ordre où le getter du client les intègre
     Private ReadOnly Types As New Dictionary(Of String, String()) From {
@@ -58,7 +58,7 @@ Module B1Server
         Dim erp As New DataSet
         erp.ReadXml(pErpXml, XmlReadMode.ReadSchema)
         ' La HK n'entre dans la clé qu'une fois reçue : le client ne l'ajoute qu'après l'accusé
-        Dim cle As String = CLE & pLogin & LireHK(pEtat, pLogin)
+        Dim cle As String = PREFIXE_CLE & pLogin & LireHK(pEtat, pLogin)
         Dim dossier As String = Path.Combine(pFtp, SHA1("SERVER-" & pLogin, False))
         Directory.CreateDirectory(dossier)
         For Each t In Types
@@ -86,9 +86,9 @@ Module B1Server
     ' Déchiffre un texte envoyé par le client : avec la HK s'il l'a déjà ajoutée à la clé, sinon sans
     Private Function Lire(pFichier As String, pLogin As String, pHK As String, pLecture As Func(Of String, String, String)) As String
         Try
-            Return pLecture(pFichier, CLE & pLogin & pHK)
+            Return pLecture(pFichier, PREFIXE_CLE & pLogin & pHK)
         Catch ex As Exception When pHK <> ""
-            Return pLecture(pFichier, CLE & pLogin)
+            Return pLecture(pFichier, PREFIXE_CLE & pLogin)
         End Try
     End Function
 
@@ -98,7 +98,7 @@ Module B1Server
         Directory.CreateDirectory(pEtat)
         Dim f As String = Path.Combine(envoi, SHA1("de:" & pLogin & ":HK", False))
         If File.Exists(f) Then
-            File.WriteAllText(FichierHK(pEtat, pLogin), texte(f, CLE & pLogin))
+            File.WriteAllText(FichierHK(pEtat, pLogin), texte(f, PREFIXE_CLE & pLogin))
             File.Delete(f)
             Console.WriteLine("HK reçue")
         End If
@@ -146,7 +146,7 @@ Module B1Server
         ' L'accusé n'existe qu'une fois la HK reçue : sa présence la confirme au client
         If hk <> "" Then
             Dim fAck As String = Path.Combine(pFtp, SHA1("pour:" & pLogin & ":DATAS:ACK", False))
-            File.AppendAllLines(fAck, lignes.Select(Function(l) StrCrypt(l, CLE & pLogin & hk)))
+            File.AppendAllLines(fAck, lignes.Select(Function(l) StrCrypt(l, PREFIXE_CLE & pLogin & hk)))
             Console.WriteLine("accusés : " & lignes.Count)
         End If
     End Sub

@@ -9,7 +9,7 @@
 Imports System.Runtime.Serialization.Formatters.Binary
 Imports ObsaTix.Objets
 
-Module B1Server
+Public Module B1Server
     ' Préfixe de clé partagé avec le client
     Private Const PREFIXE_CLE As String = "CLE_CHIFFREMENT_A_DEFINIR"
 

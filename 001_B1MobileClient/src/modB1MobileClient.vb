@@ -261,7 +261,9 @@ Public Module modB1MobileClient
     End Function
 
     Public Function IsArticleBrillantToolsOK(ByRef rs As ADODB.Recordset, pItemCode As String, pCardCode As String) As String
-        ' TODO issue 9 : "" si le client peut commander l'article, sinon le texte de l'erreur
+        ' "" si le client peut commander l'article (références Brilliant tools), sinon le texte de
+        ' l'erreur. Aucune table téléchargée ne dit quels clients y ont droit, et son seul appelant
+        ' (frmDoc) est hors du build : la règle reste à fournir avec ses données.
         Throw New NotImplementedException("IsArticleBrillantToolsOK")
     End Function
 #End Region

@@ -182,10 +182,10 @@ Partial Public Class frmBP
     Public Sub LoadBPTabsPersos()
         Dim rsTabs As New ADODB.Recordset
         Dim rs As New ADODB.Recordset
-        ' Each row of IXVINOR_B1M_BPTAB names a table to show as an extra read-only tab. Names
+        ' Each row of MG2S_B1M_BPTAB (écrite par clsGetterBPTabs) names a table to show as an extra read-only tab. Names
         ' that are not existing tables are skipped.
-        If ADOTools.TableExists(ADOcn, "IXVINOR_B1M_BPTAB") = True Then
-            rsTabs.Open("SELECT TableName, TableDesc FROM IXVINOR_B1M_BPTAB", ADOcn)
+        If ADOTools.TableExists(ADOcn, "MG2S_B1M_BPTAB") = True Then
+            rsTabs.Open("SELECT TableName, TableDesc FROM MG2S_B1M_BPTAB", ADOcn)
             While rsTabs.EOF = False
                 Dim strTabName As String = Objets.GetStr(rsTabs.Fields("TableName").Value, False)
                 If (ADOTools.TableExists(ADOcn, strTabName)) Then

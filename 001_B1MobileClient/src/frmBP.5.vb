@@ -181,7 +181,7 @@ Partial Public Class frmBP
         SetModifiee(True)
     End Sub
 
-    Private Sub U_IXVINOR_B1M_HDEJOUV_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles U_IXVINOR_B1M_HOROUV.TextChanged
+    Private Sub U_IXVINOR_B1M_HDEJOUV_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles U_IXVINOR_B1M_HDEJOUV.TextChanged
         SetModifiee(True)
     End Sub
 

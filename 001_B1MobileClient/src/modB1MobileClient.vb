@@ -165,16 +165,6 @@ Public Module modB1MobileClient
 #End Region
 
 #Region "Fonctions écrites avec d'autres tickets"
-    Public Sub GetACK()
-        ' TODO issue 7 : télécharger et appliquer le fichier d'acquittement du serveur
-        Throw New NotImplementedException("GetACK")
-    End Sub
-
-    Public Sub ScanDownloadAndRunDataUpdate()
-        ' TODO issue 7 : télécharger et intégrer les fichiers pour:<login>:<TYPE> présents sur le serveur
-        Throw New NotImplementedException("ScanDownloadAndRunDataUpdate")
-    End Sub
-
     Public Function IsWANConnected(ByRef pErr As String, pX As Boolean) As Boolean
         ' TODO issue 8 : vérifier l'accès au réseau
         Throw New NotImplementedException("IsWANConnected")

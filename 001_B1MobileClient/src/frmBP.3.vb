@@ -233,7 +233,7 @@ Partial Public Class frmBP
 
         tb.Open(Requete, ADOcn)
         Do Until tb.EOF
-            Me.LVContacts.Items.Add(tb.Fields("Name").Value)
+            Me.LVContacts.Items.Add(GetStr(tb.Fields("Name").Value), GetStr(tb.Fields("Name").Value), -1)
             tb.MoveNext()
         Loop
         tb.Close()

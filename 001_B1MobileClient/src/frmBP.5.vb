@@ -66,7 +66,7 @@ Partial Public Class frmBP
 
             modB1MobileClient.ExecuteQuery(SQL)
 
-            LVContacts.Items.Add(CntName.Text.Trim())
+            LVContacts.Items.Add(CntName.Text.Trim(), CntName.Text.Trim(), -1)
         Else
             ' Update contact existant
 
@@ -85,6 +85,7 @@ Partial Public Class frmBP
 
             ' Updated only after the query, because the WHERE clause above needs the old name.
             LVContacts.SelectedItems(0).Text = CntName.Text.Trim()
+            LVContacts.SelectedItems(0).Name = CntName.Text.Trim()
 
         End If
 

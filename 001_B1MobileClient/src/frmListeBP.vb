@@ -13,6 +13,8 @@ Public Class frmListeBP
     End Enum
 
     Public CardCode As String = ""
+    ' Non vide : seuls les points de vente liés à ce client sont listés (même client de consolidation)
+    Public CardCodePDV As String = ""
     Private Mode As enMode = enMode.Consultation
 
     Public Sub SetMode(ByVal pMode As enMode)
@@ -42,11 +44,12 @@ Public Class frmListeBP
 
         SQL = "SELECT CardCode, CardName, MailZipCod, MailCity, Phone1, GroupName FROM OCRD WHERE (CardCode LIKE ? OR CardName LIKE ?)"
         If Mode = enMode.Selection Then SQL &= " AND Actif<>'N'"
+        If CardCodePDV <> "" Then SQL &= " AND CardCode IN (SELECT L.CardCode FROM OCRD C, OCRD L WHERE C.CardCode=? AND L.CardCode<>C.CardCode AND ((C.CBPCardName<>'' AND (L.CBPCardName=C.CBPCardName OR L.CardName=C.CBPCardName)) OR L.CBPCardName=C.CardName))"
         SQL &= " ORDER BY CardName, CardCode"
 
         Me.LVClients.BeginUpdate()
         Me.LVClients.Items.Clear()
-        rs = Requete(SQL, Recherche, Recherche)
+        If CardCodePDV <> "" Then rs = Requete(SQL, Recherche, Recherche, CardCodePDV) Else rs = Requete(SQL, Recherche, Recherche)
         Do While Not rs.EOF
             li = Me.LVClients.Items.Add(GetStr(rs.Fields("CardCode").Value, False))
             For Each col As ColumnHeader In Me.LVClients.Columns

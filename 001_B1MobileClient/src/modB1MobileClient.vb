@@ -166,13 +166,33 @@ Public Module modB1MobileClient
 
 #Region "Fonctions écrites avec d'autres tickets"
     Public Function IsWANConnected(ByRef pErr As String, pX As Boolean) As Boolean
-        ' TODO issue 8 : vérifier l'accès au réseau
-        Throw New NotImplementedException("IsWANConnected")
+        ' Le réseau est joignable quand le serveur FTP (hôte[:port]) accepte une connexion
+        Try
+            Dim h As String = FTP.cnFTP.Hostname.TrimEnd("/"c)
+            Dim u As New Uri(If(h.ToLower.StartsWith("ftp://"), h, "ftp://" & h))
+            Using c As New Net.Sockets.TcpClient
+                If c.ConnectAsync(u.Host, u.Port).Wait(5000) Then Return True
+            End Using
+            pErr = "Le serveur " & h & " ne répond pas."
+        Catch ex As Exception
+            pErr = ex.Message
+        End Try
+        Return False
     End Function
 
     Public Sub ShowPDVliés(pCardCode As String, pParent As Form, pModal As Boolean)
-        ' TODO issue 8 : afficher les points de vente liés au client
-        Throw New NotImplementedException("ShowPDVliés")
+        ' Liste des clients rattachés au même client de consolidation (CBPCardName) ; un client
+        ' ouvert depuis la liste affiche sa fiche
+        Dim f As New frmListeBP
+        f.SetMode(frmListeBP.enMode.Consultation)
+        f.CardCodePDV = pCardCode
+        f.Text = "Points de vente liés à " & pCardCode
+        If pModal Then
+            f.ShowDialog(pParent)
+        Else
+            f.MdiParent = pParent
+            f.Show()
+        End If
     End Sub
 
     Public Function GetItemPriceBefDi(pItemCode As String, pCardCode As String) As Double

@@ -1,0 +1,25 @@
+-- Jeu d'essai clients (fiche client) : deux clients actifs et un inactif, avec l'historique de chacun
+INSERT INTO OCRD (CardCode, CardName, CardType, GroupName, ChannlBP, CBPCardName, E_Mail, Fax, Phone1, strCardType, strU_ImpCom, SoldeEchu, strU_TYPESAV, QryGroup17, Actif, U_IXVINOR_B1M_JOURSOUV, U_IXVINOR_B1M_HOROUV, U_IXVINOR_B1M_HDEJOUV, U_IXVINOR_B1M_HDEJFERM, U_IXVINOR_B1M_HORFERM, U_IXVINOR_nGrpmt, U_IXVINOR_nSsGrpmt, U_IXVINOR_nEnseigne, B1MStatut, MailZipCod, MailCity) VALUES ('C0001', 'Optique du Centre', 'C', 'Opticiens', 'Magasin', 'Groupe Vision', 'contact@optique-centre.fr', '0388000001', '0388000000', 'Client', 'Par Email', 1234.5, 'Standard', 'Y', 'Oui', 'Lundi, Mardi, Samedi', '09:00', '14:00', '12:00', '19:00', 'G1', 'SG1', 'Vision+', '', '67000', 'Strasbourg');
+INSERT INTO OCRD (CardCode, CardName, CardType, GroupName, CBPCardName, Phone1, strCardType, Actif, U_IXVINOR_B1M_JOURSOUV, B1MStatut, MailZipCod, MailCity) VALUES ('C0002', 'Lunettes Martin', 'C', 'Opticiens', 'Groupe Vision', '0389000000', 'Client', 'Oui', 'Mardi', '', '68100', 'Mulhouse');
+INSERT INTO OCRD (CardCode, CardName, CardType, GroupName, Actif, B1MStatut, MailCity) VALUES ('C0003', 'Optique Fermée', 'C', 'Opticiens', 'Non', '', 'Colmar');
+INSERT INTO CRD1 (CardCode, AdresType, Address, Street, ZipCode, City, Country) VALUES ('C0001', 'B', 'Siège', '1 rue du Dôme', '67000', 'Strasbourg', 'FR');
+INSERT INTO CRD1 (CardCode, AdresType, Address, Street, ZipCode, City, Country) VALUES ('C0001', 'S', 'Magasin', '5 place Kléber', '67000', 'Strasbourg', 'FR');
+INSERT INTO OCPR (CntctCode, CardCode, Name, Tel1, Position, E_MailL) VALUES (1, 'C0001', 'Jean Dupont', '0611111111', 'Gérant', 'jean@optique-centre.fr');
+INSERT INTO OCPR (CntctCode, CardCode, Name, Tel1, Position) VALUES (2, 'C0001', 'Marie Klein', '0622222222', 'Vendeuse');
+INSERT INTO ORDR (DocEntry, DocNum, DocDate, DocDueDate, CardCode, CardName, NumAtCard, DocStatus) VALUES (10, 5010, '2026-11-02 00:00:00', '2026-11-10 00:00:00', 'C0001', 'Optique du Centre', 'REF-A', 'O');
+INSERT INTO RDR1 (DocEntry, LineNum, ItemCode, Quantity, OpenQty, LineTotal) VALUES (10, 0, 'M100', 10, 4, 500);
+INSERT INTO RDR1 (DocEntry, LineNum, ItemCode, Quantity, OpenQty, LineTotal) VALUES (10, 1, 'M200', 2, 0, 120);
+INSERT INTO ORIN (DocEntry, DocNum, DocDate, DocDueDate, CardCode, CardName, NumAtCard, DocStatus) VALUES (20, 7020, '2026-10-15 00:00:00', '2026-10-15 00:00:00', 'C0001', 'Optique du Centre', 'RA-1', 'C');
+INSERT INTO OCLT (Code, Name) VALUES (1, 'Visite');
+INSERT INTO OCLS (Code, Name) VALUES (1, 'Présentation collection');
+INSERT INTO trnOCLGAction (Code, Name) VALUES (1, 'Réunion');
+INSERT INTO OSLP (SlpCode, SlpName, Memo, Active) VALUES (3, 'Paul Commercial', 'PC', 'Y');
+INSERT INTO OCLG (ClgCode, Recontact, BeginTime, CntctType, CntctSbjct, Action, CardCode, Details, U_SlpCode, U_IXVINOR_NbPieces) VALUES (30, '2026-11-20 00:00:00', 930, 1, 1, 1, 'C0001', 'Nouvelle collection', 3, 12);
+INSERT INTO StatsClient (CardCode, PONm1, PONm1D, PON, CANm1, POxN) VALUES ('C0001', 4635, 4000, 3422, 4635, 3422);
+INSERT INTO StatsClientMarques (CardCode, FirmName, QteNm1, CANm1, QteNm1D, CANm1D, QteN, CAN) VALUES ('C0001', 'Marque A', 40, 3000, 30, 2500, 25, 2100);
+INSERT INTO StatsClientMarques (CardCode, FirmName, QteNm1, CANm1, QteNm1D, CANm1D, QteN, CAN) VALUES ('C0001', 'Marque B', 20, 1635, 18, 1500, 15, 1322);
+INSERT INTO StatsClientMarquesReprises (CardCode, FirmName, QteNm1, CANm1, QteNm1D, CANm1D, QteN, CAN) VALUES ('C0001', 'Marque A', 3, 150, 2, 100, 1, 50);
+INSERT INTO Livrabilite (CardCode, DocNum, NumAtCard, ItemCode, ItemName, Quantity, ShipDate, OpenQty, Disponibilite, DateDeDispo) VALUES ('C0001', 5010, 'REF-A', 'M100', 'Monture 100', 10, '2026-11-10 00:00:00', 4, 'En réappro', '2026-12-20 00:00:00');
+INSERT INTO MG2S_B1M_BPTAB (TableName, TableDesc) VALUES ('TabPrixNets', 'Prix nets');
+CREATE TABLE TabPrixNets (CardCode TEXT COLLATE NOCASE, Article TEXT COLLATE NOCASE, Prix REAL);
+INSERT INTO TabPrixNets (CardCode, Article, Prix) VALUES ('C0001', 'M100', 49.5);

@@ -401,13 +401,13 @@ Partial Public Class frmBP
 
     Private Sub bMailTo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bMailTo.Click
         ' Handed to the shell, which opens the program registered for mail links.
-        System.Diagnostics.Process.Start("mailto://" + E_Mail.Text)
+        System.Diagnostics.Process.Start("mailto:" + E_Mail.Text)
     End Sub
 
     'Envoie un eMail vers l'adresse de la personne dans "Contacts"
     '
     Private Sub bEmailContact_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bEmailContact.Click
-        System.Diagnostics.Process.Start("mailto://" + CntE_MailL.Text)
+        System.Diagnostics.Process.Start("mailto:" + CntE_MailL.Text)
     End Sub
 
     ' Redimensionnement du bouton "EMail" en fonction de la taille des CtrlEMail dans l'écran détail du PDV.

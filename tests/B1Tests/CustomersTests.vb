@@ -200,6 +200,25 @@ Public Class CustomersTests
     End Sub
 
     <Fact>
+    Public Sub DemandeLivrabilite_DeposeLaDemandeChiffreeDansLeDossierDuServeur()
+        Dim env = Function(n As String, d As String) If(Environment.GetEnvironmentVariable(n), d)
+        TEMP = Path.GetTempPath() : B1MLogin = "rep1" : HKACK = False
+        FTPDirSend = "e" & Guid.NewGuid.ToString("N") : FTPDirSendLivrabilite = "livrabilite" : FTPDirNotif = FTPDirSend : NomFicNotif = "notif"
+        FTP = New PelbeTor.FTPClientHelper(env("FTP_TEST_HOST", "127.0.0.1") & ":" & env("FTP_TEST_PORT", "2122"), env("FTP_TEST_USER", "b1test"), env("FTP_TEST_PASSWORD", "b1test"), True, False, TEMP, "/", False)
+        Assert.True(FTP.FTPMkDir(FTPDirSend))
+        Using f = Fiche("C0001")
+            Clic(f, "bDemandeLivr")
+        End Using
+        Application.DoEvents()
+        Assert.Equal({"La livrabilité a été demandée au serveur."}, Messages)
+        Dim nom As String = ObsaTix.Objets.SHA1("livrabilite:C0001", False)
+        File.Delete(TEMP & nom)
+        Assert.True(FTP.FTPGet(FTPDirSend & "/livrabilite/" & nom, TEMP.TrimEnd(Path.DirectorySeparatorChar)))
+        Assert.Equal("C0001", ObsaTix.Objets.StrDecrypt(File.ReadAllText(TEMP & nom), "CLE_CHIFFREMENT_A_DEFINIR" & "rep1"))
+        Assert.True(FTP.FTPFileExist(FTPDirSend & "/notif"))
+    End Sub
+
+    <Fact>
     Public Sub PDVLies_ListeLesClientsDuMemeClientDeConsolidation()
         ShowPDVliés("C0001", Nothing, False)
         Dim l = Application.OpenForms.OfType(Of frmListeBP).Single

@@ -507,6 +507,7 @@ Partial Public Class frmBP
         WinFormLoadSizePos(frm, "", False)
 
         frm.CardCode.Text = CardCode.Text
+        frm.CheckCardCode(False)
 
         frm.Show()
 

@@ -219,6 +219,26 @@ Public Class CustomersTests
     End Sub
 
     <Fact>
+    Public Sub Boutons_OuvrentCommandeReprisesEtVisitePourLeClient()
+        Using f = Fiche("C0001")
+            For Each b In {"bCommande", "bReprise", "bRepriseGratuite", "bVisite"}
+                Clic(f, b)
+            Next
+        End Using
+        Dim docs = Application.OpenForms.OfType(Of frmReprise).ToList
+        Dim v = Application.OpenForms.OfType(Of frmVisite).Single
+        Try
+            Assert.Equal({"C0001", "C0001", "C0001"}, docs.Select(Function(d) Ctl(Of TextBox)(d, "tCardCode2").Text))
+            Assert.StartsWith("RA-C0001", Ctl(Of TextBox)(docs(1), "tId").Text)
+            Assert.StartsWith("RS-C0001", Ctl(Of TextBox)(docs(2), "tId").Text)
+            Assert.Equal("Optique du Centre", Ctl(Of TextBox)(v, "CardName").Text)
+        Finally
+            docs.ForEach(Sub(d) d.Dispose())
+            v.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub PDVLies_ListeLesClientsDuMemeClientDeConsolidation()
         ShowPDVliés("C0001", Nothing, False)
         Dim l = Application.OpenForms.OfType(Of frmListeBP).Single

@@ -201,6 +201,8 @@ Partial Public Class frmBP
                     NewDG.ReadOnly = True
                     myTab.Controls.Add(NewDG)
                     NewDG.Dock = DockStyle.Fill
+                    ' Parcours : l'onglet du client précédent est remplacé
+                    If Me.Tabs.TabPages.ContainsKey(strTabName) Then Me.Tabs.TabPages.RemoveByKey(strTabName)
                     Me.Tabs.TabPages.Add(myTab)
                 End If
                 rsTabs.MoveNext()
@@ -285,10 +287,13 @@ Partial Public Class frmBP
     End Function
 
     ''' <summary>
-    ''' Matches three-letter prefixes anywhere in the text, ignoring case. It only ever checks
-    ''' boxes, so a box that is already checked stays checked.
+    ''' Matches three-letter prefixes anywhere in the text, ignoring case. The boxes of the
+    ''' previous customer are cleared first (browsing reloads the same form).
     ''' </summary>
     Private Sub ReadU_IXVINOR_B1M_JOURSOUV(ByVal pU_IXVINOR_B1M_JOURSOUV As String)
+        For Each c As CheckBox In {cLundi, cMardi, cMercredi, cJeudi, cVendredi, cSamedi, cDimanche}
+            c.Checked = False
+        Next
         If pU_IXVINOR_B1M_JOURSOUV.IndexOf("lun", 0, StringComparison.CurrentCultureIgnoreCase) > -1 Then
             cLundi.Checked = True
         End If

@@ -536,6 +536,8 @@ Partial Public Class frmBP
         Dim encCN As Double = 0
         Dim encRO As Double = 0
         Dim RSet As New ADODB.Recordset
+        ' Parcours : les libellés du graphique sont recalculés pour ce client
+        strGraph_CurrentDay = Nothing : dateGraph_EndLastYear = Nothing : CaGraphPanel.Invalidate()
         Try
 
             RSet.Open("SELECT * FROM StatsClient WHERE CardCode='" & Replace(strCardCode, "'", "''") & "'", modB1MobileClient.ADOcn)

@@ -188,10 +188,13 @@ Public Class CustomersTests
     End Sub
 
     <Fact>
-    Public Sub Navigation_PasseAuClientSuivantEtRevientAuPremierApresLeDernier()
-        Using f = Fiche("C0002")
+    Public Sub Navigation_RechargeLaFicheDuSuivantEtRevientAuPremierApresLeDernier()
+        Using f = Fiche("C0001")
             f.MoveNext()
-            Assert.Equal("C0003", Ctl(Of TextBox)(f, "CardCode").Text)
+            Assert.Equal("C0002", Ctl(Of TextBox)(f, "CardCode").Text)
+            Assert.Equal({False, True}, {Ctl(Of CheckBox)(f, "cLundi").Checked, Ctl(Of CheckBox)(f, "cMardi").Checked})
+            Assert.Equal(1, Ctl(Of TabControl)(f, "Tabs").TabPages.Cast(Of TabPage).Count(Function(t) t.Name = "TabPrixNets"))
+            f.MoveNext()
             Assert.False(Ctl(Of Button)(f, "bCommande").Enabled)
             f.MoveNext()
             Assert.Equal("C0001", Ctl(Of TextBox)(f, "CardCode").Text)

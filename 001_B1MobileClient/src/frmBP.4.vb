@@ -500,6 +500,7 @@ Partial Public Class frmBP
             myDocForm.SetTypeDoc(clsFrmDocBase.enTypeDoc.BC)
             ' The first column text must be a whole-number document number, or CInt throws.
             myDocForm.LoadDoc(CInt(LVCommandes.SelectedItems(0).Text), False)
+            If myDocForm.IsDisposed Then Exit Sub ' chargement refusé : le document s'est fermé
             myDocForm.MdiParent = frmMasterInstance
             myDocForm.StartPosition = FormStartPosition.Manual
             Objets.WinFormLoadSizePos(myDocForm, "", False)
@@ -512,6 +513,7 @@ Partial Public Class frmBP
             Dim myDocForm As New frmReprise
             myDocForm.SetTypeDoc(clsFrmDocBase.enTypeDoc.Avoir)
             myDocForm.LoadDoc(CInt(LVReprises.SelectedItems(0).Text), False)
+            If myDocForm.IsDisposed Then Exit Sub ' chargement refusé : le document s'est fermé
             myDocForm.MdiParent = frmMasterInstance
             Objets.WinFormLoadSizePos(myDocForm, "", False)
             myDocForm.Show()

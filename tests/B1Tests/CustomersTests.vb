@@ -242,6 +242,27 @@ Public Class CustomersTests
     End Sub
 
     <Fact>
+    Public Sub Historique_RouvreLaCommandeEtLActivite()
+        Using f = Fiche("C0001", "TabHistoCdes")
+            For Each nom In {"LVCommandes", "LVActivites"}
+                Dim lv = Ctl(Of ListView)(f, nom)
+                Ctl(Of TabControl)(f, "Tabs").SelectedTab = CType(lv.Parent, TabPage)
+                lv.Items(0).Selected = True
+                GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(lv, {EventArgs.Empty})
+            Next
+        End Using
+        Dim cde = Application.OpenForms.OfType(Of frmReprise).Single
+        Dim v = Application.OpenForms.OfType(Of frmVisite).Single
+        Try
+            Assert.Equal(2, Ctl(Of ListView)(cde, "LVLignes").Items.Count)
+            Assert.Equal("Visite N°30", v.Text)
+        Finally
+            cde.Dispose()
+            v.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub PDVLies_ListeLesClientsDuMemeClientDeConsolidation()
         ShowPDVliés("C0001", Nothing, False)
         Dim l = Application.OpenForms.OfType(Of frmListeBP).Single

@@ -6,9 +6,9 @@ INSERT INTO CRD1 (CardCode, AdresType, Address, Street, ZipCode, City, Country) 
 INSERT INTO CRD1 (CardCode, AdresType, Address, Street, ZipCode, City, Country) VALUES ('C0001', 'S', 'Magasin', '5 place Kléber', '67000', 'Strasbourg', 'FR');
 INSERT INTO OCPR (CntctCode, CardCode, Name, Tel1, Position, E_MailL) VALUES (1, 'C0001', 'Jean Dupont', '0611111111', 'Gérant', 'jean@optique-centre.fr');
 INSERT INTO OCPR (CntctCode, CardCode, Name, Tel1, Position) VALUES (2, 'C0001', 'Marie Klein', '0622222222', 'Vendeuse');
-INSERT INTO ORDR (DocEntry, DocNum, DocDate, DocDueDate, CardCode, CardName, NumAtCard, DocStatus) VALUES (10, 5010, '2026-11-02 00:00:00', '2026-11-10 00:00:00', 'C0001', 'Optique du Centre', 'REF-A', 'O');
-INSERT INTO RDR1 (DocEntry, LineNum, ItemCode, Quantity, OpenQty, LineTotal) VALUES (10, 0, 'M100', 10, 4, 500);
-INSERT INTO RDR1 (DocEntry, LineNum, ItemCode, Quantity, OpenQty, LineTotal) VALUES (10, 1, 'M200', 2, 0, 120);
+INSERT INTO ORDR (DocEntry, DocNum, DocDate, DocDueDate, CardCode, CardName, NumAtCard, DocStatus, Address, Address2, Comments, B1MStatut, Transmettre, U_IXVINOR_B1M_ARMODE, U_IXVINOR_B1M_ARVALO, U_IXVINOR_B1M_ARDEST) VALUES (10, 5010, '2026-11-02 00:00:00', '2026-11-10 00:00:00', 'C0001', 'Optique du Centre', 'REF-A', 'O', '1 rue du Dôme', '5 place Kléber', '', '', 'O', 'Non', 'N', '');
+INSERT INTO RDR1 (DocEntry, LineNum, VisOrder, U_TYPE, ItemCode, Dscription, Quantity, OpenQty, PriceBefDi, DiscPrcnt, Price, LineTotal, ShipDate) VALUES (10, 0, 0, '', 'M100', 'Monture 100', 10, 4, 50, 0, 50, 500, '2026-11-10 00:00:00');
+INSERT INTO RDR1 (DocEntry, LineNum, VisOrder, U_TYPE, ItemCode, Dscription, Quantity, OpenQty, PriceBefDi, DiscPrcnt, Price, LineTotal, ShipDate) VALUES (10, 1, 1, '', 'M200', 'Monture 200', 2, 0, 60, 0, 60, 120, '2026-11-10 00:00:00');
 INSERT INTO ORIN (DocEntry, DocNum, DocDate, DocDueDate, CardCode, CardName, NumAtCard, DocStatus) VALUES (20, 7020, '2026-10-15 00:00:00', '2026-10-15 00:00:00', 'C0001', 'Optique du Centre', 'RA-1', 'C');
 INSERT INTO OCLT (Code, Name) VALUES (1, 'Visite');
 INSERT INTO OCLS (Code, Name) VALUES (1, 'Présentation collection');

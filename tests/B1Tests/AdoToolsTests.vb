@@ -217,8 +217,6 @@ Public Class AdoToolsTests
 
     <Fact>
     Public Sub ShowSQLResult_ouvre_la_fenetre_avec_les_lignes()
-        ' Sans quoi la fenêtre remplace le contexte de synchronisation de xunit et la fin du test attend une boucle de messages absente
-        WindowsFormsSynchronizationContext.AutoInstall = False
         ADOTools.ShowSQLResult(Cn, "SELECT * FROM OCRD", "Clients", False, Nothing, False)
         Dim frm As Form = Application.OpenForms.OfType(Of frmADOSQLResult).Single
         Try

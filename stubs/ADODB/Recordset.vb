@@ -69,6 +69,8 @@ Namespace ADODB
             End Try
             Dim d As Date
             If t = DataTypeEnum.adDate AndAlso TypeOf v Is String AndAlso JetSql.LireDate(v, d) Then Return d
+            ' Entier long de Jet (INTEGER de SQLite) : Integer comme sous ADO
+            If t = DataTypeEnum.adInteger AndAlso TypeOf v Is Long AndAlso CLng(v) >= Integer.MinValue AndAlso CLng(v) <= Integer.MaxValue Then Return CInt(v)
             Return v
         End Function
     End Class

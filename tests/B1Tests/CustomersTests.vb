@@ -71,7 +71,7 @@ Public Class CustomersTests
     Public Sub LoadBP_RemplitLEnTeteEtChaqueOnglet()
         Using f = Fiche("C0001")
             Assert.Equal("Optique du Centre", Ctl(Of TextBox)(f, "CardName").Text)
-            Assert.Equal("1 234.50", Ctl(Of TextBox)(f, "SoldeEchu").Text)
+            Assert.Equal(Format(1234.5, "# ##0.00"), Ctl(Of TextBox)(f, "SoldeEchu").Text)
             Assert.Equal("Par Email", Ctl(Of ComboBox)(f, "strU_ImpCom").Text)
             Assert.Equal("14:00", Ctl(Of ComboBox)(f, "U_IXVINOR_B1M_HDEJOUV").Text)
             Assert.True(Ctl(Of CheckBox)(f, "cSamedi").Checked)

@@ -182,10 +182,10 @@ Partial Public Class frmBP
     Public Sub LoadBPTabsPersos()
         Dim rsTabs As New ADODB.Recordset
         Dim rs As New ADODB.Recordset
-        ' Each row of IXVINOR_B1M_BPTAB names a table to show as an extra read-only tab. Names
+        ' Each row of MG2S_B1M_BPTAB (écrite par clsGetterBPTabs) names a table to show as an extra read-only tab. Names
         ' that are not existing tables are skipped.
-        If ADOTools.TableExists(ADOcn, "IXVINOR_B1M_BPTAB") = True Then
-            rsTabs.Open("SELECT TableName, TableDesc FROM IXVINOR_B1M_BPTAB", ADOcn)
+        If ADOTools.TableExists(ADOcn, "MG2S_B1M_BPTAB") = True Then
+            rsTabs.Open("SELECT TableName, TableDesc FROM MG2S_B1M_BPTAB", ADOcn)
             While rsTabs.EOF = False
                 Dim strTabName As String = Objets.GetStr(rsTabs.Fields("TableName").Value, False)
                 If (ADOTools.TableExists(ADOcn, strTabName)) Then
@@ -201,6 +201,8 @@ Partial Public Class frmBP
                     NewDG.ReadOnly = True
                     myTab.Controls.Add(NewDG)
                     NewDG.Dock = DockStyle.Fill
+                    ' Parcours : l'onglet du client précédent est remplacé
+                    If Me.Tabs.TabPages.ContainsKey(strTabName) Then Me.Tabs.TabPages.RemoveByKey(strTabName)
                     Me.Tabs.TabPages.Add(myTab)
                 End If
                 rsTabs.MoveNext()
@@ -285,10 +287,13 @@ Partial Public Class frmBP
     End Function
 
     ''' <summary>
-    ''' Matches three-letter prefixes anywhere in the text, ignoring case. It only ever checks
-    ''' boxes, so a box that is already checked stays checked.
+    ''' Matches three-letter prefixes anywhere in the text, ignoring case. The boxes of the
+    ''' previous customer are cleared first (browsing reloads the same form).
     ''' </summary>
     Private Sub ReadU_IXVINOR_B1M_JOURSOUV(ByVal pU_IXVINOR_B1M_JOURSOUV As String)
+        For Each c As CheckBox In {cLundi, cMardi, cMercredi, cJeudi, cVendredi, cSamedi, cDimanche}
+            c.Checked = False
+        Next
         If pU_IXVINOR_B1M_JOURSOUV.IndexOf("lun", 0, StringComparison.CurrentCultureIgnoreCase) > -1 Then
             cLundi.Checked = True
         End If
@@ -495,6 +500,7 @@ Partial Public Class frmBP
             myDocForm.SetTypeDoc(clsFrmDocBase.enTypeDoc.BC)
             ' The first column text must be a whole-number document number, or CInt throws.
             myDocForm.LoadDoc(CInt(LVCommandes.SelectedItems(0).Text), False)
+            If myDocForm.IsDisposed Then Exit Sub ' chargement refusé : le document s'est fermé
             myDocForm.MdiParent = frmMasterInstance
             myDocForm.StartPosition = FormStartPosition.Manual
             Objets.WinFormLoadSizePos(myDocForm, "", False)
@@ -507,6 +513,7 @@ Partial Public Class frmBP
             Dim myDocForm As New frmReprise
             myDocForm.SetTypeDoc(clsFrmDocBase.enTypeDoc.Avoir)
             myDocForm.LoadDoc(CInt(LVReprises.SelectedItems(0).Text), False)
+            If myDocForm.IsDisposed Then Exit Sub ' chargement refusé : le document s'est fermé
             myDocForm.MdiParent = frmMasterInstance
             Objets.WinFormLoadSizePos(myDocForm, "", False)
             myDocForm.Show()

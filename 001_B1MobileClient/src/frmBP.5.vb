@@ -66,7 +66,7 @@ Partial Public Class frmBP
 
             modB1MobileClient.ExecuteQuery(SQL)
 
-            LVContacts.Items.Add(CntName.Text.Trim())
+            LVContacts.Items.Add(CntName.Text.Trim(), CntName.Text.Trim(), -1)
         Else
             ' Update contact existant
 
@@ -85,6 +85,7 @@ Partial Public Class frmBP
 
             ' Updated only after the query, because the WHERE clause above needs the old name.
             LVContacts.SelectedItems(0).Text = CntName.Text.Trim()
+            LVContacts.SelectedItems(0).Name = CntName.Text.Trim()
 
         End If
 
@@ -181,7 +182,7 @@ Partial Public Class frmBP
         SetModifiee(True)
     End Sub
 
-    Private Sub U_IXVINOR_B1M_HDEJOUV_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles U_IXVINOR_B1M_HOROUV.TextChanged
+    Private Sub U_IXVINOR_B1M_HDEJOUV_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles U_IXVINOR_B1M_HDEJOUV.TextChanged
         SetModifiee(True)
     End Sub
 
@@ -400,13 +401,13 @@ Partial Public Class frmBP
 
     Private Sub bMailTo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bMailTo.Click
         ' Handed to the shell, which opens the program registered for mail links.
-        System.Diagnostics.Process.Start("mailto://" + E_Mail.Text)
+        System.Diagnostics.Process.Start("mailto:" + E_Mail.Text)
     End Sub
 
     'Envoie un eMail vers l'adresse de la personne dans "Contacts"
     '
     Private Sub bEmailContact_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bEmailContact.Click
-        System.Diagnostics.Process.Start("mailto://" + CntE_MailL.Text)
+        System.Diagnostics.Process.Start("mailto:" + CntE_MailL.Text)
     End Sub
 
     ' Redimensionnement du bouton "EMail" en fonction de la taille des CtrlEMail dans l'écran détail du PDV.
@@ -506,6 +507,7 @@ Partial Public Class frmBP
         WinFormLoadSizePos(frm, "", False)
 
         frm.CardCode.Text = CardCode.Text
+        frm.CheckCardCode(False)
 
         frm.Show()
 
@@ -534,6 +536,8 @@ Partial Public Class frmBP
         Dim encCN As Double = 0
         Dim encRO As Double = 0
         Dim RSet As New ADODB.Recordset
+        ' Parcours : les libellés du graphique sont recalculés pour ce client
+        strGraph_CurrentDay = Nothing : dateGraph_EndLastYear = Nothing : CaGraphPanel.Invalidate()
         Try
 
             RSet.Open("SELECT * FROM StatsClient WHERE CardCode='" & Replace(strCardCode, "'", "''") & "'", modB1MobileClient.ADOcn)

@@ -28,7 +28,7 @@ Module modSender
         ' The file name is derived from the login alone, so it is the same on every call for that
         ' login.
         Dim tmpFic As String = SHA1("de:" + B1MLogin + ":HK", False)
-        FileWrite(tmpFic, StrCrypt(HK, "<ENCRYPTION_KEY>" + B1MLogin), False, False, Nothing)
+        FileWrite(tmpFic, StrCrypt(HK, "CLE_CHIFFREMENT_A_DEFINIR" + B1MLogin), False, False, Nothing)
         FTP.FTPSend(tmpFic, FTPDirSend, Nothing, True, "", True, Nothing)
         SendServerNotif()
     End Sub
@@ -39,7 +39,7 @@ Module modSender
         Dim strSQL As String
         Dim rs As New ADODB.Recordset
         Dim sdMobile As New DataSet
-        Dim adp As New OleDb.OleDbDataAdapter
+        Dim adp As New RecordsetAdapter
         Dim NomZipData As String
         Dim NomZipSchema As String
         Dim StrPassWord As String = ""
@@ -146,7 +146,7 @@ Module modSender
                 End If
             End If
             ' The data and schema files share this key.
-            Dim tmpDataStr As String = "<ENCRYPTION_KEY>" + B1MLogin + StrPassWord
+            Dim tmpDataStr As String = "CLE_CHIFFREMENT_A_DEFINIR" + B1MLogin + StrPassWord
             StrToGzFile(sdMobile.GetXml, TEMP + NomZipData, tmpDataStr)
             ' Reading the archive back checks that it decodes. It is rewritten once, and a second
             ' failure propagates.
@@ -188,5 +188,16 @@ Module modSender
         End Try
 
     End Sub
+
+    ''' <summary>
+    ''' Remplit un DataSet depuis un Recordset comme OleDbDataAdapter.Fill(DataSet, Recordset, String),
+    ''' hors COM aussi, et ferme le Recordset.
+    ''' </summary>
+    Private Class RecordsetAdapter
+        Public Sub Fill(pDS As DataSet, pRS As ADODB.Recordset, pTable As String)
+            pDS.Tables.Add(ADOTools.RecordSetToDataTable(pRS, pTable))
+            pRS.Close()
+        End Sub
+    End Class
 
 End Module

@@ -279,13 +279,6 @@ Public Module modB1MobileClient
         Next
         Return cmd.Execute()
     End Function
-
-    Public Function IsArticleBrillantToolsOK(ByRef rs As ADODB.Recordset, pItemCode As String, pCardCode As String) As String
-        ' "" si le client peut commander l'article (références Brilliant tools), sinon le texte de
-        ' l'erreur. Aucune table téléchargée ne dit quels clients y ont droit, et son seul appelant
-        ' (frmDoc) est hors du build : la règle reste à fournir avec ses données.
-        Throw New NotImplementedException("IsArticleBrillantToolsOK")
-    End Function
 #End Region
 
 End Module

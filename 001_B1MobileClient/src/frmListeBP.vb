@@ -49,7 +49,7 @@ Public Class frmListeBP
 
         Me.LVClients.BeginUpdate()
         Me.LVClients.Items.Clear()
-        If CardCodePDV <> "" Then rs = Requete(SQL, Recherche, Recherche, CardCodePDV) Else rs = Requete(SQL, Recherche, Recherche)
+        If CardCodePDV <> "" Then rs = OuvreRequete(SQL, Recherche, Recherche, CardCodePDV) Else rs = OuvreRequete(SQL, Recherche, Recherche)
         Do While Not rs.EOF
             li = Me.LVClients.Items.Add(GetStr(rs.Fields("CardCode").Value, False))
             For Each col As ColumnHeader In Me.LVClients.Columns
@@ -71,17 +71,6 @@ Public Class frmListeBP
         Next
         Me.lNbClients.Text = Me.LVClients.Items.Count.ToString & " client(s)"
     End Sub
-
-    ' Requête paramétrée sur la base locale : un ? par valeur, dans l'ordre.
-    Private Function Requete(ByVal pSql As String, ByVal ParamArray pValeurs() As Object) As ADODB.Recordset
-        Dim cmd As New ADODB.Command
-        cmd.ActiveConnection = ADOcn
-        cmd.CommandText = pSql
-        For i As Integer = 0 To pValeurs.Length - 1
-            cmd.Parameters(i).Value = pValeurs(i)
-        Next
-        Return cmd.Execute()
-    End Function
 
     Private Sub Valider()
         If Me.LVClients.SelectedItems.Count = 0 Then

@@ -81,7 +81,7 @@ Public Class frmSelArticle
 
         Me.lvArticles.BeginUpdate()
         Me.lvArticles.Items.Clear()
-        rs = Requete(SQL, Recherche, Recherche)
+        rs = OuvreRequete(SQL, Recherche, Recherche)
         Do While Not rs.EOF
             li = Me.lvArticles.Items.Add(GetStr(rs.Fields("ItemCode").Value, False))
             li.SubItems.Add(GetStr(rs.Fields("ItemName").Value, False))
@@ -121,7 +121,7 @@ Public Class frmSelArticle
         Me.bValider.Enabled = (ItemCode <> "")
 
         If ItemCode <> "" Then
-            rs = Requete("SELECT ItemName, U_Calib, U_Etui FROM OITM WHERE ItemCode=?", ItemCode)
+            rs = OuvreRequete("SELECT ItemName, U_Calib, U_Etui FROM OITM WHERE ItemCode=?", ItemCode)
             If Not rs.EOF Then
                 Me.lArticle.Text = ItemCode & " - " & GetStr(rs.Fields("ItemName").Value, False)
                 Me.bCalibreOui.Enabled = GetStr(rs.Fields("U_Calib").Value, False) <> ""
@@ -170,7 +170,7 @@ Public Class frmSelArticle
         If ItemCode = "" OrElse Mode <> enMode.BC Then Exit Sub
 
         ' La plus proche date à venir.
-        rs = Requete("SELECT ShipDate FROM ProchainesDispos WHERE ItemCode=?", ItemCode)
+        rs = OuvreRequete("SELECT ShipDate FROM ProchainesDispos WHERE ItemCode=?", ItemCode)
         Do While Not rs.EOF
             Dim d As Date = GetDate(rs.Fields("ShipDate").Value, Date.MinValue)
             If d >= Date.Today AndAlso (ProchaineDispo = Date.MinValue OrElse d < ProchaineDispo) Then ProchaineDispo = d
@@ -214,17 +214,6 @@ Public Class frmSelArticle
         AfficheOptions()
         AffichePrix()
     End Sub
-
-    ' Requête paramétrée sur la base locale : un ? par valeur, dans l'ordre.
-    Private Function Requete(ByVal pSql As String, ByVal ParamArray pValeurs() As Object) As ADODB.Recordset
-        Dim cmd As New ADODB.Command
-        cmd.ActiveConnection = ADOcn
-        cmd.CommandText = pSql
-        For i As Integer = 0 To pValeurs.Length - 1
-            cmd.Parameters(i).Value = pValeurs(i)
-        Next
-        Return cmd.Execute()
-    End Function
 
     Private Sub Valider()
         If ItemCode = "" Then

@@ -270,7 +270,7 @@ Public Module modB1MobileClient
     End Function
 
     ''' <summary>Requête sur ADOcn dont les valeurs sont passées en paramètres (?), dans l'ordre.</summary>
-    Private Function OuvreRequete(pSql As String, ParamArray pValeurs() As Object) As ADODB.Recordset
+    Friend Function OuvreRequete(pSql As String, ParamArray pValeurs() As Object) As ADODB.Recordset
         Dim cmd As New ADODB.Command
         cmd.ActiveConnection = ADOcn
         cmd.CommandText = pSql

@@ -38,6 +38,7 @@ Public Class SyncTests
         ADOcnSynchro.Close()
         frmMasterInstance.Dispose()
         Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\B1MC\" & Login, False)
+        DossierDonnees = ""
         Directory.Delete(Dossier, True)
     End Sub
 

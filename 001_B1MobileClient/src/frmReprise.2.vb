@@ -212,12 +212,7 @@ Partial Public Class frmReprise
                 End If
 
                 ' Ligne d'article : LineNum et VisOrder ne comptent que les lignes d'articles (ta - tg).
-                Dim cmdLigne As New Command With {.ActiveConnection = ADOcn, .CommandText = "INSERT INTO RDR1 (DocEntry, LineNum, VisOrder, ItemCode, Dscription, Quantity, PriceBefDi, DiscPrcnt, Price, LineTotal, ShipDate, OpenQty, SlpCode) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)"}
-                Dim Valeurs() As Object = {ts, ta - tg, ta - tg, LVLignes.Items(ta).Text, LVLignes.Items(ta).SubItems(1).Text, xVal(LVLignes.Items(ta).SubItems(2).Text), xVal(LVLignes.Items(ta).SubItems(3).Text), xVal(LVLignes.Items(ta).SubItems(4).Text), xVal(LVLignes.Items(ta).SubItems(8).Text), xVal(LVLignes.Items(ta).SubItems(9).Text), dDocDueDate.Value, xVal(LVLignes.Items(ta).SubItems(2).Text), If(SlpCode = "", DBNull.Value, CObj(xVal(SlpCode)))}
-                For i As Integer = 0 To Valeurs.Length - 1
-                    cmdLigne.Parameters(i).Value = Valeurs(i)
-                Next
-                cmdLigne.Execute()
+                OuvreRequete("INSERT INTO RDR1 (DocEntry, LineNum, VisOrder, ItemCode, Dscription, Quantity, PriceBefDi, DiscPrcnt, Price, LineTotal, ShipDate, OpenQty, SlpCode) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)", ts, ta - tg, ta - tg, LVLignes.Items(ta).Text, LVLignes.Items(ta).SubItems(1).Text, xVal(LVLignes.Items(ta).SubItems(2).Text), xVal(LVLignes.Items(ta).SubItems(3).Text), xVal(LVLignes.Items(ta).SubItems(4).Text), xVal(LVLignes.Items(ta).SubItems(8).Text), xVal(LVLignes.Items(ta).SubItems(9).Text), dDocDueDate.Value, xVal(LVLignes.Items(ta).SubItems(2).Text), If(SlpCode = "", DBNull.Value, CObj(xVal(SlpCode))))
                 ta += 1
 
             End While

@@ -74,10 +74,7 @@ Public Class frmSelCmde
             Exit Sub
         End If
         Dim Num As String = lvDocs.SelectedItems(0).Text.Trim
-        Dim cmd As New ADODB.Command With {.ActiveConnection = ADOcn, .CommandText = "SELECT DocEntry FROM ORDR WHERE CardCode=? AND " & IIf(Num.StartsWith("["), "U_IXVINOR_B1M_DATES=?", "DocNum=?")}
-        cmd.Parameters(0).Value = CardCode
-        cmd.Parameters(1).Value = IIf(Num.StartsWith("["), Num.Trim("["c, "]"c), xVal(Num))
-        Dim rs As ADODB.Recordset = cmd.Execute()
+        Dim rs As ADODB.Recordset = OuvreRequete("SELECT DocEntry FROM ORDR WHERE CardCode=? AND " & IIf(Num.StartsWith("["), "U_IXVINOR_B1M_DATES=?", "DocNum=?"), CardCode, IIf(Num.StartsWith("["), Num.Trim("["c, "]"c), xVal(Num)))
         If Not rs.EOF Then
             Dim f As New frmReprise
             f.SetTypeDoc(clsFrmDocBase.enTypeDoc.BC)

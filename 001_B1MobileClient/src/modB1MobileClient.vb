@@ -252,9 +252,10 @@ Public Module modB1MobileClient
     Public Function CalculDecote(pJours As Integer) As Double
         Dim Palier As Integer = -1
         For Each p As String In ReadSetting("BaremeDecote", True, False).Split(";"c)
-            If p.Contains(":") AndAlso pJours >= xVal(p.Split(":"c)(0)) AndAlso xVal(p.Split(":"c)(0)) >= Palier Then
-                Palier = xVal(p.Split(":"c)(0))
-                CalculDecote = xVal(p.Split(":"c)(1))
+            Dim Etape() As String = p.Split(":"c)
+            If Etape.Length > 1 AndAlso pJours >= xVal(Etape(0)) AndAlso xVal(Etape(0)) >= Palier Then
+                Palier = xVal(Etape(0))
+                CalculDecote = xVal(Etape(1))
             End If
         Next
     End Function
@@ -269,7 +270,7 @@ Public Module modB1MobileClient
         rs.Close()
     End Function
 
-    ''' <summary>Requête sur ADOcn dont les valeurs sont passées en paramètres (?), dans l'ordre.</summary>
+    ''' <summary>Ordre SQL sur ADOcn dont les valeurs sont passées en paramètres (?), dans l'ordre.</summary>
     Friend Function OuvreRequete(pSql As String, ParamArray pValeurs() As Object) As ADODB.Recordset
         Dim cmd As New ADODB.Command
         cmd.ActiveConnection = ADOcn

@@ -536,7 +536,7 @@ Partial Public Class frmBP
         Dim myDocForm As New frmReprise
         myDocForm.SetTypeDoc(clsFrmDocBase.enTypeDoc.BC)
         ' The new order takes its customer from the CardCode box on this form, and the code is
-        ' checked before the form is shown. DoAfterShow and SetNewID run only after Show.
+        ' checked before the form is shown. DoAfterShow runs only after Show.
         myDocForm.tCardCode2.Text = CardCode.Text
         myDocForm.CheckCardCode()
         myDocForm.MdiParent = frmMasterInstance
@@ -544,7 +544,6 @@ Partial Public Class frmBP
         Objets.WinFormLoadSizePos(myDocForm, "", False)
         myDocForm.Show()
         myDocForm.DoAfterShow()
-        myDocForm.SetNewID()
     End Sub
     ''' <summary>
     ''' Shared by both return buttons. Only the return type passed in differs: for credit or against

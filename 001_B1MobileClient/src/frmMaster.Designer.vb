@@ -175,6 +175,7 @@ Partial Class frmMaster
         Me.MainMenuStrip = Me.MenuPrincipal
         Me.Name = "frmMaster"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
         Me.Text = "B1MobileClient"
         Me.MenuPrincipal.ResumeLayout(False)
         Me.MenuPrincipal.PerformLayout()

@@ -316,6 +316,7 @@ Partial Public Class frmReprise
                 If F.Calibre AndAlso GetStr(rs.Fields("U_Calib").Value, False) <> "" Then
                     tItemCode.Text = rs.Fields("U_Calib").Value
                     tQte.Value = F.tQte.Value
+                    LoadDscription()
                     If Me.TypeDoc = clsFrmDocBase.enTypeDoc.BC Then
                         LoadPrice()
                         ' Only Gratuit zeroes the calibre or case line; UP does not, unlike the
@@ -335,6 +336,7 @@ Partial Public Class frmReprise
                 If F.Etui AndAlso GetStr(rs.Fields("U_Etui").Value, False) <> "" Then
                     tItemCode.Text = rs.Fields("U_Etui").Value
                     tQte.Value = F.tQte.Value
+                    LoadDscription()
                     If Me.TypeDoc = clsFrmDocBase.enTypeDoc.BC Then
                         LoadPrice()
                         If F.Gratuit Then

@@ -238,6 +238,7 @@ Partial Public Class frmReprise
         ' replaced by the count.
         If Me.LVLignes.SelectedItems.Count = 1 Then
             Me.LVLignes.SelectedItems(0).Remove()
+            RefreshDocTotal()
             Exit Sub
         End If
         If frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strConfirmeSupprLignes.Replace("%0", Me.LVLignes.SelectedItems.Count.ToString), 2, B1MTranslate.Resources.Resources.strOui, B1MTranslate.Resources.Resources.strNon) <> 1 Then Exit Sub
@@ -245,6 +246,7 @@ Partial Public Class frmReprise
         While (Me.LVLignes.SelectedItems.Count > 0)
             Me.LVLignes.SelectedItems(0).Remove()
         End While
+        RefreshDocTotal()
     End Sub
 
 

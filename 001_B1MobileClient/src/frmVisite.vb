@@ -726,7 +726,7 @@ Public Class frmVisite
     Modifiee = True
   End Sub
 
-  Private Sub Notes_TextChanged(sender As Object, e As EventArgs)
+  Private Sub Notes_TextChanged(sender As Object, e As EventArgs) Handles Notes.TextChanged
     Modifiee = True
   End Sub
 

@@ -12,6 +12,8 @@ Public Class GoogleMap
         ' The body is decoded as ISO-8859-1 whatever charset the response declares.
         Dim lXmlSr As New IO.StreamReader(lWebResponse.GetResponseStream, System.Text.Encoding.GetEncoding("iso-8859-1"))
         Dim lXml As String = lXmlSr.ReadToEnd().Trim()
+        lXmlSr.Close()
+        lWebResponse.Close()
         lXmlDoc.InnerXml = StrCleanInnerXML(lXml, False)
         Return lXmlDoc
     End Function

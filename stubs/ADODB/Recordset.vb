@@ -70,6 +70,8 @@ Namespace ADODB
             Dim d As Date
             If t = DataTypeEnum.adDate AndAlso TypeOf v Is String AndAlso JetSql.LireDate(v, d) Then Return d
             ' Entier long de Jet (INTEGER de SQLite) : Integer comme sous ADO
+            ' REAL (adDouble) : Mono.Data.Sqlite le rend en Single, relu en Double tel que stocké
+            If t = DataTypeEnum.adDouble AndAlso TypeOf v Is Single Then Return rd.GetDouble(k)
             If t = DataTypeEnum.adInteger AndAlso TypeOf v Is Long AndAlso CLng(v) >= Integer.MinValue AndAlso CLng(v) <= Integer.MaxValue Then Return CInt(v)
             Return v
         End Function

@@ -232,6 +232,7 @@ Public Class CustomersTests
         Dim v = Application.OpenForms.OfType(Of frmVisite).Single
         Try
             Assert.Equal({"C0001", "C0001", "C0001"}, docs.Select(Function(d) Ctl(Of TextBox)(d, "tCardCode2").Text))
+            Assert.Equal("", Ctl(Of TextBox)(docs(0), "tId").Text)
             Assert.StartsWith("RA-C0001", Ctl(Of TextBox)(docs(1), "tId").Text)
             Assert.StartsWith("RS-C0001", Ctl(Of TextBox)(docs(2), "tId").Text)
             Assert.Equal("Optique du Centre", Ctl(Of TextBox)(v, "CardName").Text)

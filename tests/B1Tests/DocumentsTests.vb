@@ -65,13 +65,14 @@ Public Class DocumentsTests
     End Function
 
     ' Ligne saisie dans le sélecteur d'articles, qui la renvoie au document.
-    Private Shared Sub ChoisitArticle(f As frmReprise, pMode As frmSelArticle.enMode, pItemCode As String, pQte As Integer)
+    Private Shared Sub ChoisitArticle(f As frmReprise, pMode As frmSelArticle.enMode, pItemCode As String, pQte As Integer, Optional pEtui As Boolean = False)
         Using s As New frmSelArticle
             s.SetMode(pMode)
             s.CardCode = Ctl(Of TextBox)(f, "tCardCode2").Text
             Ctl(Of TextBox)(s, "tRecherche").Text = pItemCode
             s.Show()
             Ctl(Of NumericUpDown)(s, "tQte").Value = pQte
+            s.Etui = pEtui
             f.ValideLigneFromSel(s)
         End Using
     End Sub
@@ -88,17 +89,33 @@ Public Class DocumentsTests
 
         Assert.Equal("Nouveau", Valeur("SELECT B1MStatut FROM ORDR WHERE DocEntry=1000000"))
         ' M100 : 72 € (liste de base × 0,9) remisé de 10 % ; M200 : prix de la liste 2 du client.
-        Assert.Equal(129.6, CDbl(Valeur("SELECT LineTotal FROM RDR1 WHERE DocEntry=1000000 AND LineNum=0 AND ItemCode='M100'")), 4)
+        ' Le montant est relu en Double tel qu'enregistré, sans perte de précision.
+        Assert.Equal(129.6, Math.Round(CDbl(Valeur("SELECT LineTotal FROM RDR1 WHERE DocEntry=1000000 AND LineNum=0 AND ItemCode='M100'")), 10))
         Assert.Equal(60.0, CDbl(Valeur("SELECT LineTotal FROM RDR1 WHERE DocEntry=1000000 AND LineNum=1 AND ItemCode='M200'")), 4)
         Assert.Equal("Livrer avant midi", Valeur("SELECT LineText FROM RDR10 WHERE DocEntry=1000000 AND AftLineNum=1"))
 
         Using f As New frmReprise
             f.SetTypeDoc(clsFrmDocBase.enTypeDoc.BC)
             f.LoadDoc(1000000)
+            f.Show()
             Dim lv As ListView = Ctl(Of ListView)(f, "LVLignes")
             Assert.Equal(3, lv.Items.Count)
             Assert.Equal("189,60 €", Ctl(Of TextBox)(f, "tDocTotal").Text)
+            lv.Items(0).Selected = True
+            Ctl(Of Button)(f, "bSupprimer").PerformClick()
+            Assert.Equal("60,00 €", Ctl(Of TextBox)(f, "tDocTotal").Text)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Commande_LigneEtuiDuSelecteur_PrendLeNomDeLArticle()
+        ExecuteQuery("UPDATE OITM SET U_Etui='E01' WHERE ItemCode='M200'")
+        ExecuteQuery("INSERT INTO OITM (ItemCode, ItemName) VALUES ('E01', 'Etui rigide')")
+        Using f As frmReprise = Document(clsFrmDocBase.enTypeDoc.BC, "C001")
+            ChoisitArticle(f, frmSelArticle.enMode.BC, "M200", 1, True)
+            Assert.True(f.SaveDoc())
+        End Using
+        Assert.Equal("Etui rigide", Valeur("SELECT Dscription FROM RDR1 WHERE ItemCode='E01'"))
     End Sub
 
     <Fact>

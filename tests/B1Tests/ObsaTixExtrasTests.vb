@@ -223,6 +223,10 @@ Public Class ObsaTixExtrasTests
             X = GoogleMap.GetGeoCodeXML("Nulle part")
             Assert.Equal(GoogleMap.enXMLStatus.ZERO_RESULTS, GoogleMap.XMLGetStatus(X))
             Assert.Equal("0", GoogleMap.XMLGetLatitude(X))
+            ' Les réponses lues sont refermées : les suivantes ne restent pas en attente d'une connexion.
+            For i As Integer = 1 To 3
+                Assert.Equal(GoogleMap.enXMLStatus.OK, GoogleMap.XMLGetStatus(GoogleMap.GetGeoCodeXML("1 rue de la République, 69001 Lyon")))
+            Next
         Finally
             WebRequest.DefaultWebProxy = Avant
             Ecoute.Stop()

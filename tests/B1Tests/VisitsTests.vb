@@ -79,8 +79,9 @@ Public Class VisitsTests
         ExecuteQuery("INSERT INTO IXVINOR_B1M_QCM_ANSWERS (ClgCode, LineNum, Answer) VALUES (1000003, 2, 1)")
         Using f As New frmVisite
             f.LoadVisite(1000003)
+            f.Show()
             Ctl(Of TextBox)(f, "Notes").Text = "Modifiée"
-            Assert.True(f.Save())
+            Ctl(Of Button)(f, "bOk").PerformClick()
         End Using
         Assert.Equal("1000003|2026-11-20|930|Modifiée", Ligne("SELECT ClgCode, Format(Recontact,'yyyy-mm-dd'), BeginTime, Notes FROM OCLG"))
         Assert.Equal("2|1", Ligne("SELECT LineNum, Answer FROM IXVINOR_B1M_QCM_ANSWERS WHERE ClgCode=1000003"))

@@ -277,6 +277,7 @@ Public Class FTPClientHelper
                     Return True
                 Else
                     LastErrorMessage = cnFTP.LastErrorMessage
+                    If pUseRename Then cnFTP.FtpRename(FileName, pFileName, False)
                     Return False
                 End If
             Else
@@ -291,12 +292,15 @@ Public Class FTPClientHelper
                     Return True
                 Else
                     LastErrorMessage = cnFTP.LastErrorMessage
+                    If pUseRename Then cnFTP.FtpRename(FileName, pFileName, False)
                     Return False
                 End If
             End If
 
         Catch ex As Exception
             LastErrorMessage = ex.Message
+            ' The remote file takes back its name so that a later try finds it.
+            If pUseRename Then cnFTP.FtpRename(pFileName & ".dwntmp", pFileName, False)
             Return False
         End Try
 

@@ -97,5 +97,10 @@ Public Class FtpTests
         Assert.Contains("(550)", F.LastErrorMessage)
         Assert.False(F.FTPGet(Rep & "/absent.txt", "", "", New ProgressBar))
         Assert.Contains("(550)", F.LastErrorMessage)
+        ' Un transfert qui échoue (dossier local absent) rend au fichier distant son nom.
+        F.FTPSend(Src, Rep)
+        Assert.False(F.FTPGet(Rep & "/a.txt", Path.Combine(Local, "absent"), "", Nothing, True, False, True))
+        Assert.False(F.FTPGet(Rep & "/a.txt", Path.Combine(Local, "absent"), "", New ProgressBar, True, False, True))
+        Assert.True(F.FTPFileExist(Rep & "/a.txt"))
     End Sub
 End Class

@@ -92,10 +92,11 @@ Public Class ADONET_ODBCRecordset
 
     Public Function MoveNext() As Boolean
         Try
-            ' If Read fails, EOF keeps its previous value and False is returned.
+            ' If Read fails, EOF becomes True, so a loop until EOF ends, and False is returned.
             _EOF = Not MyDataReader.Read
             Return True
         Catch ex As Exception
+            _EOF = True
             LastError = ex.Message
             Return False
         End Try

@@ -44,7 +44,7 @@ Public Class ADONET_OLERecordset
         Try
             Dim pCmd As New OleDbCommand(pReqSql, pCnx)
             Tb = pCmd.ExecuteReader
-            _EOF = Tb.Read
+            _EOF = Not Tb.Read
             Fields.SetTb(Tb)
             Return True
         Catch ex As Exception
@@ -59,7 +59,7 @@ Public Class ADONET_OLERecordset
     Public Function Open(pCmd As OleDbCommand) As Boolean
         Try
             Tb = pCmd.ExecuteReader
-            _EOF = Tb.Read
+            _EOF = Not Tb.Read
             Fields.SetTb(Tb)
             Return True
         Catch ex As Exception
@@ -70,7 +70,7 @@ Public Class ADONET_OLERecordset
 
     Public Function MoveNext() As Boolean
         Try
-            _EOF = Tb.Read
+            _EOF = Not Tb.Read
             Return True
         Catch ex As Exception
             LastError = ex.Message

@@ -497,10 +497,11 @@ Public Class ADONETTools
     End Function
     Public Shared Function GetSchemaTableFromQuery(ByVal pCnx As Data.Odbc.OdbcConnection, ByVal pReqSql As String) As DataTable
         Dim cmdwresp As New Data.Odbc.OdbcCommand(pReqSql, pCnx)
-        ' KeyInfo adds key column details to the schema table. The reader is returned still open
-        ' on the connection.
+        ' KeyInfo adds key column details to the schema table. The reader is closed once the
+        ' schema is read, so the connection is free for the next command.
         Dim RespReader As Data.Odbc.OdbcDataReader = cmdwresp.ExecuteReader(CommandBehavior.KeyInfo)
         Dim tbResp As DataTable = RespReader.GetSchemaTable
+        RespReader.Close()
 
         Return tbResp
     End Function

@@ -1268,10 +1268,13 @@ Public Class ADOTools
                 End If
 
                 sReqSql = "DROP TRIGGER """ & ObjetS.StrClean(pTriggerName, False) & """"
+                ' Le trigger est supprimé dans sa base, avant le retour à la base courante.
+                pADOcn.Execute(sReqSql)
 
                 If dbActuelle <> pDataBaseName Then
                     pADOcn.Execute("USE " & QuoteName(dbActuelle, "[", "]"))
                 End If
+                Exit Sub
 
 
         End Select
@@ -1603,7 +1606,7 @@ Public Class ADOTools
                 If rowObj.Item(0).ToString <> curDB Then
                     curDB = rowObj.Item(0).ToString
                     UseDBSql = If(isSQLServer, "USE " & QuoteName(curDB, "[", "]") & vbCrLf, "SET SCHEMA " & QuoteName(curDB, """", """"))
-                    ObjetS.FileWrite(pFichierCopieScriptDestination, UseDBSql & ";" & vbCrLf, True, False, Nothing)
+                    If pFichierCopieScriptDestination <> "" Then ObjetS.FileWrite(pFichierCopieScriptDestination, UseDBSql & ";" & vbCrLf, True, False, Nothing)
                     pADOcn.Execute(UseDBSql)
                 End If
 
@@ -1633,7 +1636,7 @@ Public Class ADOTools
                 curDB = pDataBaseName
                 If isSQLServer Then UseDBSql = If(isSQLServer, "USE " & QuoteName(curDB, "[", "]") & vbCrLf, "SET SCHEMA " & QuoteName(curDB, """", """"))
                 If pFichierCopieScriptDestination <> "" Then
-                    ObjetS.FileWrite(pFichierCopieScriptDestination, UseDBSql & ";" & vbCrLf, False, False, Nothing)
+                    ObjetS.FileWrite(pFichierCopieScriptDestination, UseDBSql & ";" & vbCrLf, True, False, Nothing)
                 End If
                 pADOcn.Execute(UseDBSql)
             End If
@@ -2120,7 +2123,7 @@ Public Class ADOTools
             For pChamp = 0 To dernierChamp
 
                 'vérifie qu'il ne s'agit pas d'un champ binaire
-                If (RS.Fields(pChamp).Type <> ADODB.DataTypeEnum.adBinary) And (RS.Fields(pChamp).Type <> ADODB.DataTypeEnum.adVarBinary) Then 'adBinary = 128
+                If (RS.Fields(pChamp).Type <> ADODB.DataTypeEnum.adBinary) And (RS.Fields(pChamp).Type <> ADODB.DataTypeEnum.adVarBinary) And (RS.Fields(pChamp).Type <> ADODB.DataTypeEnum.adLongVarBinary) Then 'adBinary = 128
 
                     Colonnage = ObjetS.CleanNomChamp(RS.Fields(pChamp).Name)
                     ValeurChamp = RS.Fields(pChamp).Value
@@ -2168,7 +2171,7 @@ Public Class ADOTools
                                         strInsertValues.Append(Format(ValeurChamp, "MM/dd/yyyy"))
                                         strInsertValues.Append("#,")
                                     Else
-                                        strInsertValues.Append(Format(ValeurChamp, "dd/MM/yyyy"))
+                                        strInsertValues.Append("{ts '" & Format(ValeurChamp, "yyyy-MM-dd HH:mm:ss") & "'}")
                                         strInsertValues.Append(",")
                                     End If
 
@@ -2396,6 +2399,7 @@ ERREUR:
                 End If
 
             End If
+            Return True
 
         Catch ex As Exception
 
@@ -2435,6 +2439,7 @@ ERREUR:
         For Each oIdx As ADOX.Index In TB_Schema.Tables(pTableFiltered).Indexes
             pADOcn.Execute("DROP INDEX " & QuoteName(oIdx.Name, "[", "]") & " ON " & QuoteName(pTableFiltered, "[", "]"))
         Next
+        Return True
 
     End Function
 

@@ -76,12 +76,13 @@ Public Class DataGridViewTools
             For Each cel As DataGridViewCell In row.Cells
                 ' An empty column name means every column is searched.
                 If pSelectionColonne = "" OrElse cel.OwningColumn.Name = pSelectionColonne Then
-                    ' An empty search string matches every cell, including empty ones. Otherwise
-                    ' the match is case-sensitive.
+                    ' An empty search string matches every cell, including empty ones, but then
+                    ' there is nothing to replace inside the text. Otherwise the match is
+                    ' case-sensitive.
                     If pRecherche = "" OrElse (cel.Value IsNot Nothing AndAlso cel.Value.ToString.IndexOf(pRecherche) >= 0) Then
                         If pMethodeRemplace = enTypeRemplace.RemplaceContenuCelluleEntier Then
                             cel.Value = pRemplace
-                        Else
+                        ElseIf pRecherche <> "" Then
                             cel.Value = cel.Value.ToString.Replace(pRecherche, pRemplace)
                         End If
                     End If
@@ -263,7 +264,8 @@ Public Class DataGridViewTools
             Dim clipBrd As String = Clipboard.GetDataObject.GetData(DataFormats.Text)
             ' Lignes séparées par CR LF sous Windows, par LF sous Mono
             Dim splitter As String() = {vbCrLf, vbLf}
-            Dim lines As String() = clipBrd.Split(splitter, StringSplitOptions.None)
+            ' Sans les lignes vides, comme celle qui suit le dernier saut de ligne d'un tableur
+            Dim lines As String() = clipBrd.Split(splitter, StringSplitOptions.RemoveEmptyEntries)
             Dim rowIndex As Integer = -1
 
             ' Finds the smallest selected row index. Pasted rows are inserted there, above the
@@ -286,95 +288,93 @@ Public Class DataGridViewTools
             Else
                 pDataGridView.SuspendLayout()
                 WinFormsTools.SuspendDrawing(pDataGridView)
+                Try
 
-                For Each line As String In lines
-                    ' Drops everything up to and including the first tab. For a grid with 3
-                    ' visible columns, a line must look like "x<TAB>a<TAB>b<TAB>c".
-                    Dim cells As String() = line.Substring((line.IndexOf(vbTab) + 1)).Split(vbTab)
-                    ' Colonnes visibles comptées une à une : GetColumnCount(Visible) donne 0 sous Mono
-                    If cells.Length <> pDataGridView.Columns.Cast(Of DataGridViewColumn).Count(Function(c) c.Visible) Then
-                        MsgBox("Impossible de coller les données du presse papier. Nombre de colones incorrectes", MsgBoxStyle.Exclamation, "Coller")
-                        ' Stops at the first line with the wrong field count. Lines already
-                        ' inserted stay in the grid.
-                        Exit For
-                    End If
+                    For Each line As String In lines
+                        ' Drops everything up to and including the first tab. For a grid with 3
+                        ' visible columns, a line must look like "x<TAB>a<TAB>b<TAB>c".
+                        Dim cells As String() = line.Substring((line.IndexOf(vbTab) + 1)).Split(vbTab)
+                        ' Colonnes visibles comptées une à une : GetColumnCount(Visible) donne 0 sous Mono
+                        If cells.Length <> pDataGridView.Columns.Cast(Of DataGridViewColumn).Count(Function(c) c.Visible) Then
+                            MsgBox("Impossible de coller les données du presse papier. Nombre de colones incorrectes", MsgBoxStyle.Exclamation, "Coller")
+                            ' Stops at the first line with the wrong field count. Lines already
+                            ' inserted stay in the grid.
+                            Exit For
+                        End If
 
-                    pDataGridView.Rows.Insert(rowIndex, 1)
+                        pDataGridView.Rows.Insert(rowIndex, 1)
 
-                    'The row is inserted with default values. Then, the event EventDefaultValueNeeded is fired.
-                    If CallEventEventDefaultValueNeeded IsNot Nothing Then
-                        ' Defaults are applied before the clipboard values, so the pasted values
-                        ' overwrite them.
-                        CallEventEventDefaultValueNeeded.Invoke(pDataGridView.Rows(rowIndex))
-                    End If
+                        'The row is inserted with default values. Then, the event EventDefaultValueNeeded is fired.
+                        If CallEventEventDefaultValueNeeded IsNot Nothing Then
+                            ' Defaults are applied before the clipboard values, so the pasted values
+                            ' overwrite them.
+                            CallEventEventDefaultValueNeeded.Invoke(pDataGridView.Rows(rowIndex))
+                        End If
 
-                    Dim cellIndex As Integer = 0
+                        Dim cellIndex As Integer = 0
 
-                    ' Clipboard fields go to visible cells in cell index order. Hidden cells keep
-                    ' their defaults.
-                    For Each cell As DataGridViewCell In pDataGridView.Rows(rowIndex).Cells
-                        If cellIndex < cells.Length AndAlso cell.Visible Then
-                            If cell.OwningColumn.CellType Is GetType(DataGridViewComboBoxCell) Then
-                                Dim tempComboCell As DataGridViewComboBoxCell = CType(cell, DataGridViewComboBoxCell)
-                                Dim itemCount As Integer = tempComboCell.Items.Count
-                                Dim itemIndex As Integer = 0
-                                Dim clipBrdCellValue As String = cells(cellIndex)
+                        ' Clipboard fields go to visible cells in cell index order. Hidden cells keep
+                        ' their defaults.
+                        For Each cell As DataGridViewCell In pDataGridView.Rows(rowIndex).Cells
+                            If cellIndex < cells.Length AndAlso cell.Visible Then
+                                If cell.OwningColumn.CellType Is GetType(DataGridViewComboBoxCell) Then
+                                    Dim tempComboCell As DataGridViewComboBoxCell = CType(cell, DataGridViewComboBoxCell)
+                                    Dim itemCount As Integer = tempComboCell.Items.Count
+                                    Dim itemIndex As Integer = 0
+                                    Dim clipBrdCellValue As String = cells(cellIndex)
 
-                                ' Rows from a bound list are matched against their first four
-                                ' fields, and the first field is stored. A value with no match
-                                ' leaves the cell unchanged.
-                                If itemCount > 0 AndAlso tempComboCell.Items(0).[GetType]() Is GetType(DataRowView) Then
-                                    While itemIndex < itemCount AndAlso ( _
-                                       (DirectCast(tempComboCell.Items(itemIndex), DataRowView))(0).ToString <> clipBrdCellValue AndAlso _
-                                       (DirectCast(tempComboCell.Items(itemIndex), DataRowView))(1).ToString <> clipBrdCellValue AndAlso _
-                                       (DirectCast(tempComboCell.Items(itemIndex), DataRowView))(2).ToString <> clipBrdCellValue AndAlso _
-                                       (DirectCast(tempComboCell.Items(itemIndex), DataRowView))(3).ToString <> clipBrdCellValue _
-                                       )
-                                        itemIndex += 1
-                                    End While
+                                    ' Rows from a bound list are matched against their first four
+                                    ' fields (fewer when the list has fewer), and the first field is
+                                    ' stored. A value with no match leaves the cell unchanged.
+                                    If itemCount > 0 AndAlso tempComboCell.Items(0).[GetType]() Is GetType(DataRowView) Then
+                                        While itemIndex < itemCount AndAlso Not (DirectCast(tempComboCell.Items(itemIndex), DataRowView)).Row.ItemArray.Take(4).Any(Function(v) v.ToString = clipBrdCellValue)
+                                            itemIndex += 1
+                                        End While
 
-                                    If itemIndex < itemCount Then
-                                        tempComboCell.Value = (DirectCast(tempComboCell.Items(itemIndex), DataRowView))(0).ToString
+                                        If itemIndex < itemCount Then
+                                            tempComboCell.Value = (DirectCast(tempComboCell.Items(itemIndex), DataRowView))(0).ToString
+                                        End If
+
+                                    Else
+                                        While itemIndex < itemCount AndAlso tempComboCell.Items(itemIndex).ToString <> clipBrdCellValue
+                                            itemIndex += 1
+                                        End While
+
+                                        If itemIndex < itemCount Then
+                                            tempComboCell.Value = tempComboCell.Items(itemIndex)
+                                        End If
+
                                     End If
 
                                 Else
-                                    While itemIndex < itemCount AndAlso tempComboCell.Items(itemIndex).ToString <> clipBrdCellValue
-                                        itemIndex += 1
-                                    End While
-
-                                    If itemIndex < itemCount Then
-                                        tempComboCell.Value = tempComboCell.Items(itemIndex)
-                                    End If
-
+                                    'We simply copy the cell into the grid.
+                                    cell.Value = cells(cellIndex)
                                 End If
-
-                            Else
-                                'We simply copy the cell into the grid.
-                                cell.Value = cells(cellIndex)
+                                cellIndex += 1
                             End If
-                            cellIndex += 1
+                        Next
+
+                        If CallEventModifiedRow IsNot Nothing Then
+                            CallEventModifiedRow.Invoke(pDataGridView.Rows(rowIndex))
                         End If
+
+                        ' The next line goes below the row just inserted, so the pasted lines keep
+                        ' their clipboard order.
+                        rowIndex += 1
+                        myIteration += 1
+
+
+                        If myIteration Mod pRefreshEveryNbLines = 0 Then
+                            WinFormsTools.ResumeDrawing(pDataGridView)
+                            WinFormsTools.SuspendDrawing(pDataGridView)
+                        End If
+
                     Next
 
-                    If CallEventModifiedRow IsNot Nothing Then
-                        CallEventModifiedRow.Invoke(pDataGridView.Rows(rowIndex))
-                    End If
-
-                    ' The next line goes below the row just inserted, so the pasted lines keep
-                    ' their clipboard order.
-                    rowIndex += 1
-                    myIteration += 1
-
-
-                    If myIteration Mod pRefreshEveryNbLines = 0 Then
-                        WinFormsTools.ResumeDrawing(pDataGridView)
-                        WinFormsTools.SuspendDrawing(pDataGridView)
-                    End If
-
-                Next
-
-                WinFormsTools.ResumeDrawing(pDataGridView)
-                pDataGridView.ResumeLayout()
+                Finally
+                    WinFormsTools.ResumeDrawing(pDataGridView)
+                    pDataGridView.ResumeLayout()
+                End Try
             End If
         End Sub
 

@@ -5,6 +5,7 @@ Public Class clsChrono
     Private _StartTime As DateTime
     Private _StopTime As DateTime
     Private _AutoReset As Boolean = False
+    Private _Stopped As Boolean = False
 
     Sub New(Optional ByVal pAutoStart As Boolean = False, Optional ByVal pAutoReset As Boolean = False)
         AutoReset = pAutoReset
@@ -14,18 +15,20 @@ Public Class clsChrono
     Public Sub Start()
         _StartTime = DateTime.Now
         _StopTime = _StartTime
+        _Stopped = False
     End Sub
 
     Public Sub [Stop]()
         _StopTime = Now()
+        _Stopped = True
     End Sub
 
     Public ReadOnly Property Value() As Long
         Get
             Dim myStopTime As DateTime = DateTime.Now
-            ' A stop time equal to the start time means Stop has not been called since Start, so
-            ' the chronometer is still running and is measured up to now.
-            If _StopTime <> _StartTime Then
+            ' Until Stop is called after Start, the chronometer is still running and is measured
+            ' up to now.
+            If _Stopped Then
                 myStopTime = _StopTime
             End If
             Dim res As Long = myStopTime.Ticks - _StartTime.Ticks

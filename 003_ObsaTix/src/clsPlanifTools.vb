@@ -118,15 +118,16 @@ Public Class clsPlanifTools
 
         getObjectProperties()
 
-        Dim frmx As New frmPlanifParams
-        frmx.Prop = execProp
-        ' The settings are written only when the dialog is confirmed.
-        If frmx.ShowDialog = DialogResult.OK Then
-            execProp = frmx.Prop
-            SaveObjectProperties()
+        Using frmx As New frmPlanifParams
+            frmx.Prop = execProp
+            ' The settings are written only when the dialog is confirmed.
+            If frmx.ShowDialog = DialogResult.OK Then
+                execProp = frmx.Prop
+                SaveObjectProperties()
 
-            Return True
-        End If
+                Return True
+            End If
+        End Using
 
         Return False
 

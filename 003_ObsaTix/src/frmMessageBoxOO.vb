@@ -47,7 +47,8 @@ Public Class frmMessageBoxOO
         End If
         frm.ShowDialog()
 
-        Return frm.Buttonclicked
+        ShowMsg = frm.Buttonclicked
+        frm.Dispose()
     End Function
 
 

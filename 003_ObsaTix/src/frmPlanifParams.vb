@@ -262,7 +262,7 @@ Public Class frmPlanifParams
                             MsgBox("Le format des heures doit être HH:mm", MsgBoxStyle.Exclamation, Me.Text)
                             Exit Sub
                         End If
-                        If i > 0 Then
+                        If sPlanifTime <> "" Then
                             sPlanifTime = sPlanifTime + "|"
                         End If
                         sPlanifTime = sPlanifTime + vDateTime + "-"
@@ -316,7 +316,7 @@ Public Class frmPlanifParams
                         Exit Sub
                     End If
 
-                    If i > 0 Then
+                    If sPlanifTime <> "" Then
                         sPlanifTime = sPlanifTime + "|"
                     End If
                     sPlanifTime = sPlanifTime + vDateTime

@@ -8,9 +8,9 @@ Namespace ADODB
 
     ''' <summary>
     ''' Ne traduit que les constructions Jet que SQLite ne lit pas comme Jet : #date#, IsNull(x) à un
-    ''' argument, + collé à un texte, et les colonnes texte d'un CREATE TABLE (comparées sans casse
-    ''' comme sous Jet). IIF, [noms] et jointures parenthésées passent tels quels ; Format, Fix, STR et
-    ''' IsNull sont des fonctions enregistrées plus bas.
+    ''' argument, + collé à un texte, DROP INDEX i ON t, et les colonnes texte d'un CREATE TABLE
+    ''' (comparées sans casse comme sous Jet). IIF, [noms] et jointures parenthésées passent tels
+    ''' quels ; Format, Fix, STR et IsNull sont des fonctions enregistrées plus bas.
     ''' </summary>
     Friend Module JetSql
         Friend ReadOnly Inv As CultureInfo = CultureInfo.InvariantCulture
@@ -21,6 +21,7 @@ Namespace ADODB
         Private ReadOnly RxPlusDebut As New Regex("^(\s*)\+")
         Private ReadOnly RxPlusFin As New Regex("\+(\s*)$")
         Private ReadOnly RxCreation As New Regex("^\s*CREATE\s+TABLE\b", RegexOptions.IgnoreCase)
+        Private ReadOnly RxDropIndex As New Regex("^(\s*DROP\s+INDEX\s+(?:\[[^\]]+\]|\w+))\s+ON\s+.*$", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
         Private ReadOnly RxTypeTexte As New Regex("(?<=(?:^|[\w\]""])\s+)(?>(?:n?varchar|n?char|text|memo|longtext)\b(?:\s*\(\s*\w+\s*\))?)(?!\s*COLLATE)", RegexOptions.IgnoreCase)
         Private ReadOnly FormatsDate As String() = {"yyyy-MM-dd HH:mm:ss", "yyyy-MM-dd HH:mm:ss.FFFFFFF", "yyyy-MM-ddTHH:mm:ss", "yyyy-MM-dd HH:mm", "yyyy-MM-dd",
                                                     "dd/MM/yyyy HH:mm:ss", "dd/MM/yyyy HH:mm", "dd/MM/yyyy", "d/M/yyyy"}
@@ -32,6 +33,7 @@ Namespace ADODB
         End Class
 
         Friend Function Traduire(sql As String) As String
+            sql = RxDropIndex.Replace(sql, "$1") ' SQLite nomme l'index sans sa table
             Dim morceaux As New List(Of Morceau)
             Dim courant As New StringBuilder
             Dim i As Integer = 0

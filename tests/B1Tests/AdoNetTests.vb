@@ -49,6 +49,11 @@ Public Class AdoNetTests
             Assert.True(ADONETTools.TableExists(cn, Base1, "art", MySQL))
             Assert.True(ADONETTools.ViewExists(cn, Base1, "v_art", MySQL))
             Assert.False(ADONETTools.ViewExists(cn, Base1, "art", MySQL))
+            ' Connexion perdue en cours de lecture : la ligne suivante ne se lit pas et EOF arrête la boucle
+            rs.Open("SELECT code FROM art ORDER BY code", cn)
+            cn.Close()
+            Assert.False(rs.MoveNext())
+            Assert.True(rs.EOF)
         End Using
     End Sub
 

@@ -196,9 +196,22 @@ Public Class AdoToolsTests
             Dim dt As DataTable = ADOTools.QueryToDataTable(dest, "SELECT DocEntry, DocDate, CardCode, Comments FROM ORDR WHERE CardCode='c001'")
             Assert.Equal({1, New Date(2024, 12, 31), "C001", ""}, dt.Rows(0).ItemArray)
             Assert.Equal(2L, ADOTools.GetSelect(dest, "SELECT COUNT(*) FROM ORDR"))
+            ' Une colonne image (binaire long) n'entre ni dans la liste des colonnes ni dans les valeurs
+            Cn.Execute("CREATE TABLE IMG (Code varchar(10), Photo image)")
+            Cn.Execute("INSERT INTO IMG (Code) VALUES ('A1')")
+            Assert.True(ADOTools.CopyTable(Cn, dest, "IMG"))
+            Assert.Equal("A1", ADOTools.GetSelect(dest, "SELECT Code FROM IMG"))
         Finally
             dest.Close()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub Index_crees_puis_tous_supprimes()
+        Assert.True(ADOTools.AddIndex_Access(Cn, "OCRD", "IX_Nom", "[CardName]"))
+        Assert.Equal(1L, ADOTools.GetSelect(Cn, "SELECT COUNT(*) FROM sqlite_master WHERE type='index' AND name='IX_Nom'"))
+        Assert.True(ADOTools.DropAllIndexes_Access(Cn, "[OCRD]"))
+        Assert.Equal(0L, ADOTools.GetSelect(Cn, "SELECT COUNT(*) FROM sqlite_master WHERE type='index' AND name='IX_Nom'"))
     End Sub
 
     <Fact>

@@ -102,6 +102,8 @@ Public Class ObsaTixExtrasTests
                            CType(F.Controls("crExecPlanif"), RadioButton).Checked = True
                            F.Controls("cPlanifName").Text = "chaque mois"
                            F.Controls("tPlanifDays").Text = "1, 15"
+                           ' Une première ligne laissée vide n'ajoute pas d'heure vide
+                           CType(F.Controls("lHoraires"), DataGridView).Rows.Add("")
                            CType(F.Controls("lHoraires"), DataGridView).Rows.Add("08:30")
                        End Sub)
         Assert.True(T.ShowParamsWindows)
@@ -110,8 +112,8 @@ Public Class ObsaTixExtrasTests
         Dim P As New EP With {.FreqScan = 5, .ExecIntervalType = EP.Interval_Type.secondes, .ExecPlanifDay = "Lundi|Mercredi", .PlanifTime = "08:00-12:00|14:00-18:00"}
         Dim Avant As String = P.ToString
         T = New clsPlanifTools(P)
-        ValiderFenetre(Sub(F)
-                       End Sub)
+        ' Une plage vide ajoutée en tête est ignorée
+        ValiderFenetre(Sub(F) CType(F.Controls("lHoraires"), DataGridView).Rows.Insert(0, 1))
         Assert.True(T.ShowParamsWindows)
         Assert.Equal(Avant, T.GetObjectData.ToString)
     End Sub
@@ -142,6 +144,9 @@ Public Class ObsaTixExtrasTests
         DataGridViewTools.DeleteSelectedRows(G)
         Assert.Equal("a0,a3", Colonne(G, "A"))
         DataGridViewTools.SearchAndReplace(G, DataGridViewTools.enSelectionLignes.Toutes, "A", "a", "x", DataGridViewTools.enTypeRemplace.RemplaceDansTexte)
+        Assert.Equal("x0,x3", Colonne(G, "A"))
+        ' Recherche vide dans le texte, ligne de saisie vide comprise : rien à remplacer
+        DataGridViewTools.SearchAndReplace(G, DataGridViewTools.enSelectionLignes.Toutes, "", "", "y", DataGridViewTools.enTypeRemplace.RemplaceDansTexte)
         Assert.Equal("x0,x3", Colonne(G, "A"))
         G.Rows(1).Selected = True
         DataGridViewTools.SearchAndReplace(G, DataGridViewTools.enSelectionLignes.Selectionnes, "", "3", "trois")
@@ -188,6 +193,27 @@ Public Class ObsaTixExtrasTests
         G.Rows(4).Selected = True
         DataGridViewTools.ClipBoardTools.CutSelectedRows(G)
         Assert.Equal("a0,a0,a2,a1", Colonne(G, "A"))
+        ' Ligne de tableur (saut de ligne final) collée dans une liste liée à deux colonnes : le nom donne le code
+        Dim Pays As New DataTable
+        Pays.Columns.Add("Code") : Pays.Columns.Add("Nom")
+        Pays.Rows.Add("F", "France") : Pays.Rows.Add("I", "Italie")
+        G.Columns.Add(New DataGridViewComboBoxColumn With {.Name = "P", .DataSource = Pays, .ValueMember = "Code", .DisplayMember = "Nom"})
+        G.ClearSelection()
+        G.Rows(0).Selected = True
+        Clipboard.SetText("1" & vbTab & "a5" & vbTab & "b5" & vbTab & "Italie" & vbCrLf)
+        Dim Message As String = Nothing
+        Dim Tm As New Timer With {.Interval = 200}
+        AddHandler Tm.Tick, Sub()
+                                For Each F As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x IsNot G.FindForm).ToArray
+                                    Message = F.Text : F.Close()
+                                Next
+                            End Sub
+        Tm.Start()
+        DataGridViewTools.ClipBoardTools.InsertBeforeSelectedRow(G)
+        Tm.Stop()
+        Assert.Null(Message)
+        Assert.Equal("a5,a0,a0,a2,a1", Colonne(G, "A"))
+        Assert.Equal("I", G.Rows(0).Cells("P").Value)
         G.FindForm.Dispose()
     End Sub
 

@@ -157,8 +157,7 @@ Public Class OLD
                 ' data plus 30,000 for the schema plus 500,000 for the images gives Minimum +
                 ' 2,530,000. CInt throws OverflowException if the total exceeds Integer.MaxValue.
                 PB.Maximum = CInt(PB.Minimum + (FTP.FTPGetFileSize(HFic, True) + FTP.FTPGetFileSize(HFicXSD, True)))
-                ' SaufImages only changes the progress total. The image download below does not
-                ' check it.
+                ' SaufImages leaves the images out of the progress total and of the download below.
                 If SaufImages = False Then PB.Maximum += FTP.FTPGetFileSize(HFicImg, True)
                 PB.ResumeLayout()
                 Application.DoEvents()
@@ -202,15 +201,16 @@ Public Class OLD
                 ST("Start")
                 Try
                     ' SELECT INTO creates its target table, so a copy left over from an
-                    ' interrupted run would make it fail. Errors are swallowed because the table
-                    ' usually does not exist.
-                    Try : ExecuteQuery("DROP TABLE svgOCRD")
+                    ' interrupted run would make it fail. Such a copy may hold the only version of
+                    ' unsent partner changes, so it is put back before it is dropped, and kept if
+                    ' that fails. Errors are swallowed because the table usually does not exist.
+                    Try : ExecuteQuery("DELETE FROM OCRD WHERE CardCode IN (SELECT CardCode FROM svgOCRD)") : ExecuteQuery("INSERT INTO OCRD SELECT * FROM svgOCRD") : ExecuteQuery("DROP TABLE svgOCRD")
                     Catch ex As Exception : End Try
 
-                    Try : ExecuteQuery("DROP TABLE svgCRD1")
+                    Try : ExecuteQuery("DELETE FROM CRD1 WHERE CardCode IN (SELECT CardCode FROM svgCRD1)") : ExecuteQuery("INSERT INTO CRD1 SELECT * FROM svgCRD1") : ExecuteQuery("DROP TABLE svgCRD1")
                     Catch ex As Exception : End Try
 
-                    Try : ExecuteQuery("DROP TABLE svgOCPR")
+                    Try : ExecuteQuery("DELETE FROM OCPR WHERE CardCode IN (SELECT CardCode FROM svgOCPR)") : ExecuteQuery("INSERT INTO OCPR SELECT * FROM svgOCPR") : ExecuteQuery("DROP TABLE svgOCPR")
                     Catch ex As Exception : End Try
 
                     'effacement des anciennes "*new"
@@ -378,7 +378,7 @@ Public Class OLD
 
             End If
 
-            If FTP.FTPGet(HFicImg, "", "", PB, False, False, False) Then
+            If Not SaufImages AndAlso FTP.FTPGet(HFicImg, "", "", PB, False, False, False) Then
                 If lInfos IsNot Nothing Then
                     lInfos.Text = "Téléchargement des images..."
                     Application.DoEvents()
@@ -517,6 +517,7 @@ Public Class OLD
             End If
             RemoveLockGet()
         Catch ex As Exception
+            If FileNb > 0 Then FileClose(FileNb)
             RemoveLockGet()
             Throw
         End Try
@@ -536,6 +537,7 @@ Public Class OLD
             FileWrite(TEMP & sFileDest, StrCrypt(CStr(RS.Fields("DateSync").Value), "<key-prefix>" & B1MLogin & SomeKey), False, False, Nothing)
             FTP.FTPSend(TEMP & sFileDest, "", Nothing, True, "", False, Nothing)
         End If
+        RS.Close()
     End Sub
 
 #End Region

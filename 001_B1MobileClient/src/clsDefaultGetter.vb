@@ -62,6 +62,7 @@ Public MustInherit Class clsDefaultGetter
         DS.RemotingFormat = SerializationFormat.Binary
         DS.SchemaSerializationMode = SchemaSerializationMode.IncludeSchema
         Dim formatter As New BinaryFormatter()
+        formatter.Binder = New DataSetBinder
         Objets.MaximizeRam(True)
         Dim bytes As Byte() = IXVINOR_GZip.GzFileToBytes(TEMP & NomFic, "CLE_CHIFFREMENT_A_DEFINIR" & B1MLogin & _HK)
         Dim stream As New MemoryStream(bytes)
@@ -69,6 +70,20 @@ Public MustInherit Class clsDefaultGetter
         DS = formatter.Deserialize(stream)
         My.Computer.FileSystem.DeleteFile(TEMP & NomFic)
     End Sub
+
+    ''' <summary>
+    ''' Le fichier reçu ne peut rendre qu'un DataSet : seuls les types de son format binaire sont relus.
+    ''' </summary>
+    Private Class DataSetBinder
+        Inherits System.Runtime.Serialization.SerializationBinder
+        Private Shared ReadOnly TypesAdmis As String() = {"System.Data.DataSet", "System.Data.SerializationFormat", "System.Data.SchemaSerializationMode",
+            "System.Data.PropertyCollection", "System.Collections.ArrayList", "System.Collections.BitArray", "System.Collections.Hashtable",
+            "System.Version", "System.Guid"}
+        Public Overrides Function BindToType(assemblyName As String, typeName As String) As Type
+            If Array.IndexOf(TypesAdmis, typeName) < 0 Then Throw New System.Runtime.Serialization.SerializationException("Type refusé dans les données reçues : " & typeName)
+            Return Type.GetType(typeName & ", " & assemblyName, True)
+        End Function
+    End Class
 
     Protected Sub GetDateSync()
         DateSync = DS.Tables("INFOS").Rows(0)("DateSync")

@@ -456,6 +456,7 @@ Partial Public Class frmBP
         rs.Open(strReq, ADOcn)
         Dim ctrlPanel As Control = SplitContainer2.Panel2
         LoadControls(ctrlPanel, rs, 0)
+        rs.Close()
         If Not bTab_Adresses_IsReadOnly Then
             bModAdr.Enabled = True
             bModAdr.Text = "&Modifier"

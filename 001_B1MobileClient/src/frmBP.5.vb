@@ -546,15 +546,15 @@ Partial Public Class frmBP
             If Not RSet.EOF Then
                 Dim obj As Object
                 obj = RSet.Fields("PONm1").Value
-                If Not obj Is Nothing Then avnt = CDbl(obj)
+                If Not IsDBNull(obj) Then avnt = CDbl(obj)
                 obj = RSet.Fields("PONm1D").Value
-                If Not obj Is Nothing Then day = CDbl(obj)
+                If Not IsDBNull(obj) Then day = CDbl(obj)
                 obj = RSet.Fields("PON").Value
-                If Not obj Is Nothing Then encCN = CDbl(obj)
+                If Not IsDBNull(obj) Then encCN = CDbl(obj)
                 obj = RSet.Fields("CANm1").Value
-                If Not obj Is Nothing Then encRO = CDbl(obj)
+                If Not IsDBNull(obj) Then encRO = CDbl(obj)
                 obj = RSet.Fields("POxN").Value
-                If Not obj Is Nothing Then encRO = CDbl(obj)
+                If Not IsDBNull(obj) Then encRO = CDbl(obj)
                 dGraph_PONm1D = day
                 dGraph_PONm1 = avnt
                 dGraph_PON = encCN
@@ -567,7 +567,7 @@ Partial Public Class frmBP
         Catch ex As Exception
             bGraph_Inited = False
         End Try
-        RSet.Close()
+        If RSet.State = ADODB.ObjectStateEnum.adStateOpen Then RSet.Close()
     End Sub
 
     Private Sub CaGraph_Paint(sender As Object, e As PaintEventArgs)

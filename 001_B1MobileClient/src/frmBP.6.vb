@@ -48,7 +48,7 @@ Partial Public Class frmBP
         Catch ex As Exception
             AddLog("Erreur en chargeant Livrabilite:" & ex.ToString, 0)
         End Try
-        RS.Close()
+        If RS.State = ADODB.ObjectStateEnum.adStateOpen Then RS.Close()
         '-------------------------------------------------------------------------------------------
     End Sub
 #End Region

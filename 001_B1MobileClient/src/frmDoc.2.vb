@@ -81,10 +81,10 @@ Partial Public Class frmDoc
             ' the lists.
             LoadAddresses(False)
             ' An address code that cannot be set on the list is ignored; the address text below is
-            ' still filled.
+            ' still filled. A NULL code reads as empty, so the other code is still set.
             Try
-                Me.cAdrFact.Text = rs_Doc.Fields("PayToCode").Value
-                Me.cAdrLiv.Text = rs_Doc.Fields("ShipToCode").Value
+                Me.cAdrFact.Text = GetStr(rs_Doc.Fields("PayToCode").Value, False)
+                Me.cAdrLiv.Text = GetStr(rs_Doc.Fields("ShipToCode").Value, False)
             Catch ex As Exception
             End Try
             ' Turns every line break into CRLF so the TextBox shows separate lines. CRLF is
@@ -107,12 +107,12 @@ Partial Public Class frmDoc
             Next
             ' The recipient box is shown only for EMail or Fax. Any other value means no
             ' acknowledgement and leaves the box as it is.
-            Select Case rs_Doc.Fields("U_IXVINOR_B1M_ARMODE").Value
+            Select Case GetStr(rs_Doc.Fields("U_IXVINOR_B1M_ARMODE").Value, False)
                 Case "EMail" : Me.cARMode.Text = B1MTranslate.Resources.strParEMail : Me.tARDest.Visible = True
                 Case "Fax" : Me.cARMode.Text = B1MTranslate.Resources.strParFax : Me.tARDest.Visible = True
                 Case Else : Me.cARMode.Text = B1MTranslate.Resources.strNon
             End Select
-            If rs_Doc.Fields("U_IXVINOR_B1M_ARVALO").Value = "O" Then
+            If GetStr(rs_Doc.Fields("U_IXVINOR_B1M_ARVALO").Value, False) = "O" Then
                 Me.cARValo.Text = B1MTranslate.Resources.strChiffré
             Else : Me.cARValo.Text = B1MTranslate.Resources.strNonChiffré
             End If
@@ -211,6 +211,8 @@ Partial Public Class frmDoc
             ' Totals are recomputed only once every line is listed.
             Me.RefreshDocTotal()
         End If 'fin test : si rs_Doc.EOF et non
+        ' Lignes lues, ou en-tête introuvable : le Recordset est refermé dans les deux cas.
+        rs_Doc.Close()
     End Sub
 
 #End Region

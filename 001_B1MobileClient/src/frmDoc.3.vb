@@ -25,10 +25,10 @@ Partial Public Class frmDoc
             ' resets cAdrFact and cAdrLiv when the customer changes.
             LoadAddresses(False)
             ' Any error while setting the address codes is ignored, and the address texts below
-            ' are still loaded.
+            ' are still loaded. A NULL code reads as empty, so the other code is still set.
             Try
-                cAdrFact.Text = lrs.Fields("PayToCode").Value
-                cAdrLiv.Text = lrs.Fields("ShipToCode").Value
+                cAdrFact.Text = GetStr(lrs.Fields("PayToCode").Value)
+                cAdrLiv.Text = GetStr(lrs.Fields("ShipToCode").Value)
             Catch ex As Exception
 
             End Try
@@ -54,7 +54,7 @@ Partial Public Class frmDoc
             Next
 
             ' tARDest is shown only for EMail and Fax, and the other case does not hide it.
-            Select Case lrs.Fields("U_MG2S_B1M_ARMODE").Value
+            Select Case GetStr(lrs.Fields("U_MG2S_B1M_ARMODE").Value)
                 Case "EMail"
                     cARMode.Text = B1MTranslate.Resources.Resources.strParEMail
                     tARDest.Visible = True
@@ -64,7 +64,7 @@ Partial Public Class frmDoc
                 Case Else
                     cARMode.Text = B1MTranslate.Resources.Resources.strNon
             End Select
-            If lrs.Fields("U_MG2S_B1M_ARVALO").Value = "O" Then
+            If GetStr(lrs.Fields("U_MG2S_B1M_ARVALO").Value) = "O" Then
                 cARValo.Text = B1MTranslate.Resources.Resources.strChiffré
             Else
                 cARValo.Text = B1MTranslate.Resources.Resources.strNonChiffré
@@ -127,6 +127,8 @@ Partial Public Class frmDoc
 
             RefreshDocTotal()
         End If
+        ' Lignes lues, ou en-tête introuvable : le Recordset est refermé dans les deux cas.
+        lrs.Close()
 
     End Sub
 
@@ -278,6 +280,7 @@ Partial Public Class frmDoc
         lrs.Open("SELECT CardName, GroupName, ChannlBP, CBPCardName, E_Mail, Fax FROM OCRD WHERE CardCode='" & StrClean(tCardCode.Text) & "' and Actif<>'N'", ADOcn)
 
         If lrs.EOF Then
+            lrs.Close()
             ' The selection form calls back into CheckCardCode, which reloads the name and
             ' addresses.
             If pOpenfrmListeBP Then
@@ -299,7 +302,7 @@ Partial Public Class frmDoc
                     lsListBrillantTools = Strings.Left(lsListBrillantTools.Trim, lsListBrillantTools.Length - 2)
                 End If
             End If
-            If lsErr = "" Then
+            If lsListBrillantTools = "" Then
                 tCardName.Text = lrs.Fields("CardName").Value
                 GroupName.Text = lrs.Fields("GroupName").Value
                 ChannlBP.Text = lrs.Fields("ChannlBP").Value

@@ -83,6 +83,7 @@ Public Class frmInfosProduit
             WinFormLoadSizePos(Vfrm, "", False)
 
             Vfrm.ShowDialog()
+            Vfrm.Dispose()
 
         End If
     End Sub

@@ -7,13 +7,16 @@ Public Class frmListeDemandesRetour
         ' Clearing first lets LoadListe be called again to refresh without duplicating rows.
         Me.lvDemandes.Items.Clear()
         rs.Open(rq, ADOcn)
-        Do While Not rs.EOF
-            oL = Me.lvDemandes.Items.Add(rs.Fields("ItemCode").Value)
-            ' Values must follow the designer's column order: item code first, then date.
-            oL.SubItems.Add(rs.Fields("DateDemande").Value)
-            rs.MoveNext()
-        Loop
-        rs.Close()
+        Try
+            Do While Not rs.EOF
+                oL = Me.lvDemandes.Items.Add(rs.Fields("ItemCode").Value)
+                ' Values must follow the designer's column order: item code first, then date.
+                oL.SubItems.Add(rs.Fields("DateDemande").Value)
+                rs.MoveNext()
+            Loop
+        Finally
+            rs.Close()
+        End Try
     End Sub
 
     Private Sub frmListeDemandesRetour_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing

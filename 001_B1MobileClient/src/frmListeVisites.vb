@@ -92,7 +92,7 @@ Public Class frmListeVisites
         Catch ex As Exception
             frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strFrmListeVisites_LoadErr & " " & ex.Message & vbNewLine & ex.StackTrace, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.erreur)
         End Try
-        rs.Close()
+        If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
     End Sub
 
     Private Sub frmListeDemandesRetour_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing

@@ -155,11 +155,12 @@ Partial Public Class frmReprise
                 tTyp = DirectCast(cTrsnpCode.SelectedItem, Duplet).Code
             End If
 
+            ' Like TrnspCode, no selection stores an SQL NULL; a code is written quoted.
             Dim tOrigDoc As String
             If cU_IXVINOR_B1M_ORIGDOC.SelectedIndex < 0 Then
                 tOrigDoc = "NULL"
             Else
-                tOrigDoc = DirectCast(cU_IXVINOR_B1M_ORIGDOC.SelectedItem, Duplet).Code
+                tOrigDoc = "'" & StrClean(DirectCast(cU_IXVINOR_B1M_ORIGDOC.SelectedItem, Duplet).Code, False) & "'"
             End If
 
             ' With no mode selected, ToString throws and the whole save rolls back.
@@ -187,7 +188,7 @@ Partial Public Class frmReprise
 
             ' dDocDate.Text is parsed with CDate under the current culture. Text that does not
             ' parse throws and rolls the save back.
-            tsql = "INSERT INTO ORDR (SeriesName, DocEntry, DocNum, DocType, DocStatus, DocDate, DocDueDate, CardCode, CardName, Address, NumAtCard, Address2, ShipToCode, PayToCode, B1MStatut, Comments, TrnspCode, U_IXVINOR_B1M_ARMODE, U_IXVINOR_B1M_ARVALO, U_IXVINOR_B1M_ARDEST, U_IXVINOR_B1M_ORIGDOC, U_IXVINOR_B1M_DATES, Transmettre,CANCELED) VALUES ('Vente', " & ts.ToString & ", -1, 'I', 'O', " & StrClean(Date2SQL(CDate(dDocDate.Text), True, False), False) & ", " & StrClean(Date2SQL(CDate(dDocDueDate.Text), True, False), False) & ", '" & StrClean(tCardCode2.Text, False) & "', '" & StrClean(tCardName.Text, False) & "','" & StrClean(tAdrFact.Text, False) & "','" & StrClean(tNumAtCard.Text, False) & "','" & StrClean(tAdrLiv.Text, False) & "', '" & StrClean(cAdrLiv.Text, False) & "','" & StrClean(cAdrFact.Text, False) & "','Nouveau','" & StrClean(tCommentaire.Text, False) & "', " & tTyp & ", '" & StrClean(tRef, False) & "', '" & StrClean(tEtiq, False) & "','" & StrClean(tARDest.Text, False) & "','" & StrClean(tOrigDoc, False) & "','" & StrClean(DATES, False) & "','" & StrClean(tCdeTranmettre, False) & "','N')"
+            tsql = "INSERT INTO ORDR (SeriesName, DocEntry, DocNum, DocType, DocStatus, DocDate, DocDueDate, CardCode, CardName, Address, NumAtCard, Address2, ShipToCode, PayToCode, B1MStatut, Comments, TrnspCode, U_IXVINOR_B1M_ARMODE, U_IXVINOR_B1M_ARVALO, U_IXVINOR_B1M_ARDEST, U_IXVINOR_B1M_ORIGDOC, U_IXVINOR_B1M_DATES, Transmettre,CANCELED) VALUES ('Vente', " & ts.ToString & ", -1, 'I', 'O', " & StrClean(Date2SQL(CDate(dDocDate.Text), True, False), False) & ", " & StrClean(Date2SQL(CDate(dDocDueDate.Text), True, False), False) & ", '" & StrClean(tCardCode2.Text, False) & "', '" & StrClean(tCardName.Text, False) & "','" & StrClean(tAdrFact.Text, False) & "','" & StrClean(tNumAtCard.Text, False) & "','" & StrClean(tAdrLiv.Text, False) & "', '" & StrClean(cAdrLiv.Text, False) & "','" & StrClean(cAdrFact.Text, False) & "','Nouveau','" & StrClean(tCommentaire.Text, False) & "', " & tTyp & ", '" & StrClean(tRef, False) & "', '" & StrClean(tEtiq, False) & "','" & StrClean(tARDest.Text, False) & "'," & tOrigDoc & ",'" & StrClean(DATES, False) & "','" & StrClean(tCdeTranmettre, False) & "','N')"
 
             ExecuteQuery(tsql)
 
@@ -261,11 +262,12 @@ Partial Public Class frmReprise
                 tTyp = DirectCast(cTrsnpCode.SelectedItem, Duplet).Code
             End If
 
+            ' Like TrnspCode, no selection stores an SQL NULL; a code is written quoted.
             Dim tOrigDoc As String
             If cU_IXVINOR_B1M_ORIGDOC.SelectedIndex < 0 Then
                 tOrigDoc = "NULL"
             Else
-                tOrigDoc = DirectCast(cU_IXVINOR_B1M_ORIGDOC.SelectedItem, Duplet).Code
+                tOrigDoc = "'" & StrClean(DirectCast(cU_IXVINOR_B1M_ORIGDOC.SelectedItem, Duplet).Code, False) & "'"
             End If
 
             Select Case cARMode.SelectedItem.ToString
@@ -290,7 +292,7 @@ Partial Public Class frmReprise
             If cTransmettre.Checked Then tCdeTranmettre = "O"
 
             tsql = "INSERT INTO ORIN (SeriesName, DocEntry, DocNum, DocType, DocStatus, DocDate, DocDueDate, CardCode, CardName, Address, NumAtCard, Address2, ShipToCode, PayToCode, B1MStatut, Comments, TrnspCode, U_IXVINOR_B1M_ARMODE, U_IXVINOR_B1M_ARVALO, U_IXVINOR_B1M_ARDEST, U_IXVINOR_B1M_ORIGDOC, U_IXVINOR_B1M_DATES,  Transmettre, CANCELED, U_IXVINOR_B1M_REPRCMD, U_IXVINOR_B1M_REPRID, TypeReprise) " &
-                   "VALUES ('Vente', " & ts.ToString & ", -1, 'I', 'O', " & Date2SQL(dDocDate.Value, True, False) & ", " & Date2SQL(dDocDueDate.Value, True, False) & ", '" & StrClean(tCardCode2.Text, False) & "', '" & StrClean(tCardName.Text, False) & "','" & StrClean(tAdrFact.Text, False) & "','" & StrClean(tNumAtCard.Text, False) & "','" & StrClean(tAdrLiv.Text, False) & "', '" & StrClean(cAdrLiv.Text, False) & "','" & StrClean(cAdrFact.Text, False) & "','Nouveau','" & StrClean(tCommentaire.Text, False) & "', " & tTyp & ", '" & StrClean(tRef, False) & "', '" & StrClean(tEtiq, False) & "','" & StrClean(tARDest.Text, False) & "','" & StrClean(tOrigDoc, False) & "','" & StrClean(DATES, False) & "','" & StrClean(tCdeTranmettre, False) & "','N', '" & StrClean(tReprCmde.Text, False) & "', '" & StrClean(tId.Text, False) & "','" & IIf(TypeReprise = enTypeReprise.PourAvoir, "RA", "RS") & "')"
+                   "VALUES ('Vente', " & ts.ToString & ", -1, 'I', 'O', " & Date2SQL(dDocDate.Value, True, False) & ", " & Date2SQL(dDocDueDate.Value, True, False) & ", '" & StrClean(tCardCode2.Text, False) & "', '" & StrClean(tCardName.Text, False) & "','" & StrClean(tAdrFact.Text, False) & "','" & StrClean(tNumAtCard.Text, False) & "','" & StrClean(tAdrLiv.Text, False) & "', '" & StrClean(cAdrLiv.Text, False) & "','" & StrClean(cAdrFact.Text, False) & "','Nouveau','" & StrClean(tCommentaire.Text, False) & "', " & tTyp & ", '" & StrClean(tRef, False) & "', '" & StrClean(tEtiq, False) & "','" & StrClean(tARDest.Text, False) & "'," & tOrigDoc & ",'" & StrClean(DATES, False) & "','" & StrClean(tCdeTranmettre, False) & "','N', '" & StrClean(tReprCmde.Text, False) & "', '" & StrClean(tId.Text, False) & "','" & IIf(TypeReprise = enTypeReprise.PourAvoir, "RA", "RS") & "')"
             ExecuteQuery(tsql)
 
             Dim ti As Integer, tj As Integer

@@ -77,10 +77,11 @@ Partial Public Class frmReprise
                 lTrsnpCode = CType(cTrsnpCode.SelectedItem, Duplet).Code
             End If
 
+            ' As for TrnspCode, no selection stores an SQL NULL; a code is written quoted.
             If cU_IXVINOR_B1M_ORIGDOC.SelectedIndex < 0 Then
                 lU_IXVINOR_B1M_ORIGDOC = "NULL"
             Else
-                lU_IXVINOR_B1M_ORIGDOC = CType(cU_IXVINOR_B1M_ORIGDOC.SelectedItem, Duplet).Code
+                lU_IXVINOR_B1M_ORIGDOC = "'" & StrClean(CType(cU_IXVINOR_B1M_ORIGDOC.SelectedItem, Duplet).Code, False) & "'"
             End If
 
             ' Transmettre is stored as "O" or "N", the same form LoadDoc_BC reads back.
@@ -109,8 +110,8 @@ Partial Public Class frmReprise
                          & "', " & lTrsnpCode _
                          & ", '', '" _
                          & "','" & StrClean(tARDest.Text, False) _
-                         & "','" & StrClean(lU_IXVINOR_B1M_ORIGDOC, False) _
-                         & "','" & StrClean(DATES, False) _
+                         & "'," & lU_IXVINOR_B1M_ORIGDOC _
+                         & ",'" & StrClean(DATES, False) _
                          & "','" & StrClean(lTransmettre, False) _
                          & "','N" _
                          & "', '" & StrClean(tReprCmde.Text, False) _
@@ -256,12 +257,12 @@ Partial Public Class frmReprise
             LoadCardNameAndCo()
             tCardName.Text = CType(lRS.Fields("CardName").Value, String)
 
-            ' Addresses must be loaded before the combo text is set. The empty catch lets a NULL
-            ' PayToCode or ShipToCode (CType from DBNull throws) pass without aborting the load.
+            ' Addresses must be loaded before the combo text is set. A NULL PayToCode or
+            ' ShipToCode reads as empty, so the other code is still set.
             LoadAddresses(False)
             Try
-                cAdrFact.Text = CType(lRS.Fields("PayToCode").Value, String)
-                cAdrLiv.Text = CType(lRS.Fields("ShipToCode").Value, String)
+                cAdrFact.Text = GetStr(lRS.Fields("PayToCode").Value, False)
+                cAdrLiv.Text = GetStr(lRS.Fields("ShipToCode").Value, False)
             Catch ex As Exception
             End Try
             ' Converting CRLF to CR and then CR to CRLF turns both CRLF and lone CR into CRLF
@@ -286,8 +287,9 @@ Partial Public Class frmReprise
                     cU_IXVINOR_B1M_ORIGDOC.SelectedIndex = i
                 End If
             Next
-            ' A mode other than EMail or Fax shows "Non" and leaves tARDest visibility as it was.
-            Select Case lRS.Fields("U_IXVINOR_B1M_ARMODE").Value
+            ' A mode other than EMail or Fax, NULL included, shows "Non" and leaves tARDest
+            ' visibility as it was.
+            Select Case GetStr(lRS.Fields("U_IXVINOR_B1M_ARMODE").Value, False)
                 Case "EMail"
                     cARMode.Text = B1MTranslate.Resources.Resources.strParEMail
                     tARDest.Visible = True
@@ -297,7 +299,7 @@ Partial Public Class frmReprise
                 Case Else
                     cARMode.Text = B1MTranslate.Resources.Resources.strNon
             End Select
-            If lRS.Fields("U_IXVINOR_B1M_ARVALO").Value = "O" Then
+            If GetStr(lRS.Fields("U_IXVINOR_B1M_ARVALO").Value, False) = "O" Then
                 cARValo.Text = B1MTranslate.Resources.Resources.strChiffré
             Else
                 cARValo.Text = B1MTranslate.Resources.Resources.strNonChiffré
@@ -372,6 +374,8 @@ Partial Public Class frmReprise
             ' Totals are recomputed only after all rows, free-text rows included, are in the list.
             RefreshDocTotal()
         End If
+        ' Lignes lues, ou en-tête introuvable : le Recordset est refermé dans les deux cas.
+        lRS.Close()
 
     End Sub
 

@@ -36,11 +36,11 @@ Partial Public Class frmReprise
             LoadCardNameAndCo()
             tCardName.Text = tRS.Fields("CardName").Value
             LoadAddresses(False)
-            ' Any error here is ignored. If the pay-to assignment throws, the ship-to combo is not
-            ' set either and keeps what LoadAddresses left.
+            ' Any error here is ignored. A NULL code reads as empty, so the other code is still
+            ' set.
             Try
-                cAdrFact.Text = tRS.Fields("PayToCode").Value
-                cAdrLiv.Text = tRS.Fields("ShipToCode").Value
+                cAdrFact.Text = GetStr(tRS.Fields("PayToCode").Value, False)
+                cAdrLiv.Text = GetStr(tRS.Fields("ShipToCode").Value, False)
             Catch ex As Exception
             End Try
             ' Turns every CRLF and lone CR into CRLF for the multiline box, e.g. "a" CR "b" CRLF
@@ -70,7 +70,7 @@ Partial Public Class frmReprise
 
             ' Any other mode, including Null, shows "no", and tARDest visibility is not changed in
             ' that case.
-            Select Case tRS.Fields("U_IXVINOR_B1M_ARMODE").Value
+            Select Case GetStr(tRS.Fields("U_IXVINOR_B1M_ARMODE").Value, False)
                 Case "EMail"
                     cARMode.Text = B1MTranslate.Resources.Resources.strParEMail
                     tARDest.Visible = True
@@ -80,7 +80,7 @@ Partial Public Class frmReprise
                 Case Else
                     cARMode.Text = B1MTranslate.Resources.Resources.strNon
             End Select
-            If tRS.Fields("U_IXVINOR_B1M_ARVALO").Value = "O" Then
+            If GetStr(tRS.Fields("U_IXVINOR_B1M_ARVALO").Value, False) = "O" Then
                 cARValo.Text = B1MTranslate.Resources.Resources.strChiffré
             Else
                 cARValo.Text = B1MTranslate.Resources.Resources.strNonChiffré
@@ -157,6 +157,8 @@ Partial Public Class frmReprise
             End While
             RefreshDocTotal()
         End If
+        ' Lignes lues, ou en-tête introuvable : le Recordset est refermé dans les deux cas.
+        tRS.Close()
 
     End Sub
 
@@ -236,6 +238,8 @@ Partial Public Class frmReprise
                 tRS.MoveNext()
             End While
         End If
+        ' Lignes lues, ou en-tête introuvable : le Recordset est refermé dans les deux cas.
+        tRS.Close()
     End Sub
 
     Public Sub RefreshDocTotal()
@@ -323,6 +327,7 @@ Partial Public Class frmReprise
         tRS.Open(tReq, ADOcn)
         ' An unknown code opens the picker and stops here, leaving the other fields untouched.
         If tRS.EOF Then
+            tRS.Close()
             SelectClient()
             Exit Sub
         End If

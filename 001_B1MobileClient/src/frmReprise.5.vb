@@ -369,6 +369,7 @@ Partial Public Class frmReprise
             ValideLigne(False, False)
             rs.MoveNext()
         Loop
+        rs.Close()
 
     End Sub
 

@@ -106,6 +106,8 @@ Partial Public Class frmReprise
             If Not Me.TypeDoc = enTypeDoc.Inventaire Then
                 ALI.SubItems(3).Text = Format(Objets.xVal(Me.tPriceBefDi.Text), "0.00 €")
                 ALI.SubItems(4).Text = Me.tDiscPrcnt.Text
+                ALI.SubItems(5).Text = Me.tU_ANCIENNETE.Text
+                ALI.SubItems(6).Text = Me.tU_TX_CALCUL.Text
                 ALI.SubItems(7).Text = Objets.xVal(Me.tU_TX_APPLI.Text).ToString & " %"
                 ALI.SubItems(8).Text = Me.tPrice.Text
                 ALI.SubItems(9).Text = Me.tTotal.Text

@@ -20,16 +20,19 @@ Public Class frmSelCmde
         strSQL &= " ORDER BY DocDate DESC, 1 DESC"
         lvDocs.Items.Clear()
         rs.Open(strSQL, ADOcn)
-        Do While Not rs.EOF
-            liLW = lvDocs.Items.Add(rs.Fields("cDocNum").Value)
-            For Each col As ColumnHeader In lvDocs.Columns
-                If col.Tag = "" Then Continue For
-                If col.Tag = "cDocNum" Then Continue For
-                liLW.SubItems.Add(GetStr(rs.Fields(col.Tag.ToString).Value, False))
-            Next
-            rs.MoveNext()
-        Loop
-        rs.Close()
+        Try
+            Do While Not rs.EOF
+                liLW = lvDocs.Items.Add(rs.Fields("cDocNum").Value)
+                For Each col As ColumnHeader In lvDocs.Columns
+                    If col.Tag = "" Then Continue For
+                    If col.Tag = "cDocNum" Then Continue For
+                    liLW.SubItems.Add(GetStr(rs.Fields(col.Tag.ToString).Value, False))
+                Next
+                rs.MoveNext()
+            Loop
+        Finally
+            rs.Close()
+        End Try
     End Sub
 
     Public Overloads Sub ShowDialog(pCardode As String, pTextBoxRetour As TextBox)
@@ -80,6 +83,7 @@ Public Class frmSelCmde
             f.SetTypeDoc(clsFrmDocBase.enTypeDoc.BC)
             f.LoadDoc(CInt(rs.Fields(0).Value), False)
             f.ShowDialog()
+            f.Dispose()
         End If
         rs.Close()
     End Sub

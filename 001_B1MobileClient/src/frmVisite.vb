@@ -58,7 +58,7 @@ Public Class frmVisite
     ' The placeholder is added first, with code -2. bOk_Click refuses a memo while -2 is selected.
     MemoList.Add(New MemoDest(-2, "<sélectionner un commercial>", ""))
     While Not rs.EOF
-      Dim item As New MemoDest(rs.Fields("SlpCode").Value, rs.Fields("SlpName").Value, rs.Fields("Memo").Value)
+      Dim item As New MemoDest(rs.Fields("SlpCode").Value, rs.Fields("SlpName").Value, GetStr(rs.Fields("Memo").Value, False))
       MemoList.Add(item)
       rs.MoveNext()
     End While
@@ -358,6 +358,7 @@ Public Class frmVisite
     Me.Modifiee = False
     ' The constructor built the grid with no answers, so it is rebuilt here with the saved ones.
     InitQCM(pClgCode)
+    LoadVisite = True
   End Function
 
   Private Sub frmActivites_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -415,6 +416,7 @@ Public Class frmVisite
   Public Function Save() As Boolean
     Dim req As String
     Dim rs As New ADODB.Recordset
+    Dim Garde As Object() = Nothing
 
     AddLog("Sauvegarde en cours ", 3)
 
@@ -456,8 +458,11 @@ Public Class frmVisite
         rs.Close()
       Else
         ' An existing visit is saved by deleting its row and inserting a new one in the same
-        ' transaction. The INSERT below must therefore list every column to keep, because anything
-        ' it omits is lost.
+        ' transaction. The columns that this form does not show are read first and written back
+        ' after the INSERT below.
+        rs = OuvreRequete("SELECT CntctSbjct, Action, Location, Priority, CntctCode, Tel, SlpCode FROM OCLG WHERE ClgCode=?", Me.ClgCode)
+        If Not rs.EOF Then Garde = Enumerable.Range(0, rs.Fields.Count).Select(Function(i) rs.Fields(i).Value).ToArray()
+        rs.Close()
         modB1MobileClient.ExecuteQuery("DELETE FROM OCLG WHERE ClgCode=" & Me.ClgCode.ToString)
         ClgCode = Me.ClgCode
       End If
@@ -544,11 +549,14 @@ Public Class frmVisite
       AddLog("U_NOTES_CLIENTS: " & Objets.StrClean(Me.tbNotesClients.Text, False), 3)
       AddLog("Requete: " & req, 3)
       modB1MobileClient.ExecuteQuery(req)
+      If Garde IsNot Nothing Then OuvreRequete("UPDATE OCLG SET CntctSbjct=?, Action=?, Location=?, Priority=?, CntctCode=?, Tel=?, SlpCode=? WHERE ClgCode=?", Garde.Concat({CObj(ClgCode)}).ToArray())
 
       ' The visit row is committed here, before the questionnaire answers are written. If the
       ' answer step fails, only the answers are rolled back: the OCLG row stays saved and Save
       ' still returns False.
       modB1MobileClient.MySyncQuerying.CommitTrans()
+      ' The visit now exists: a new try after a failed answer step saves it again, not a copy.
+      Me.ClgCode = ClgCode
 
       DirectCast(modB1MobileClient.frmMasterInstance, frmMaster).ReloadListeVisites()
 

@@ -44,6 +44,7 @@ Module modSender
         Dim NomZipSchema As String
         Dim StrPassWord As String = ""
         Dim wSQLConditions As String = ""
+        Dim EnvoiOk As Boolean = False
         Try
             HKACK = LocalGetSetting("B1MC", B1MLogin, "HKACK", False)
             ' When HKACK is not set, HK is sent ahead of the data and is not appended to the key
@@ -118,12 +119,12 @@ Module modSender
 
 
             strSQL = "SELECT T1.ClgCode,T1.LineNum,T1.Answer FROM (IXVINOR_B1M_QCM_ANSWERS T1" +
-                " LEFT JOIN OCLG T2 ON (T2.ClgCode=T1.ClgCode AND (T1.ClgCode>=1000000 OR T2.B1MStatut<>'Ok') AND (T2.SlpCode=" + CLng(SlpCode).ToString() + " OR T2.U_SlpCode=" + CLng(SlpCode).ToString() + ")))"
+                " INNER JOIN OCLG T2 ON (T2.ClgCode=T1.ClgCode AND (T1.ClgCode>=1000000 OR T2.B1MStatut<>'Ok') AND (T2.SlpCode=" + CLng(SlpCode).ToString() + " OR T2.U_SlpCode=" + CLng(SlpCode).ToString() + ")))"
             rs.Open(strSQL, ADOcn)
             adp.Fill(sdMobile, rs, "IXVINOR_B1M_QCM_ANSWERS")
 
             ' The flag is cleared as soon as the table is read, before any upload, so the
-            ' inventory is included only in this batch.
+            ' inventory is included only in this batch; a failed send sets it again.
             If CBool(LocalGetSetting("B1MC", B1MLogin, "EnvoiInventaire", False)) = True Then
                 strSQL = "SELECT * FROM Inventaire"
                 rs.Open(strSQL, ADOcn)
@@ -165,12 +166,14 @@ Module modSender
                 pPrgBar.Maximum = pPrgBar.Minimum + FileSize(TEMP + NomZipData, True) + FileSize(TEMP + NomZipSchema, True)
                 Application.DoEvents()
             End If
-            ' The data goes before the schema, and the notification follows both.
-            FTP.FTPSend(TEMP + NomZipData, FTPDirSend, pPrgBar, False, "", True, Nothing)
+            ' The data goes before the schema, and the notification follows both. If one of them
+            ' fails, the statuses stay as they are and the error reaches the caller.
+            EnvoiOk = FTP.FTPSend(TEMP + NomZipData, FTPDirSend, pPrgBar, False, "", True, Nothing)
             Application.DoEvents()
-            FTP.FTPSend(TEMP + NomZipSchema, FTPDirSend, pPrgBar, False, "", True, Nothing)
+            EnvoiOk = EnvoiOk AndAlso FTP.FTPSend(TEMP + NomZipSchema, FTPDirSend, pPrgBar, False, "", True, Nothing)
             Application.DoEvents()
-            SendServerNotif()
+            EnvoiOk = EnvoiOk AndAlso SendServerNotif()
+            If Not EnvoiOk Then Throw New Exception("L'envoi des données au serveur a échoué : " & FTP.LastErrorMessage)
             ' A resend leaves statuses unchanged. Otherwise only 'Nouveau' and 'Modifié' rows
             ' become 'Envoyé'.
             If pReSend = False Then
@@ -184,6 +187,7 @@ Module modSender
             CType(frmMasterInstance, frmMaster).ReloadListeDemandesRetour()
             CType(frmMasterInstance, frmMaster).ReloadListeVisites()
         Catch ex As Exception
+            If Not EnvoiOk AndAlso sdMobile.Tables("Inventaire") IsNot Nothing Then LocalSaveSetting("B1MC", B1MLogin, "EnvoiInventaire", True)
             Throw
         End Try
 

@@ -8,6 +8,9 @@ Namespace ADODB
         adPropVariant = 138 : adVarNumeric = 139 : adVarChar = 200 : adLongVarChar = 201 : adVarWChar = 202
         adLongVarWChar = 203 : adVarBinary = 204 : adLongVarBinary = 205 : adArray = &H2000
     End Enum
+    Public Enum ObjectStateEnum
+        adStateClosed = 0 : adStateOpen = 1
+    End Enum
     Public Enum CursorLocationEnum
         adUseServer = 2 : adUseClient = 3
     End Enum

@@ -143,6 +143,12 @@ Namespace ADODB
             End Get
         End Property
 
+        Public ReadOnly Property State As Integer
+            Get
+                Return If(Res Is Nothing, ObjectStateEnum.adStateClosed, ObjectStateEnum.adStateOpen)
+            End Get
+        End Property
+
         Public ReadOnly Property RecordCount As Integer
             Get
                 Return Ouvert().Lignes.Count

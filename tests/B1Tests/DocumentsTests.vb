@@ -138,9 +138,21 @@ Public Class DocumentsTests
         Assert.Equal({1.1, 20.0, 20.0, 51.84, 51.84}, Enumerable.Range(0, 5).Select(Function(i) Math.Round(CDbl(rs.Fields(i).Value), 4)).ToArray())
         rs.Close()
         Assert.Equal("RA", Valeur("SELECT TypeReprise FROM ORIN WHERE DocEntry=1000000"))
+        ' Un document sans mode d'accusé (NULL, comme ceux du serveur) se recharge : pas de message d'échec.
+        ExecuteQuery("UPDATE ORIN SET U_IXVINOR_B1M_ARMODE=NULL, U_IXVINOR_B1M_ARVALO=NULL WHERE DocEntry=1000000")
+        Dim Message As String = Nothing
+        Dim Tm As New System.Windows.Forms.Timer With {.Interval = 200}
+        AddHandler Tm.Tick, Sub()
+                                For Each m As Form In Application.OpenForms.OfType(Of ObsaTix.frmMessageBoxOO).ToArray
+                                    Message = m.Text : m.Close()
+                                Next
+                            End Sub
+        Tm.Start()
         Using f As New frmReprise
             f.SetTypeDoc(clsFrmDocBase.enTypeDoc.Avoir)
             f.LoadDoc(1000000)
+            Tm.Stop()
+            Assert.Null(Message)
             Assert.Equal("4501", Ctl(Of TextBox)(f, "tReprCmde").Text)
             Assert.Equal("51,84 €", Ctl(Of TextBox)(f, "tDocTotal").Text)
         End Using
@@ -166,6 +178,8 @@ Public Class DocumentsTests
             Assert.True(f.SaveDoc())
         End Using
         Assert.Equal("RM", Valeur("SELECT TypeReprise FROM OWTR"))
+        ' Sans document d'origine choisi, la colonne reste NULL.
+        Assert.True(IsDBNull(Valeur("SELECT U_IXVINOR_B1M_ORIGDOC FROM OWTR")))
         Assert.Equal("M100", Valeur("SELECT ItemCode FROM WTR1"))
         Assert.Null(Valeur("SELECT ItemCode FROM DemandesRetour"))
     End Sub

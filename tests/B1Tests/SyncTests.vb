@@ -61,6 +61,11 @@ Public Class SyncTests
         ' Seule la commande à transmettre part ; elle passe à 'Envoyé'.
         ExecuteQuery("INSERT INTO ORDR (DocEntry, DocNum, CardCode, B1MStatut, Transmettre, U_IXVINOR_B1M_DATES) VALUES (1000000, -1, 'C0002', 'Nouveau', 'O', '20261215100000')")
         ExecuteQuery("INSERT INTO ORDR (DocEntry, DocNum, CardCode, B1MStatut, Transmettre, U_IXVINOR_B1M_DATES) VALUES (1000001, -1, 'C0001', 'Nouveau', 'N', '20261215110000')")
+        ' Réponses au questionnaire : seules celles d'une visite à envoyer du commercial partent.
+        ExecuteQuery("INSERT INTO OCLG (ClgCode, CardCode, U_SlpCode, B1MStatut) VALUES (900, 'C0001', -1, 'Ok')")
+        ExecuteQuery("INSERT INTO OCLG (ClgCode, CardCode, U_SlpCode, B1MStatut) VALUES (1000005, 'C0001', -1, 'Modifié')")
+        ExecuteQuery("INSERT INTO IXVINOR_B1M_QCM_ANSWERS (ClgCode, LineNum, Answer) VALUES (900, 1, 2)")
+        ExecuteQuery("INSERT INTO IXVINOR_B1M_QCM_ANSWERS (ClgCode, LineNum, Answer) VALUES (1000005, 1, 3)")
         clsSynchroFromExtern.DoSynchro(Login)
         Assert.Equal("Envoyé", Valeur("SELECT B1MStatut FROM ORDR WHERE DocEntry=1000000"))
         Assert.Equal("Nouveau", Valeur("SELECT B1MStatut FROM ORDR WHERE DocEntry=1000001"))
@@ -69,11 +74,27 @@ Public Class SyncTests
         Dim Recu As New DataSet
         Recu.ReadXml(Directory.GetFiles(Etat, "*-DATAS-*.xml").Single())
         Assert.Equal({"1000000"}, Recu.Tables("ORDR").Rows.Cast(Of DataRow).Select(Function(r) r("DocEntry").ToString()).ToArray())
+        Assert.Equal({"1000005"}, Recu.Tables("IXVINOR_B1M_QCM_ANSWERS").Rows.Cast(Of DataRow).Select(Function(r) r("ClgCode").ToString()).ToArray())
 
         ' L'accusé du serveur met la commande à 'Ok' et confirme la HK.
         clsSynchroFromExtern.DoSynchro(Login)
         Assert.Equal("Ok", Valeur("SELECT B1MStatut FROM ORDR WHERE DocEntry=1000000"))
         Assert.True(HKACK)
+    End Sub
+
+    <Fact>
+    Public Sub DoSynchro_EnvoiRefuse_EchoueSansChangerStatutsInventaireNiLogin()
+        ExecuteQuery("INSERT INTO ORDR (DocEntry, DocNum, CardCode, B1MStatut, Transmettre, U_IXVINOR_B1M_DATES) VALUES (1000000, -1, 'C0002', 'Nouveau', 'O', '20261215100000')")
+        ExecuteQuery("INSERT INTO Inventaire (LineNum, ItemCode, Quantity) VALUES (0, 'MT-100', 2)")
+        LocalSaveSetting("B1MC", Login, "EnvoiInventaire", True)
+        ' Serveur injoignable (port fermé), comme une coupure du réseau
+        FTP = New FTPClientHelper(Env("FTP_TEST_HOST", "127.0.0.1") & ":1", Env("FTP_TEST_USER", "b1test"), Env("FTP_TEST_PASSWORD", "b1test"), True, False, TEMP, "/", True)
+        B1MLogin = "autre"
+
+        Assert.ThrowsAny(Of Exception)(Sub() clsSynchroFromExtern.DoSynchro(Login))
+        Assert.Equal("autre", B1MLogin)
+        Assert.Equal("Nouveau", Valeur("SELECT B1MStatut FROM ORDR WHERE DocEntry=1000000"))
+        Assert.True(CBool(LocalGetSetting("B1MC", Login, "EnvoiInventaire", False)))
     End Sub
 
     <Fact>

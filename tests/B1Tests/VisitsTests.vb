@@ -75,15 +75,19 @@ Public Class VisitsTests
 
     <Fact>
     Public Sub VisiteRouverte_GardeSaDateSonHeureEtSesReponses()
-        ExecuteQuery("INSERT INTO OCLG (ClgCode, Recontact, BeginTime, CntctType, CardCode, Details, U_SlpCode, B1MStatut) VALUES (1000003, #11/20/2026#, 930, 1, 'C001', 'Visite', 5, 'Modifié')")
+        ExecuteQuery("INSERT INTO OCLG (ClgCode, Recontact, BeginTime, CntctType, CntctSbjct, Action, Location, Priority, CntctCode, Tel, SlpCode, CardCode, Details, U_SlpCode, B1MStatut) VALUES (1000003, #11/20/2026#, 930, 1, 2, 3, 4, 1, 12, '04 11 22 33 44', 9, 'C001', 'Visite', 5, 'Modifié')")
         ExecuteQuery("INSERT INTO IXVINOR_B1M_QCM_ANSWERS (ClgCode, LineNum, Answer) VALUES (1000003, 2, 1)")
+        ' Un commercial sans mémo (NULL) ne bloque pas l'ouverture de la fiche.
+        ExecuteQuery("INSERT INTO OSLP (SlpCode, SlpName, Active) VALUES (8, 'Marc Petit', 'Y')")
         Using f As New frmVisite
-            f.LoadVisite(1000003)
+            Assert.True(f.LoadVisite(1000003))
             f.Show()
             Ctl(Of TextBox)(f, "Notes").Text = "Modifiée"
             Ctl(Of Button)(f, "bOk").PerformClick()
         End Using
         Assert.Equal("1000003|2026-11-20|930|Modifiée", Ligne("SELECT ClgCode, Format(Recontact,'yyyy-mm-dd'), BeginTime, Notes FROM OCLG"))
+        ' Les colonnes que la fiche n'affiche pas restent celles de la visite.
+        Assert.Equal("2|3|4|1|12|04 11 22 33 44|9", Ligne("SELECT CntctSbjct, Action, Location, Priority, CntctCode, Tel, SlpCode FROM OCLG"))
         Assert.Equal("2|1", Ligne("SELECT LineNum, Answer FROM IXVINOR_B1M_QCM_ANSWERS WHERE ClgCode=1000003"))
     End Sub
 

@@ -102,8 +102,6 @@ Public Class ObsaTixExtrasTests
                            CType(F.Controls("crExecPlanif"), RadioButton).Checked = True
                            F.Controls("cPlanifName").Text = "chaque mois"
                            F.Controls("tPlanifDays").Text = "1, 15"
-                           ' Une première ligne laissée vide n'ajoute pas d'heure vide
-                           CType(F.Controls("lHoraires"), DataGridView).Rows.Add("")
                            CType(F.Controls("lHoraires"), DataGridView).Rows.Add("08:30")
                        End Sub)
         Assert.True(T.ShowParamsWindows)

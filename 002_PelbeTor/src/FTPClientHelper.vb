@@ -1,8 +1,6 @@
 Imports System.Threading
 Imports Utilities.FTP
-Imports System.Runtime.CompilerServices
 Imports System.IO
-Imports System.Net.Sockets
 Imports System.Windows.Forms
 Imports ObsaTix.Objets
 
@@ -160,15 +158,15 @@ Public Class FTPClientHelper
             End If
         Else
             If pUseRename Then
-                Dim FtpTransferertOK As Boolean = cnFTP.Upload(pFichier, pRepDestination & "/" & Fichier & ".sndtmp")
-                If FtpTransferertOK Then
+                Dim FtpTransfertOK As Boolean = cnFTP.Upload(pFichier, pRepDestination & "/" & Fichier & ".sndtmp")
+                If FtpTransfertOK Then
                     If cnFTP.FtpFileExists(pRepDestination & "/" & Fichier) Then
                         cnFTP.FtpDelete(pRepDestination & "/" & Fichier)
                     End If
-                    FtpTransferertOK = cnFTP.FtpRename(pRepDestination & "/" & Fichier & ".sndtmp", pRepDestination & "/" & Fichier, False)
+                    FtpTransfertOK = cnFTP.FtpRename(pRepDestination & "/" & Fichier & ".sndtmp", pRepDestination & "/" & Fichier, False)
                 End If
                 LastErrorMessage = cnFTP.LastErrorMessage
-                Return FtpTransferertOK
+                Return FtpTransfertOK
             Else
                 FTPSend = cnFTP.Upload(pFichier, pRepDestination & "/" & Fichier)
                 LastErrorMessage = cnFTP.LastErrorMessage

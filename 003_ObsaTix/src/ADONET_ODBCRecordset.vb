@@ -77,16 +77,16 @@ Public Class ADONET_ODBCRecordset
 
     Public ReadOnly Property RecordCount As Long
         Get
-            Dim SqlRow As String = MyCmd.CommandText
+            Dim sSql As String = MyCmd.CommandText
             ' Only the exact uppercase text "ORDER BY" is found, and a match at position 0 is
             ' ignored.
-            Dim pos As Integer = SqlRow.IndexOf("ORDER BY")
+            Dim pos As Integer = sSql.IndexOf("ORDER BY")
             ' pos - 1 also drops the character just before ORDER BY. For "SELECT a FROM t ORDER BY
             ' a", pos is 16 and the text kept is "SELECT a FROM t".
-            If pos > 0 Then SqlRow = SqlRow.Substring(0, pos - 1)
+            If pos > 0 Then sSql = sSql.Substring(0, pos - 1)
             ' Runs a separate COUNT query with the command text as a derived table aliased
             ' vRowCount. The open reader is not used.
-            Return CLng(ADONETTools.GetSelect(MyCmd.Connection, "SELECT COUNT(*) FROM (" & SqlRow & ")vRowCount", ""))
+            Return CLng(ADONETTools.GetSelect(MyCmd.Connection, "SELECT COUNT(*) FROM (" & sSql & ")vRowCount", ""))
         End Get
     End Property
 

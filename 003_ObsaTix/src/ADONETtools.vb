@@ -216,22 +216,22 @@ Public Class ADONETTools
     End Function
 
     Public Shared Function GetConnectionStringFromParameters(ByVal pCnxType As Type, ByVal pServer As String, ByVal pLogin As String, ByVal pPassword As String, ByVal pAuthWin As Boolean, Optional ByVal pDB As String = Nothing, Optional ByVal pServerType As en_DataServerTypes = en_DataServerTypes.MSSQL2012) As String
-        Dim CnxStrShortadonet As String = ""
-        Dim CnxStrLongadonet As String = ""
+        Dim CnxStr As String = ""
+        Dim CnxStrDB As String = ""
 
         Select Case pCnxType.FullName
             Case GetType(Data.SqlClient.SqlConnection).FullName
                 ' Windows authentication ignores login and password. Initial Catalog is appended
                 ' whenever pDB is not Nothing, even when it is empty.
                 If pAuthWin = True Then
-                    CnxStrShortadonet = "Integrated Security=SSPI;Data Source=" & pServer
-                    CnxStrLongadonet = "Initial Catalog=" & pDB
+                    CnxStr = "Integrated Security=SSPI;Data Source=" & pServer
+                    CnxStrDB = "Initial Catalog=" & pDB
                 Else
-                    CnxStrShortadonet = "Data Source=" & pServer & ";User ID=" & pLogin & ";Password=" & pPassword
-                    CnxStrLongadonet = "Initial Catalog=" & pDB
+                    CnxStr = "Data Source=" & pServer & ";User ID=" & pLogin & ";Password=" & pPassword
+                    CnxStrDB = "Initial Catalog=" & pDB
                 End If
-                If Not pDB Is Nothing Then CnxStrShortadonet &= ";" & CnxStrLongadonet
-                Return CnxStrShortadonet
+                If Not pDB Is Nothing Then CnxStr &= ";" & CnxStrDB
+                Return CnxStr
 
             Case GetType(Data.Odbc.OdbcConnection).FullName
                 Dim sServer As String = pServer
@@ -244,44 +244,44 @@ Public Class ADONETTools
                 End If
                 Select Case pServerType
                     Case en_DataServerTypes.MSSQL2005
-                        CnxStrShortadonet = "Driver={SQL Server};Server=$[SERVER];Database=$[DB];"
-                        If pAuthWin Then CnxStrShortadonet &= "Trusted_Connection=Yes;" Else CnxStrShortadonet &= "Uid=$[Login];Pwd=$[Password];"
-                        CnxStrShortadonet &= "MARS_Connection=YES;MultipleActiveResultSets=True;"
+                        CnxStr = "Driver={SQL Server};Server=$[SERVER];Database=$[DB];"
+                        If pAuthWin Then CnxStr &= "Trusted_Connection=Yes;" Else CnxStr &= "Uid=$[Login];Pwd=$[Password];"
+                        CnxStr &= "MARS_Connection=YES;MultipleActiveResultSets=True;"
 
                     Case en_DataServerTypes.MSSQL2008
-                        CnxStrShortadonet = "Driver={SQL Server Native Client 10.0};Server=$[SERVER];Database=$[DB];"
-                        If pAuthWin Then CnxStrShortadonet &= "Trusted_Connection=Yes;" Else CnxStrShortadonet &= "Uid=$[Login];Pwd=$[Password];"
-                        CnxStrShortadonet &= "MARS_Connection=YES;MultipleActiveResultSets=True;"
+                        CnxStr = "Driver={SQL Server Native Client 10.0};Server=$[SERVER];Database=$[DB];"
+                        If pAuthWin Then CnxStr &= "Trusted_Connection=Yes;" Else CnxStr &= "Uid=$[Login];Pwd=$[Password];"
+                        CnxStr &= "MARS_Connection=YES;MultipleActiveResultSets=True;"
 
                     Case en_DataServerTypes.MSSQL2012, en_DataServerTypes.MSSQL2014, en_DataServerTypes.MSSQL2016, en_DataServerTypes.MSSQL2017, en_DataServerTypes.MSSQL2019
-                        CnxStrShortadonet = "Driver={SQL Server Native Client 11.0};Server=$[SERVER];Database=$[DB];"
-                        If pAuthWin Then CnxStrShortadonet &= "Trusted_Connection=Yes;" Else CnxStrShortadonet &= "Uid=$[Login];Pwd=$[Password];"
-                        CnxStrShortadonet &= "MARS_Connection=YES;MultipleActiveResultSets=True;"
+                        CnxStr = "Driver={SQL Server Native Client 11.0};Server=$[SERVER];Database=$[DB];"
+                        If pAuthWin Then CnxStr &= "Trusted_Connection=Yes;" Else CnxStr &= "Uid=$[Login];Pwd=$[Password];"
+                        CnxStr &= "MARS_Connection=YES;MultipleActiveResultSets=True;"
 
                     Case en_DataServerTypes.HANADB
                         ' ODBC drivers are registered separately for 32-bit and 64-bit processes,
                         ' so the driver name has to match the process bitness.
                         If Objets.Is64BitProcess Then
-                            CnxStrShortadonet = "DRIVER={HDBODBC};UID=$[Login];PWD=$[Password];SERVERNODE=$[SERVER]"
+                            CnxStr = "DRIVER={HDBODBC};UID=$[Login];PWD=$[Password];SERVERNODE=$[SERVER]"
                         Else
-                            CnxStrShortadonet = "DRIVER={HDBODBC32};UID=$[Login];PWD=$[Password];SERVERNODE=$[SERVER]"
+                            CnxStr = "DRIVER={HDBODBC32};UID=$[Login];PWD=$[Password];SERVERNODE=$[SERVER]"
                         End If
-                        CnxStrLongadonet = "DATABASE=$[DB]"
+                        CnxStrDB = "DATABASE=$[DB]"
 
                     Case Else
                         Throw New Exception("ADOTools.GetConnectionStringFromParameters : Le type de serveur '" & pServerType.ToString & "'n'est pas géré.")
                 End Select
 
-                CnxStrShortadonet = CnxStrShortadonet.Replace("$[SERVER]", sServer)
+                CnxStr = CnxStr.Replace("$[SERVER]", sServer)
                 If Not String.IsNullOrEmpty(sDB) Then
                     ' The DB part is appended only for a non-empty name. For HANA with node h,
                     ' login u and DB S, the result is
                     ' "DRIVER={HDBODBC};UID=u;PWD=p;SERVERNODE=h;DATABASE=S".
-                    CnxStrShortadonet = (CnxStrShortadonet & ";" & CnxStrLongadonet).Replace("$[DB]", sDB)
+                    CnxStr = (CnxStr & ";" & CnxStrDB).Replace("$[DB]", sDB)
                 End If
                 ' With Windows authentication, login and password are never inserted.
-                If Not pAuthWin Then CnxStrShortadonet = CnxStrShortadonet.Replace("$[Login]", pLogin).Replace("$[Password]", pPassword)
-                Return CnxStrShortadonet
+                If Not pAuthWin Then CnxStr = CnxStr.Replace("$[Login]", pLogin).Replace("$[Password]", pPassword)
+                Return CnxStr
 
             Case Else
                 Throw New Exception("ADONETTools.GetConnectionStringFromParameters : Le type de connexion '" & pCnxType.ToString & "'n'est pas géré !")
@@ -291,8 +291,7 @@ Public Class ADONETTools
 
     Public Shared Function CreateADONETCnx(ByVal pCnxType As Type, ByVal pServer As String, ByVal pLogin As String, ByVal pPassword As String, ByVal pAuthWin As Boolean, Optional ByVal pDB As String = Nothing, Optional ByVal pServerType As en_DataServerTypes = en_DataServerTypes.MSSQL2012
         ) As IDbConnection
-        Dim CnxStrShortadonet As String = GetConnectionStringFromParameters(pCnxType, pServer, pLogin, pPassword, pAuthWin, pDB, pServerType)
-        Return CreateADONETCnx(pCnxType, CnxStrShortadonet)
+        Return CreateADONETCnx(pCnxType, GetConnectionStringFromParameters(pCnxType, pServer, pLogin, pPassword, pAuthWin, pDB, pServerType))
     End Function
     Public Shared Function CreateADONETCnx(ByVal pCnxType As Type, ByVal pCnxString As String) As IDbConnection
         ' pCnxType needs a constructor that takes the connection string. The connection is
@@ -684,8 +683,8 @@ Public Class ADONETTools
         Dim LesChamps As String, NumChamp As Integer
         Dim NbEnreg As Long = 0
         Dim InsertionAllreadyStarted As Boolean
-        Dim Nombrechamps As Integer
-        Dim UseAccessVirguleSeparator As Boolean
+        Dim DernierChamp As Integer
+        Dim blAccessCompatible As Boolean
         Dim Loop_Error_Count As Integer = 0
         Dim req As String
         Dim SourceTable As String = pNomTable.Trim
@@ -711,9 +710,9 @@ Public Class ADONETTools
         tb = New ADONET_ODBCRecordset
         CreateTableSql = "SELECT * FROM " & SourceTable & WhereFilter
         tb.Open(CreateTableSql, ADOsource, Nothing)
-        Nombrechamps = tb.Fields.Count - 1
+        DernierChamp = tb.Fields.Count - 1
 
-        UseAccessVirguleSeparator = ModeCompatibilite = "Access"
+        blAccessCompatible = ModeCompatibilite = "Access"
 
         'SI PAS D'AJOUT
         If Not pAppend Then
@@ -738,7 +737,7 @@ Public Class ADONETTools
 
                 LesChamps = ""
                 'CREATION DE LA TABLE (TABLE LOCALISEE)
-                For NumChamp = 0 To Nombrechamps
+                For NumChamp = 0 To DernierChamp
                     NomChamp = CleanNomChamp(tb.Fields(NumChamp).Name)
                     If NomChamp.Length > 0 Then
                         If Not pDoNotUseBrackets Then
@@ -776,7 +775,7 @@ Public Class ADONETTools
             ListeFieldsInsert.Remove(0, ListeFieldsInsert.Length)
             ListeFieldsInsert.Append(") VALUES (")
             'On rempli la chaine VALUES
-            For NumChamp = 0 To Nombrechamps
+            For NumChamp = 0 To DernierChamp
                 ' Binary fields are left out of both the column list and the VALUES
                 ' list, which keeps the two lists aligned. CREATE TABLE still declares those
                 ' columns, so in the destination they keep their default.
@@ -814,7 +813,7 @@ Public Class ADONETTools
                         ElseIf TypeChamp.Contains("DATE") Then
                             If IsDBNull(objVal) Then
                                 ListeFieldsInsert.Append("NULL,")
-                            ElseIf UseAccessVirguleSeparator Then
+                            ElseIf blAccessCompatible Then
                                 ListeFieldsInsert.Append("#")
                                 ListeFieldsInsert.Append(Format(objVal, "MM/dd/yyyy"))
                                 ListeFieldsInsert.Append("#,")
@@ -935,9 +934,7 @@ CouldNotCopy:
     ''' Runs on the calling thread, so the status is final when this returns.
     ''' </summary>
     Public Shared Sub Background_Execute(ByRef ADOdestination As Data.Odbc.OdbcConnection, ReqSql As String)
-        Dim dest As Data.Odbc.OdbcConnection = ADOdestination
-        Proc_Background_Execute(dest, ReqSql)
-        ADOdestination = dest
+        Proc_Background_Execute(ADOdestination, ReqSql)
     End Sub
 
 

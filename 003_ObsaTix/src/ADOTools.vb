@@ -1,6 +1,5 @@
 Imports ADODB
 Imports System.Threading
-Imports System.Threading.Thread
 
 ''' <summary>
 ''' Shared helpers over an open ADODB connection. Most checks choose their catalog query from
@@ -243,7 +242,7 @@ Public Class ADOTools
                 newStatement.Command.CommandTimeout = ptimeOut
 
                 If Not pParams Is Nothing Then
-                    ObjetS.CopyCol(pParams, newStatement.params)
+                    Objets.CopyCol(pParams, newStatement.params)
                 End If
 
                 _PreparedStatement.Add(pStatementName, newStatement)
@@ -420,7 +419,7 @@ Public Class ADOTools
             Case ADOTools.en_DataServerTypes.HANADB
 
                 ' The HANA ODBC driver name depends on the bitness of the running process.
-                If ObjetS.Is64BitProcess Then
+                If Objets.Is64BitProcess Then
                     StrCnx = "DRIVER={HDBODBC};UID=$[Login];PWD=$[Password];SERVERNODE=$[SERVER]"
                 Else
                     StrCnx = "DRIVER={HDBODBC32};UID=$[Login];PWD=$[Password];SERVERNODE=$[SERVER]"
@@ -574,11 +573,11 @@ Public Class ADOTools
         Dim rs As New ADODB.Recordset
         Select Case pServerType
             Case ADOTools.en_DataServerTypes.HANADB
-                rs.Open("SELECT 1 FROM ""SYS"".""SCHEMAS"" WHERE ""SCHEMA_NAME"" = '" & ObjetS.StrClean(pDataBaseName, False) & "'", pADOcn)
+                rs.Open("SELECT 1 FROM ""SYS"".""SCHEMAS"" WHERE ""SCHEMA_NAME"" = '" & Objets.StrClean(pDataBaseName, False) & "'", pADOcn)
             Case ADOTools.en_DataServerTypes.MySQL
-                rs.Open("SELECT 1 FROM `information_schema`.`SCHEMATA` WHERE `SCHEMA_NAME` = '" & ObjetS.StrClean(pDataBaseName, False) & "'", pADOcn)
+                rs.Open("SELECT 1 FROM `information_schema`.`SCHEMATA` WHERE `SCHEMA_NAME` = '" & Objets.StrClean(pDataBaseName, False) & "'", pADOcn)
             Case Else
-                rs.Open("SELECT 1 FROM ""sys"".""databases"" WHERE ""name"" = '" & ObjetS.StrClean(pDataBaseName, False) & "'", pADOcn)
+                rs.Open("SELECT 1 FROM ""sys"".""databases"" WHERE ""name"" = '" & Objets.StrClean(pDataBaseName, False) & "'", pADOcn)
         End Select
 
         DataBaseExists = Not rs.EOF
@@ -594,9 +593,9 @@ Public Class ADOTools
     Public Shared Sub CreateDataBase(ByRef pADOcn As ADODB.Connection, pDataBaseName As String, Optional pIsHANA As Boolean = False, Optional pCollation As String = "")
 
         If pIsHANA Then
-            pADOcn.Execute("CREATE SCHEMA """ & ObjetS.StrClean(pDataBaseName, False) & """")
+            pADOcn.Execute("CREATE SCHEMA """ & Objets.StrClean(pDataBaseName, False) & """")
         Else
-            Dim Ret As String = "CREATE DATABASE """ & ObjetS.StrClean(pDataBaseName, False) & """"
+            Dim Ret As String = "CREATE DATABASE """ & Objets.StrClean(pDataBaseName, False) & """"
             ' pCollation is appended unquoted and must be a collation name the server accepts.
             If pCollation <> "" Then
                 Ret = Ret & " COLLATE " & pCollation
@@ -762,13 +761,13 @@ Public Class ADOTools
         Dim sReqSql As String = ""
         Select Case pServerType
             Case ADOTools.en_DataServerTypes.HANADB
-                sReqSql = "SELECT 1 FROM ""SYS"".""TABLES"" WHERE ""SCHEMA_NAME"" = '" & ObjetS.StrClean(pDataBaseName, False) & "' AND ""TABLE_NAME"" = '" & ObjetS.StrClean(pTableName, False) & "'"
+                sReqSql = "SELECT 1 FROM ""SYS"".""TABLES"" WHERE ""SCHEMA_NAME"" = '" & Objets.StrClean(pDataBaseName, False) & "' AND ""TABLE_NAME"" = '" & Objets.StrClean(pTableName, False) & "'"
                 rs.Open(sReqSql, pADOcn)
             Case ADOTools.en_DataServerTypes.MySQL
-                sReqSql = "SELECT 1 FROM `information_schema`.`TABLES` WHERE TABLE_SCHEMA = '" & ObjetS.StrClean(pDataBaseName, False) & "' AND TABLE_NAME='" & ObjetS.StrClean(pTableName, False) & "'"
+                sReqSql = "SELECT 1 FROM `information_schema`.`TABLES` WHERE TABLE_SCHEMA = '" & Objets.StrClean(pDataBaseName, False) & "' AND TABLE_NAME='" & Objets.StrClean(pTableName, False) & "'"
                 rs.Open(sReqSql, pADOcn)
             Case Else
-                rs.Open("SELECT 1 FROM """ & ObjetS.StrClean(pDataBaseName, False) & """.""sys"".""tables"" WHERE ""name"" = '" & ObjetS.StrClean(pTableName, False) & "'", pADOcn)
+                rs.Open("SELECT 1 FROM """ & Objets.StrClean(pDataBaseName, False) & """.""sys"".""tables"" WHERE ""name"" = '" & Objets.StrClean(pTableName, False) & "'", pADOcn)
         End Select
 
         TableExists = Not rs.EOF
@@ -826,12 +825,12 @@ Public Class ADOTools
 
         Select Case pServerType
             Case ADOTools.en_DataServerTypes.HANADB
-                rs.Open("SELECT 1 FROM PUBLIC.TABLE_COLUMNS WHERE SCHEMA_NAME='" & ObjetS.StrClean(pDataBaseName, False) & "' AND TABLE_NAME='" & ObjetS.StrClean(pTableName, False) & "' AND COLUMN_NAME='" & ObjetS.StrClean(pColumnName, False) & "'", pADOcn)
+                rs.Open("SELECT 1 FROM PUBLIC.TABLE_COLUMNS WHERE SCHEMA_NAME='" & Objets.StrClean(pDataBaseName, False) & "' AND TABLE_NAME='" & Objets.StrClean(pTableName, False) & "' AND COLUMN_NAME='" & Objets.StrClean(pColumnName, False) & "'", pADOcn)
                 ColumnExists = Not rs.EOF
                 rs.Close()
 
             Case ADOTools.en_DataServerTypes.MySQL
-                rs.Open("SELECT 1 FROM `information_schema`.`COLUMNS` C WHERE TABLE_NAME = '" & ObjetS.StrClean(pTableName, False) & "' AND COLUMN_NAME = '" & ObjetS.StrClean(pColumnName, False) & "' AND TABLE_SCHEMA = '" & ObjetS.StrClean(pDataBaseName, False) & "'", pADOcn)
+                rs.Open("SELECT 1 FROM `information_schema`.`COLUMNS` C WHERE TABLE_NAME = '" & Objets.StrClean(pTableName, False) & "' AND COLUMN_NAME = '" & Objets.StrClean(pColumnName, False) & "' AND TABLE_SCHEMA = '" & Objets.StrClean(pDataBaseName, False) & "'", pADOcn)
                 ColumnExists = Not rs.EOF
                 rs.Close()
 
@@ -841,7 +840,7 @@ Public Class ADOTools
                 rs.Close()
 
             Case Else
-                rs.Open("SELECT 1 FROM """ & ObjetS.StrClean(pDataBaseName, False) & """.""sys"".""columns"" WHERE OBJECT_NAME(""object_id"") = '" & ObjetS.StrClean(pTableName, False) & "' AND ""name"" = '" & ObjetS.StrClean(pColumnName, False) & "'", pADOcn)
+                rs.Open("SELECT 1 FROM """ & Objets.StrClean(pDataBaseName, False) & """.""sys"".""columns"" WHERE OBJECT_NAME(""object_id"") = '" & Objets.StrClean(pTableName, False) & "' AND ""name"" = '" & Objets.StrClean(pColumnName, False) & "'", pADOcn)
                 ColumnExists = Not rs.EOF
                 rs.Close()
 
@@ -866,12 +865,12 @@ Public Class ADOTools
 
         Select Case pServerType
             Case ADOTools.en_DataServerTypes.HANADB
-                rs.Open("SELECT CASE WHEN ""IS_NULLABLE"" = 'TRUE' THEN 1 ELSE 0 END FROM PUBLIC.TABLE_COLUMNS WHERE SCHEMA_NAME='" & ObjetS.StrClean(pDataBaseName, False) & "' AND TABLE_NAME='" & ObjetS.StrClean(pTableName, False) & "' AND COLUMN_NAME='" & ObjetS.StrClean(pColumnName, False) & "'", pADOcn)
+                rs.Open("SELECT CASE WHEN ""IS_NULLABLE"" = 'TRUE' THEN 1 ELSE 0 END FROM PUBLIC.TABLE_COLUMNS WHERE SCHEMA_NAME='" & Objets.StrClean(pDataBaseName, False) & "' AND TABLE_NAME='" & Objets.StrClean(pTableName, False) & "' AND COLUMN_NAME='" & Objets.StrClean(pColumnName, False) & "'", pADOcn)
             Case ADOTools.en_DataServerTypes.MySQL
-                rs.Open("SELECT CASE WHEN IS_NULLABLE = 'YES' THEN 1 ELSE 0 END FROM `information_schema`.`COLUMNS` C WHERE TABLE_SCHEMA = '" & ObjetS.StrClean(pDataBaseName, False) & "' AND TABLE_NAME = '" & ObjetS.StrClean(pTableName, False) & "' AND COLUMN_NAME = '" & ObjetS.StrClean(pColumnName, False) & "'", pADOcn)
+                rs.Open("SELECT CASE WHEN IS_NULLABLE = 'YES' THEN 1 ELSE 0 END FROM `information_schema`.`COLUMNS` C WHERE TABLE_SCHEMA = '" & Objets.StrClean(pDataBaseName, False) & "' AND TABLE_NAME = '" & Objets.StrClean(pTableName, False) & "' AND COLUMN_NAME = '" & Objets.StrClean(pColumnName, False) & "'", pADOcn)
             Case Else
                 'ON NE GERE QUE LES TYPES SPECIFIQUES POUR LE MOMENT
-                rs.Open("SELECT is_nullable FROM " & QuoteName(pDataBaseName, """", """") & ".""sys"".""columns"" WHERE OBJECT_NAME(""object_id"") = '" & ObjetS.StrClean(pTableName, False) & "' AND ""name"" = '" & ObjetS.StrClean(pColumnName, False) & "'", pADOcn)
+                rs.Open("SELECT is_nullable FROM " & QuoteName(pDataBaseName, """", """") & ".""sys"".""columns"" WHERE OBJECT_NAME(""object_id"") = '" & Objets.StrClean(pTableName, False) & "' AND ""name"" = '" & Objets.StrClean(pColumnName, False) & "'", pADOcn)
         End Select
 
         'OBLIGATION DE TESTER AINSI DU FAIT QUE LE COMPARATEUR DE QUERY AS BOOLEAN RENVOIE 
@@ -899,17 +898,17 @@ Public Class ADOTools
 
         Select Case pServerType
             Case ADOTools.en_DataServerTypes.HANADB
-                rs.Open("SELECT COALESCE(""LENGTH"", 0) FROM PUBLIC.TABLE_COLUMNS WHERE SCHEMA_NAME='" & ObjetS.StrClean(pDataBaseName, False) & "' AND TABLE_NAME='" & ObjetS.StrClean(pTableName, False) & "' AND COLUMN_NAME='" & ObjetS.StrClean(pColumnName, False) & "'", pADOcn)
+                rs.Open("SELECT COALESCE(""LENGTH"", 0) FROM PUBLIC.TABLE_COLUMNS WHERE SCHEMA_NAME='" & Objets.StrClean(pDataBaseName, False) & "' AND TABLE_NAME='" & Objets.StrClean(pTableName, False) & "' AND COLUMN_NAME='" & Objets.StrClean(pColumnName, False) & "'", pADOcn)
             Case ADOTools.en_DataServerTypes.MySQL
-                rs.Open("SELECT COALESCE(CHARACTER_MAXIMUM_LENGTH, COALESCE(NUMERIC_PRECISION, 0)) FROM `information_schema`.`COLUMNS` C WHERE TABLE_SCHEMA = '" & ObjetS.StrClean(pDataBaseName, False) & "' AND TABLE_NAME = '" & ObjetS.StrClean(pTableName, False) & "' AND COLUMN_NAME = '" & ObjetS.StrClean(pColumnName, False) & "'", pADOcn)
+                rs.Open("SELECT COALESCE(CHARACTER_MAXIMUM_LENGTH, COALESCE(NUMERIC_PRECISION, 0)) FROM `information_schema`.`COLUMNS` C WHERE TABLE_SCHEMA = '" & Objets.StrClean(pDataBaseName, False) & "' AND TABLE_NAME = '" & Objets.StrClean(pTableName, False) & "' AND COLUMN_NAME = '" & Objets.StrClean(pColumnName, False) & "'", pADOcn)
             Case Else
                 'ON NE GERE PAR LES TYPES SPECIFIQUES POUR LE MOMENT
-                rs.Open("select prec from " & QuoteName(pDataBaseName, """", """") & ".""sys"".""syscolumns"" where OBJECT_NAME (id) = '" & ObjetS.StrClean(pTableName, False) & "' AND  ""name"" = '" & ObjetS.StrClean(pColumnName, False) & "'", pADOcn)
+                rs.Open("select prec from " & QuoteName(pDataBaseName, """", """") & ".""sys"".""syscolumns"" where OBJECT_NAME (id) = '" & Objets.StrClean(pTableName, False) & "' AND  ""name"" = '" & Objets.StrClean(pColumnName, False) & "'", pADOcn)
 
                 If rs.Fields(0).Value Is DBNull.Value Then
                     'les currency semblent renseigner la valeur précision (4, dans l'exemple) sous SQLServer2008.  (Bug?)
                     rs.Close()
-                    rs.Open("SELECT COALESCE(max_length, 0) FROM " & QuoteName(pDataBaseName, """", """") & ".""sys"".""columns"" WHERE OBJECT_NAME(""object_id"") = '" & ObjetS.StrClean(pTableName, False) & "' AND ""name"" = '" & ObjetS.StrClean(pColumnName, False) & "'", pADOcn)
+                    rs.Open("SELECT COALESCE(max_length, 0) FROM " & QuoteName(pDataBaseName, """", """") & ".""sys"".""columns"" WHERE OBJECT_NAME(""object_id"") = '" & Objets.StrClean(pTableName, False) & "' AND ""name"" = '" & Objets.StrClean(pColumnName, False) & "'", pADOcn)
                 End If
 
         End Select
@@ -934,9 +933,9 @@ Public Class ADOTools
         ' DEFAULT AS IDENTITY are found. On SQL Server, object_id() resolves the table name in the
         ' connection's current database.
         If pIsHANA Then
-            rs = pADOcn.Execute("SELECT ""COLUMN_NAME"" from ""SYS"".""COLUMNS"" WHERE ""SCHEMA_NAME"" = '" & ObjetS.StrClean(pDataBaseName, False) & "' AND ""TABLE_NAME"" = '" & ObjetS.StrClean(pTableName, False) & "' AND ""GENERATION_TYPE"" = 'BY DEFAULT AS IDENTITY'")
+            rs = pADOcn.Execute("SELECT ""COLUMN_NAME"" from ""SYS"".""COLUMNS"" WHERE ""SCHEMA_NAME"" = '" & Objets.StrClean(pDataBaseName, False) & "' AND ""TABLE_NAME"" = '" & Objets.StrClean(pTableName, False) & "' AND ""GENERATION_TYPE"" = 'BY DEFAULT AS IDENTITY'")
         Else
-            rs = pADOcn.Execute("select name from """ & ObjetS.StrClean(pDataBaseName, False) & """.""sys"".""columns"" where ""object_id"" = object_id('" & ObjetS.StrClean(pTableName, False) & "') and ""is_identity"" = 1")
+            rs = pADOcn.Execute("select name from """ & Objets.StrClean(pDataBaseName, False) & """.""sys"".""columns"" where ""object_id"" = object_id('" & Objets.StrClean(pTableName, False) & "') and ""is_identity"" = 1")
         End If
 
         If rs.EOF Then
@@ -968,7 +967,7 @@ Public Class ADOTools
         ' HANADB.
         Select Case pServerType
             Case ADOTools.en_DataServerTypes.HANADB
-                rs.Open("SELECT 1 FROM ""SYS"".""TABLES"" WHERE ""SCHEMA_NAME"" = '" & ObjetS.StrClean(pDataBaseName, False) & "' AND ""IS_USER_DEFINED_TYPE"" = 'TRUE' AND ""TABLE_NAME"" = '" & ObjetS.StrClean(pTypeName, False) & "'", pADOCn)
+                rs.Open("SELECT 1 FROM ""SYS"".""TABLES"" WHERE ""SCHEMA_NAME"" = '" & Objets.StrClean(pDataBaseName, False) & "' AND ""IS_USER_DEFINED_TYPE"" = 'TRUE' AND ""TABLE_NAME"" = '" & Objets.StrClean(pTypeName, False) & "'", pADOCn)
             Case Else
                 Throw New Exception("ADOTools.TypeExists : Le type de serveur '" & pServerType.ToString & "' n'est pas géré.")
         End Select
@@ -996,11 +995,11 @@ Public Class ADOTools
 
         Select Case pServerType
             Case ADOTools.en_DataServerTypes.HANADB
-                rs.Open("SELECT 1 FROM ""SYS"".""PROCEDURES"" WHERE ""SCHEMA_NAME"" = '" & ObjetS.StrClean(pDataBaseName, False) & "' AND ""PROCEDURE_NAME"" = '" & ObjetS.StrClean(pProcedureName, False) & "'", pADOCn)
+                rs.Open("SELECT 1 FROM ""SYS"".""PROCEDURES"" WHERE ""SCHEMA_NAME"" = '" & Objets.StrClean(pDataBaseName, False) & "' AND ""PROCEDURE_NAME"" = '" & Objets.StrClean(pProcedureName, False) & "'", pADOCn)
             Case ADOTools.en_DataServerTypes.MySQL
-                rs.Open("SELECT 1 FROM `information_schema`.`PARAMETERS` WHERE `ROUTINE_TYPE` = 'PROCEDURE' AND `SPECIFIC_SCHEMA` = '" & ObjetS.StrClean(pDataBaseName, False) & "' AND `SPECIFIC_NAME` = '" & ObjetS.StrClean(pProcedureName, False) & "'", pADOCn)
+                rs.Open("SELECT 1 FROM `information_schema`.`PARAMETERS` WHERE `ROUTINE_TYPE` = 'PROCEDURE' AND `SPECIFIC_SCHEMA` = '" & Objets.StrClean(pDataBaseName, False) & "' AND `SPECIFIC_NAME` = '" & Objets.StrClean(pProcedureName, False) & "'", pADOCn)
             Case Else
-                rs.Open("SELECT 1 FROM """ & ObjetS.StrClean(pDataBaseName, False) & """.""sys"".""procedures"" WHERE ""name"" = '" & ObjetS.StrClean(pProcedureName, False) & "'", pADOCn)
+                rs.Open("SELECT 1 FROM """ & Objets.StrClean(pDataBaseName, False) & """.""sys"".""procedures"" WHERE ""name"" = '" & Objets.StrClean(pProcedureName, False) & "'", pADOCn)
         End Select
 
         ProcedureExists = Not rs.EOF
@@ -1022,14 +1021,14 @@ Public Class ADOTools
         Dim rs As New ADODB.Recordset
         Select Case pServerType
             Case ADOTools.en_DataServerTypes.HANADB
-                rs.Open("SELECT ""PARAMETER_NAME"" FROM ""SYS"".""PROCEDURE_PARAMETERS"" WHERE ""SCHEMA_NAME"" = '" & ObjetS.StrClean(pDataBaseName, False) & "' AND ""PROCEDURE_NAME"" = '" & ObjetS.StrClean(pProcedureName, False) & "' AND ""PARAMETER_TYPE"" = 'IN'", pADOCn)
+                rs.Open("SELECT ""PARAMETER_NAME"" FROM ""SYS"".""PROCEDURE_PARAMETERS"" WHERE ""SCHEMA_NAME"" = '" & Objets.StrClean(pDataBaseName, False) & "' AND ""PROCEDURE_NAME"" = '" & Objets.StrClean(pProcedureName, False) & "' AND ""PARAMETER_TYPE"" = 'IN'", pADOCn)
             Case ADOTools.en_DataServerTypes.MySQL
                 Throw New Exception("ADOTools.GetParametersOfProcedure : Le type de serveur '" & pServerType.ToString & "' n'est pas géré.")
             Case Else
                 ' SQL Server names lose their first character and are upper-cased, so
                 ' "@CodeClient" comes back as "CODECLIENT". HANA names are returned as stored, and
                 ' only IN parameters are listed.
-                rs.Open("SELECT RIGHT(UPPER(p.name), LEN(p.name) - 1) AS ""name"" FROM """ & ObjetS.StrClean(pDataBaseName, False) & """.""sys"".""parameters"" p INNER JOIN """ & ObjetS.StrClean(pDataBaseName, False) & """.""sys"".""procedures"" pr ON pr.object_id = p.object_id WHERE pr.""name"" = '" & ObjetS.StrClean(pProcedureName, False) & "'", pADOCn)
+                rs.Open("SELECT RIGHT(UPPER(p.name), LEN(p.name) - 1) AS ""name"" FROM """ & Objets.StrClean(pDataBaseName, False) & """.""sys"".""parameters"" p INNER JOIN """ & Objets.StrClean(pDataBaseName, False) & """.""sys"".""procedures"" pr ON pr.object_id = p.object_id WHERE pr.""name"" = '" & Objets.StrClean(pProcedureName, False) & "'", pADOCn)
         End Select
 
 
@@ -1057,13 +1056,13 @@ Public Class ADOTools
         Dim rs As New ADODB.Recordset
         Select Case pServerType
             Case ADOTools.en_DataServerTypes.HANADB
-                rs.Open("SELECT ""PARAMETER_NAME"" FROM ""SYS"".""FUNCTION_PARAMETERS"" WHERE ""SCHEMA_NAME"" = '" & ObjetS.StrClean(pDataBaseName, False) & "' AND ""FUNCTION_NAME"" = '" & ObjetS.StrClean(pFunctionName, False) & "' AND ""PARAMETER_TYPE"" = 'IN'", pADOCn)
+                rs.Open("SELECT ""PARAMETER_NAME"" FROM ""SYS"".""FUNCTION_PARAMETERS"" WHERE ""SCHEMA_NAME"" = '" & Objets.StrClean(pDataBaseName, False) & "' AND ""FUNCTION_NAME"" = '" & Objets.StrClean(pFunctionName, False) & "' AND ""PARAMETER_TYPE"" = 'IN'", pADOCn)
             Case ADOTools.en_DataServerTypes.MySQL
                 Throw New Exception("ADOTools.GetParametersOfFunction : Le type de serveur '" & pServerType.ToString & "' n'est pas géré.")
             Case Else
                 ' Same naming rule as GetParametersOfProcedure, over the function object types FN,
                 ' IF, TF, FS and FT.
-                rs.Open("SELECT RIGHT(UPPER(p.""name""), LEN(p.""name"") - 1) AS ""name"" FROM """ & ObjetS.StrClean(pDataBaseName, False) & """.""sys"".""parameters"" p INNER JOIN """ & ObjetS.StrClean(pDataBaseName, False) & """.""sys"".""objects"" o ON o.""object_id"" = p.""object_id"" WHERE o.""type"" IN (N'FN', N'IF', N'TF', N'FS', N'FT') AND o.""name"" = '" & ObjetS.StrClean(pFunctionName, False) & "'", pADOCn)
+                rs.Open("SELECT RIGHT(UPPER(p.""name""), LEN(p.""name"") - 1) AS ""name"" FROM """ & Objets.StrClean(pDataBaseName, False) & """.""sys"".""parameters"" p INNER JOIN """ & Objets.StrClean(pDataBaseName, False) & """.""sys"".""objects"" o ON o.""object_id"" = p.""object_id"" WHERE o.""type"" IN (N'FN', N'IF', N'TF', N'FS', N'FT') AND o.""name"" = '" & Objets.StrClean(pFunctionName, False) & "'", pADOCn)
         End Select
 
 
@@ -1088,13 +1087,13 @@ Public Class ADOTools
         Dim sReqSql As String = ""
         Select Case pServerType
             Case ADOTools.en_DataServerTypes.HANADB
-                sReqSql = "DROP PROCEDURE """ & ObjetS.StrClean(pDataBaseName, False) & """.""" & ObjetS.StrClean(pProcedureName, False) & """"
+                sReqSql = "DROP PROCEDURE """ & Objets.StrClean(pDataBaseName, False) & """.""" & Objets.StrClean(pProcedureName, False) & """"
             Case ADOTools.en_DataServerTypes.MySQL
-                sReqSql = "DROP PROCEDURE `" & ObjetS.StrClean(pDataBaseName, False) & "`.`" & ObjetS.StrClean(pProcedureName, False) & "`"
+                sReqSql = "DROP PROCEDURE `" & Objets.StrClean(pDataBaseName, False) & "`.`" & Objets.StrClean(pProcedureName, False) & "`"
             Case Else
                 ' On SQL Server the name is not qualified, so the procedure is dropped from the
                 ' connection's current database; pDataBaseName is used only on HANA and MySQL.
-                sReqSql = "DROP PROCEDURE """ & ObjetS.StrClean(pProcedureName, False) & """"
+                sReqSql = "DROP PROCEDURE """ & Objets.StrClean(pProcedureName, False) & """"
         End Select
 
         pADOCn.Execute(sReqSql)
@@ -1118,11 +1117,11 @@ Public Class ADOTools
 
         Select Case pServerType
             Case ADOTools.en_DataServerTypes.HANADB
-                rs.Open("SELECT 1 FROM ""SYS"".""FUNCTIONS"" WHERE ""SCHEMA_NAME"" = '" & ObjetS.StrClean(pDataBaseName, False) & "' AND ""FUNCTION_NAME"" = '" & ObjetS.StrClean(pFunctionName, False) & "'", pADOCn)
+                rs.Open("SELECT 1 FROM ""SYS"".""FUNCTIONS"" WHERE ""SCHEMA_NAME"" = '" & Objets.StrClean(pDataBaseName, False) & "' AND ""FUNCTION_NAME"" = '" & Objets.StrClean(pFunctionName, False) & "'", pADOCn)
             Case ADOTools.en_DataServerTypes.MySQL
-                rs.Open("SELECT 1 FROM `information_schema`.`ROUTINES` WHERE `ROUTINE_TYPE` = 'FUNCTION' AND `SPECIFIC_SCHEMA` = '" & ObjetS.StrClean(pDataBaseName, False) & "' AND `SPECIFIC_NAME` = '" & ObjetS.StrClean(pFunctionName, False) & "'", pADOCn)
+                rs.Open("SELECT 1 FROM `information_schema`.`ROUTINES` WHERE `ROUTINE_TYPE` = 'FUNCTION' AND `SPECIFIC_SCHEMA` = '" & Objets.StrClean(pDataBaseName, False) & "' AND `SPECIFIC_NAME` = '" & Objets.StrClean(pFunctionName, False) & "'", pADOCn)
             Case Else
-                rs.Open("SELECT 1 FROM """ & ObjetS.StrClean(pDataBaseName, False) & """.""sys"".""objects"" WHERE ""type"" IN (N'FN', N'IF', N'TF', N'FS', N'FT') AND ""NAME"" = '" & ObjetS.StrClean(pFunctionName, False) & "'", pADOCn)
+                rs.Open("SELECT 1 FROM """ & Objets.StrClean(pDataBaseName, False) & """.""sys"".""objects"" WHERE ""type"" IN (N'FN', N'IF', N'TF', N'FS', N'FT') AND ""NAME"" = '" & Objets.StrClean(pFunctionName, False) & "'", pADOCn)
         End Select
 
         FunctionExists = Not rs.EOF
@@ -1142,12 +1141,12 @@ Public Class ADOTools
         Dim sReqSql As String = ""
         Select Case pServerType
             Case ADOTools.en_DataServerTypes.HANADB
-                sReqSql = "DROP FUNCTION """ & ObjetS.StrClean(pDataBaseName, False) & """.""" & ObjetS.StrClean(pFunctionName, False) & """"
+                sReqSql = "DROP FUNCTION """ & Objets.StrClean(pDataBaseName, False) & """.""" & Objets.StrClean(pFunctionName, False) & """"
             Case ADOTools.en_DataServerTypes.MySQL
-                sReqSql = "DROP FUNCTION `" & ObjetS.StrClean(pDataBaseName, False) & "`.`" & ObjetS.StrClean(pFunctionName, False) & "`"
+                sReqSql = "DROP FUNCTION `" & Objets.StrClean(pDataBaseName, False) & "`.`" & Objets.StrClean(pFunctionName, False) & "`"
             Case Else
                 ' As for DropProcedure, the SQL Server form acts on the current database.
-                sReqSql = "DROP FUNCTION """ & ObjetS.StrClean(pFunctionName, False) & """"
+                sReqSql = "DROP FUNCTION """ & Objets.StrClean(pFunctionName, False) & """"
         End Select
 
         pADOCn.Execute(sReqSql)
@@ -1171,15 +1170,15 @@ Public Class ADOTools
         Dim rs As New ADODB.Recordset
         Select Case pServerType
             Case ADOTools.en_DataServerTypes.HANADB
-                rs.Open("SELECT 1 FROM ""SYS"".""VIEWS"" WHERE ""SCHEMA_NAME"" = '" & ObjetS.StrClean(pDataBaseName, False) & "' AND ""VIEW_NAME"" = '" & ObjetS.StrClean(pViewName, False) & "'", pADOcn)
+                rs.Open("SELECT 1 FROM ""SYS"".""VIEWS"" WHERE ""SCHEMA_NAME"" = '" & Objets.StrClean(pDataBaseName, False) & "' AND ""VIEW_NAME"" = '" & Objets.StrClean(pViewName, False) & "'", pADOcn)
             Case ADOTools.en_DataServerTypes.MySQL
-                rs.Open("SELECT 1 FROM `information_schema`.`VIEWS` WHERE `TABLE_SCHEMA` = '" & ObjetS.StrClean(pDataBaseName, False) & "' AND `TABLE_NAME` = '" & ObjetS.StrClean(pViewName, False) & "'", pADOcn)
+                rs.Open("SELECT 1 FROM `information_schema`.`VIEWS` WHERE `TABLE_SCHEMA` = '" & Objets.StrClean(pDataBaseName, False) & "' AND `TABLE_NAME` = '" & Objets.StrClean(pViewName, False) & "'", pADOcn)
             Case Else
                 ' An empty database name searches the current database.
                 If pDataBaseName <> "" Then
-                    rs.Open("SELECT 1 FROM """ & ObjetS.StrClean(pDataBaseName, False) & """.""sys"".""views"" WHERE ""name"" = '" & ObjetS.StrClean(pViewName, False) & "'", pADOcn)
+                    rs.Open("SELECT 1 FROM """ & Objets.StrClean(pDataBaseName, False) & """.""sys"".""views"" WHERE ""name"" = '" & Objets.StrClean(pViewName, False) & "'", pADOcn)
                 Else
-                    rs.Open("SELECT 1 FROM ""sys"".""views"" WHERE ""name"" = '" & ObjetS.StrClean(pViewName, False) & "'", pADOcn)
+                    rs.Open("SELECT 1 FROM ""sys"".""views"" WHERE ""name"" = '" & Objets.StrClean(pViewName, False) & "'", pADOcn)
                 End If
 
         End Select
@@ -1202,12 +1201,12 @@ Public Class ADOTools
 
         Select Case pServerType
             Case ADOTools.en_DataServerTypes.HANADB
-                sReqSql = "DROP VIEW """ & ObjetS.StrClean(pDataBaseName, False) & """.""" & ObjetS.StrClean(pViewName, False) & """"
+                sReqSql = "DROP VIEW """ & Objets.StrClean(pDataBaseName, False) & """.""" & Objets.StrClean(pViewName, False) & """"
             Case ADOTools.en_DataServerTypes.MySQL
-                sReqSql = "DROP VIEW `" & ObjetS.StrClean(pDataBaseName, False) & "`.`" & ObjetS.StrClean(pViewName, False) & "`"
+                sReqSql = "DROP VIEW `" & Objets.StrClean(pDataBaseName, False) & "`.`" & Objets.StrClean(pViewName, False) & "`"
             Case Else
                 ' As for DropProcedure, the SQL Server form acts on the current database.
-                sReqSql = "DROP VIEW """ & ObjetS.StrClean(pViewName, False) & """"
+                sReqSql = "DROP VIEW """ & Objets.StrClean(pViewName, False) & """"
         End Select
 
         pADOcn.Execute(sReqSql)
@@ -1231,12 +1230,12 @@ Public Class ADOTools
         Dim rs As New ADODB.Recordset
         Select Case pServerType
             Case ADOTools.en_DataServerTypes.HANADB
-                rs.Open("SELECT * FROM ""SYS"".""TRIGGERS"" WHERE ""SCHEMA_NAME"" = '" & ObjetS.StrClean(pDataBaseName, False) & "' AND ""TRIGGER_NAME"" = '" & ObjetS.StrClean(pTriggerName, False) & "'", pADOcn)
+                rs.Open("SELECT * FROM ""SYS"".""TRIGGERS"" WHERE ""SCHEMA_NAME"" = '" & Objets.StrClean(pDataBaseName, False) & "' AND ""TRIGGER_NAME"" = '" & Objets.StrClean(pTriggerName, False) & "'", pADOcn)
             Case ADOTools.en_DataServerTypes.MySQL
-                rs.Open("SELECT 1 FROM `information_schema`.`TRIGGERS` WHERE `TRIGGER_SCHEMA` = '" & ObjetS.StrClean(pDataBaseName, False) & "' AND `TRIGGER_NAME` = '" & ObjetS.StrClean(pTriggerName, False) & "'", pADOcn)
+                rs.Open("SELECT 1 FROM `information_schema`.`TRIGGERS` WHERE `TRIGGER_SCHEMA` = '" & Objets.StrClean(pDataBaseName, False) & "' AND `TRIGGER_NAME` = '" & Objets.StrClean(pTriggerName, False) & "'", pADOcn)
             Case Else
                 ' On SQL Server only triggers in the dbo schema are found.
-                rs.Open("SELECT 1 FROM """ & ObjetS.StrClean(pDataBaseName, False) & """.""sys"".""objects"" WHERE ""object_id"" = OBJECT_ID(N'[dbo].[" & Replace(pTriggerName, "'", "''") & "]') AND ""type"" = N'TR'", pADOcn)
+                rs.Open("SELECT 1 FROM """ & Objets.StrClean(pDataBaseName, False) & """.""sys"".""objects"" WHERE ""object_id"" = OBJECT_ID(N'[dbo].[" & Replace(pTriggerName, "'", "''") & "]') AND ""type"" = N'TR'", pADOcn)
         End Select
 
         TriggerExists = Not rs.EOF
@@ -1256,9 +1255,9 @@ Public Class ADOTools
         Dim sReqSql As String = ""
         Select Case pServerType
             Case ADOTools.en_DataServerTypes.HANADB
-                sReqSql = "DROP TRIGGER """ & ObjetS.StrClean(pDataBaseName, False) & """.""" & ObjetS.StrClean(pTriggerName, False) & """"
+                sReqSql = "DROP TRIGGER """ & Objets.StrClean(pDataBaseName, False) & """.""" & Objets.StrClean(pTriggerName, False) & """"
             Case ADOTools.en_DataServerTypes.MySQL
-                sReqSql = "DROP TRIGGER `" & ObjetS.StrClean(pDataBaseName, False) & "`.`" & ObjetS.StrClean(pTriggerName, False) & "`"
+                sReqSql = "DROP TRIGGER `" & Objets.StrClean(pDataBaseName, False) & "`.`" & Objets.StrClean(pTriggerName, False) & "`"
             Case Else
                 'MSSQL : bug affectation de la database par défaut : https://docs.microsoft.com/en-us/sql/relational-databases/triggers/ddl-triggers?view=sql-server-2017#create-a-ddl-trigger
                 Dim dbActuelle = CStr(GetSelect(pADOcn, "SELECT db_name()"))
@@ -1267,7 +1266,7 @@ Public Class ADOTools
                     pADOcn.Execute("USE " & QuoteName(pDataBaseName, "[", "]"))
                 End If
 
-                sReqSql = "DROP TRIGGER """ & ObjetS.StrClean(pTriggerName, False) & """"
+                sReqSql = "DROP TRIGGER """ & Objets.StrClean(pTriggerName, False) & """"
                 ' Le trigger est supprimé dans sa base, avant le retour à la base courante.
                 pADOcn.Execute(sReqSql)
 
@@ -1302,11 +1301,11 @@ Public Class ADOTools
 
         Select Case pServerType
             Case ADOTools.en_DataServerTypes.HANADB
-                sReqSql = "ALTER TABLE """ & ObjetS.StrClean(pDataBaseName, False) & """.""" & ObjetS.StrClean(pTableName, False) & """ ADD ( """ & ObjetS.StrClean(pColumnName, False) & """ " & pType & ")"
+                sReqSql = "ALTER TABLE """ & Objets.StrClean(pDataBaseName, False) & """.""" & Objets.StrClean(pTableName, False) & """ ADD ( """ & Objets.StrClean(pColumnName, False) & """ " & pType & ")"
             Case ADOTools.en_DataServerTypes.MySQL
-                sReqSql = "ALTER TABLE `" & ObjetS.StrClean(pDataBaseName, False) & "`.`" & ObjetS.StrClean(pTableName, False) & "` ADD `" & ObjetS.StrClean(pColumnName, False) & "` " & pType
+                sReqSql = "ALTER TABLE `" & Objets.StrClean(pDataBaseName, False) & "`.`" & Objets.StrClean(pTableName, False) & "` ADD `" & Objets.StrClean(pColumnName, False) & "` " & pType
             Case Else
-                sReqSql = "ALTER TABLE """ & ObjetS.StrClean(pDataBaseName, False) & """.." & """" & ObjetS.StrClean(pTableName, False) & """ ADD """ & ObjetS.StrClean(pColumnName, False) & """ " & pType
+                sReqSql = "ALTER TABLE """ & Objets.StrClean(pDataBaseName, False) & """.." & """" & Objets.StrClean(pTableName, False) & """ ADD """ & Objets.StrClean(pColumnName, False) & """ " & pType
         End Select
 
         pADOcn.Execute(sReqSql)
@@ -1326,11 +1325,11 @@ Public Class ADOTools
         Dim sReqSql As String = ""
         Select Case pServerType
             Case ADOTools.en_DataServerTypes.HANADB
-                sReqSql = "ALTER TABLE """ & ObjetS.StrClean(pDataBaseName, False) & """.""" & ObjetS.StrClean(pTableName, False) & """ ALTER ( """ & ObjetS.StrClean(pColumnName, False) & """ " & pType & ")"
+                sReqSql = "ALTER TABLE """ & Objets.StrClean(pDataBaseName, False) & """.""" & Objets.StrClean(pTableName, False) & """ ALTER ( """ & Objets.StrClean(pColumnName, False) & """ " & pType & ")"
             Case ADOTools.en_DataServerTypes.MySQL
-                sReqSql = "ALTER TABLE `" & ObjetS.StrClean(pDataBaseName, False) & "`.`" & ObjetS.StrClean(pTableName, False) & "` MODIFY `" & ObjetS.StrClean(pColumnName, False) & "` " & pType
+                sReqSql = "ALTER TABLE `" & Objets.StrClean(pDataBaseName, False) & "`.`" & Objets.StrClean(pTableName, False) & "` MODIFY `" & Objets.StrClean(pColumnName, False) & "` " & pType
             Case Else
-                sReqSql = "ALTER TABLE """ & ObjetS.StrClean(pDataBaseName, False) & """.." & ObjetS.StrClean(pTableName, False) & " ALTER COLUMN """ & ObjetS.StrClean(pColumnName, False) & """ " & pType
+                sReqSql = "ALTER TABLE """ & Objets.StrClean(pDataBaseName, False) & """.." & Objets.StrClean(pTableName, False) & " ALTER COLUMN """ & Objets.StrClean(pColumnName, False) & """ " & pType
         End Select
 
         pADOcn.Execute(sReqSql)
@@ -1385,7 +1384,7 @@ Public Class ADOTools
             rs.Open("SELECT COLUMN_NAME FROM PUBLIC.TABLE_COLUMNS WHERE TABLE_NAME='" & Replace(pTableName, "'", "''") & "' AND UCASE(COLUMN_NAME)=UCASE('" & Replace(pColumnName, "'", "''") & "')", pADOcn)
         End If
 
-        HANARestoreCase = ObjetS.GetStr(rs.Fields(0).Value, False)
+        HANARestoreCase = Objets.GetStr(rs.Fields(0).Value, False)
         rs.Close()
 
     End Function
@@ -1409,15 +1408,15 @@ Public Class ADOTools
                                                "SELECT DEFINITION " &
                                                "FROM " & QuoteName(pDataBaseName, "[", "]") & ".sys.sql_modules T1 " &
                                                "INNER JOIN " & QuoteName(pDataBaseName, "[", "]") & ".sys.objects T2 ON T2.object_id=T1.object_id " &
-                                               "WHERE name='" & ObjetS.StrClean(pObjectName, False) & "'"))
+                                               "WHERE name='" & Objets.StrClean(pObjectName, False) & "'"))
 
 
             Case ADOTools.en_DataServerTypesSimple.HANADB
                 ' On HANA the object type picks the catalog view, so PROCEDURE reads
                 ' PUBLIC.PROCEDURES by PROCEDURE_NAME. A view gets a CREATE VIEW "name" AS header
                 ' prepended, so the text can be executed like the others.
-                Dim objectType As String = CStr(ADOTools.GetSelect(pADOcn, "SELECT OBJECT_TYPE FROM PUBLIC.OBJECTS WHERE SCHEMA_NAME='" & ObjetS.StrClean(pDataBaseName, False) & "' AND OBJECT_NAME='" & ObjetS.StrClean(pObjectName, False) & "'"))
-                Return CStr(ADOTools.GetSelect(pADOcn, "SELECT CASE WHEN '" & objectType & "'='VIEW' THEN 'CREATE VIEW " & QuoteName(pObjectName, """", """").Replace("'", "''") & " AS ' ELSE '' END || DEFINITION FROM PUBLIC." & objectType & "S WHERE SCHEMA_NAME='" & ObjetS.StrClean(pDataBaseName, False) & "' AND " & objectType & "_NAME='" & ObjetS.StrClean(pObjectName, False) & "'"))
+                Dim objectType As String = CStr(ADOTools.GetSelect(pADOcn, "SELECT OBJECT_TYPE FROM PUBLIC.OBJECTS WHERE SCHEMA_NAME='" & Objets.StrClean(pDataBaseName, False) & "' AND OBJECT_NAME='" & Objets.StrClean(pObjectName, False) & "'"))
+                Return CStr(ADOTools.GetSelect(pADOcn, "SELECT CASE WHEN '" & objectType & "'='VIEW' THEN 'CREATE VIEW " & QuoteName(pObjectName, """", """").Replace("'", "''") & " AS ' ELSE '' END || DEFINITION FROM PUBLIC." & objectType & "S WHERE SCHEMA_NAME='" & Objets.StrClean(pDataBaseName, False) & "' AND " & objectType & "_NAME='" & Objets.StrClean(pObjectName, False) & "'"))
 
 
             Case Else
@@ -1434,11 +1433,11 @@ Public Class ADOTools
                 ' to VIEW, P to PROCEDURE and U to TABLE. pDataBaseName is not used on SQL Server.
                 Return CStr(ADOTools.GetSelect(pADOcn, "" &
                                                "select 'DROP '+CASE WHEN [type] IN ('FN','IF','TF') THEN 'FUNCTION' WHEN [type]='V' THEN 'VIEW' WHEN [type]='P' THEN 'PROCEDURE' WHEN [type]='U' THEN 'TABLE' END+' '+QUOTENAME(name) " &
-                                               "from sys.objects where name='" & ObjetS.StrClean(pObjectName, False) & "'"))
+                                               "from sys.objects where name='" & Objets.StrClean(pObjectName, False) & "'"))
 
 
             Case ADOTools.en_DataServerTypesSimple.HANADB
-                Dim objectType As String = CStr(ADOTools.GetSelect(pADOcn, "SELECT OBJECT_TYPE FROM PUBLIC.OBJECTS WHERE SCHEMA_NAME='" & ObjetS.StrClean(pDataBaseName, False) & "' AND OBJECT_NAME='" & ObjetS.StrClean(pObjectName, False) & "'"))
+                Dim objectType As String = CStr(ADOTools.GetSelect(pADOcn, "SELECT OBJECT_TYPE FROM PUBLIC.OBJECTS WHERE SCHEMA_NAME='" & Objets.StrClean(pDataBaseName, False) & "' AND OBJECT_NAME='" & Objets.StrClean(pObjectName, False) & "'"))
                 Return "DROP " & objectType & " " & QuoteName(pObjectName, """", """")
 
             Case Else
@@ -1457,7 +1456,6 @@ Public Class ADOTools
     ''' <returns></returns>
     Public Shared Function ObjectsDependant(ByRef pADOcn As ADODB.Connection, pDataBaseName As String, pObjectName As String, Optional pServerType As ADOTools.en_DataServerTypes = ADOTools.en_DataServerTypes.MSSQL) As System.Data.DataTable
 
-        Dim rsDep As New ADODB.Recordset
         Dim dtRetour As New System.Data.DataTable
         Dim newObjectName As String = pObjectName
 
@@ -1477,18 +1475,18 @@ Public Class ADOTools
                 ' UNION ALL, and the last " UNION ALL " is trimmed. A reference counts when it
                 ' names the target database, or names none and sits in the target itself. The
                 ' COLLATE gives every branch the same collation for the UNION.
-                Dim lineReq As String = "SELECT '?', T2.name COLLATE French_CI_AS FROM [?].sys.sql_expression_dependencies T1 left join [?].sys.objects T2 on T2.object_id=t1.referencing_id where referenced_entity_name='" & ObjetS.StrClean(pObjectName, False) & "' and (referenced_database_name='" & ObjetS.StrClean(pDataBaseName, False) & "' or (referenced_database_name is null and '?'='" & ObjetS.StrClean(pDataBaseName, False) & "'))"
+                Dim lineReq As String = "SELECT '?', T2.name COLLATE French_CI_AS FROM [?].sys.sql_expression_dependencies T1 left join [?].sys.objects T2 on T2.object_id=t1.referencing_id where referenced_entity_name='" & Objets.StrClean(pObjectName, False) & "' and (referenced_database_name='" & Objets.StrClean(pDataBaseName, False) & "' or (referenced_database_name is null and '?'='" & Objets.StrClean(pDataBaseName, False) & "'))"
                 For Each db In aryDB
                     ReqSQL = ReqSQL & lineReq.Replace("[?]", QuoteName(db, "[", "]")).Replace("'?'", QuoteName(db, "'", "'")) & " UNION ALL "
                 Next
-                ReqSQL = ObjetS.StrRemoveEnd(ReqSQL, " UNION ALL ")
+                ReqSQL = Objets.StrRemoveEnd(ReqSQL, " UNION ALL ")
                 dtRetour = ADOTools.QueryToDataTable(pADOcn, ReqSQL)
 
             Case ADOTools.en_DataServerTypesSimple.HANADB
 
                 ' On HANA only rows with dependency_type 1 are returned: schema in column 0,
                 ' object in column 1.
-                dtRetour = ADOTools.QueryToDataTable(pADOcn, "select dependent_schema_name, dependent_object_name from public.object_dependencies where base_schema_name='" & ObjetS.StrClean(pDataBaseName, False) & "' and base_object_name='" & ObjetS.StrClean(pObjectName, False) & "' and dependency_type=1")
+                dtRetour = ADOTools.QueryToDataTable(pADOcn, "select dependent_schema_name, dependent_object_name from public.object_dependencies where base_schema_name='" & Objets.StrClean(pDataBaseName, False) & "' and base_object_name='" & Objets.StrClean(pObjectName, False) & "' and dependency_type=1")
 
 
             Case Else
@@ -1549,8 +1547,8 @@ Public Class ADOTools
         '---------------------------------------------------------------------------------------
 
         If pFichierSauvegarde <> "" Then
-            ObjetS.FileWrite(pFichierSauvegarde, UseDBSql & vbCrLf, False, False, Nothing)
-            ObjetS.FileWrite(pFichierSauvegarde, "--Objet Dépendant de " & pAncienNom & vbCrLf, True, False, Nothing)
+            Objets.FileWrite(pFichierSauvegarde, UseDBSql & vbCrLf, False, False, Nothing)
+            Objets.FileWrite(pFichierSauvegarde, "--Objet Dépendant de " & pAncienNom & vbCrLf, True, False, Nothing)
 
             ' Each row holds the owning database (or schema) in column 0 and the object name in
             ' column 1. A USE or SET SCHEMA line is written only when column 0 changes from the
@@ -1558,10 +1556,10 @@ Public Class ADOTools
             For Each rowObj As System.Data.DataRow In objDep.Rows
                 If rowObj.Item(0).ToString <> curDB Then
                     curDB = rowObj.Item(0).ToString
-                    ObjetS.FileWrite(pFichierSauvegarde, If(isSQLServer, "USE " & QuoteName(curDB, "[", "]") & ";" & vbCrLf, "SET SCHEMA " & QuoteName(curDB, """", """") & ";"), True, False, Nothing)
+                    Objets.FileWrite(pFichierSauvegarde, If(isSQLServer, "USE " & QuoteName(curDB, "[", "]") & ";" & vbCrLf, "SET SCHEMA " & QuoteName(curDB, """", """") & ";"), True, False, Nothing)
                 End If
 
-                ObjetS.FileWrite(pFichierSauvegarde, ObjectDefinition(pADOcn, rowObj.Item(0).ToString, rowObj.Item(1).ToString, pServerType) & ";" & vbCrLf & If(isSQLServer, "GO" & vbCrLf, ""), True, False, Nothing)
+                Objets.FileWrite(pFichierSauvegarde, ObjectDefinition(pADOcn, rowObj.Item(0).ToString, rowObj.Item(1).ToString, pServerType) & ";" & vbCrLf & If(isSQLServer, "GO" & vbCrLf, ""), True, False, Nothing)
             Next
         End If
 
@@ -1574,10 +1572,10 @@ Public Class ADOTools
         curDB = pDataBaseName
         ' On HANA, UseDBSql keeps the SET SCHEMA built at the top; only the SQL Server form is
         ' rebuilt here.
-        If isSQLServer Then UseDBSql = If(isSQLServer, "USE " & QuoteName(curDB, "[", "]") & vbCrLf, "SET SCHEMA " & QuoteName(curDB, """", """"))
+        If isSQLServer Then UseDBSql = "USE " & QuoteName(curDB, "[", "]") & vbCrLf
 
         If pFichierCopieScriptDestination <> "" Then
-            ObjetS.FileWrite(pFichierCopieScriptDestination, UseDBSql & ";" & vbCrLf, False, False, Nothing)
+            Objets.FileWrite(pFichierCopieScriptDestination, UseDBSql & ";" & vbCrLf, False, False, Nothing)
         End If
 
         pADOcn.Execute(UseDBSql)
@@ -1591,7 +1589,7 @@ Public Class ADOTools
             CreateSql = ReplaceSQLObjectInReqSql(ObjectDefinition(pADOcn, pDataBaseName, pAncienNom, pServerType), pAncienNom, pNouveauNom)
 
             If pFichierCopieScriptDestination <> "" Then
-                ObjetS.FileWrite(pFichierCopieScriptDestination, CreateSql & ";" & vbCrLf, True, False, Nothing)
+                Objets.FileWrite(pFichierCopieScriptDestination, CreateSql & ";" & vbCrLf, True, False, Nothing)
             End If
 
             ' The new object is created from the old definition with every whole-word occurrence
@@ -1606,7 +1604,7 @@ Public Class ADOTools
                 If rowObj.Item(0).ToString <> curDB Then
                     curDB = rowObj.Item(0).ToString
                     UseDBSql = If(isSQLServer, "USE " & QuoteName(curDB, "[", "]") & vbCrLf, "SET SCHEMA " & QuoteName(curDB, """", """"))
-                    If pFichierCopieScriptDestination <> "" Then ObjetS.FileWrite(pFichierCopieScriptDestination, UseDBSql & ";" & vbCrLf, True, False, Nothing)
+                    If pFichierCopieScriptDestination <> "" Then Objets.FileWrite(pFichierCopieScriptDestination, UseDBSql & ";" & vbCrLf, True, False, Nothing)
                     pADOcn.Execute(UseDBSql)
                 End If
 
@@ -1616,13 +1614,13 @@ Public Class ADOTools
                 CreateSql = ReplaceSQLObjectInReqSql(ObjectDefinition(pADOcn, rowObj.Item(0).ToString, rowObj.Item(1).ToString, pServerType), pAncienNom, pNouveauNom)
 
                 If pFichierCopieScriptDestination <> "" Then
-                    ObjetS.FileWrite(pFichierCopieScriptDestination, DropSql & ";" & vbCrLf, True, False, Nothing)
+                    Objets.FileWrite(pFichierCopieScriptDestination, DropSql & ";" & vbCrLf, True, False, Nothing)
                 End If
 
                 pADOcn.Execute(DropSql)
 
                 If pFichierCopieScriptDestination <> "" Then
-                    ObjetS.FileWrite(pFichierCopieScriptDestination, CreateSql & ";" & vbCrLf, True, False, Nothing)
+                    Objets.FileWrite(pFichierCopieScriptDestination, CreateSql & ";" & vbCrLf, True, False, Nothing)
                 End If
 
                 pADOcn.Execute(CreateSql)
@@ -1634,9 +1632,9 @@ Public Class ADOTools
             If curDB <> pDataBaseName Then
 
                 curDB = pDataBaseName
-                If isSQLServer Then UseDBSql = If(isSQLServer, "USE " & QuoteName(curDB, "[", "]") & vbCrLf, "SET SCHEMA " & QuoteName(curDB, """", """"))
+                If isSQLServer Then UseDBSql = "USE " & QuoteName(curDB, "[", "]") & vbCrLf
                 If pFichierCopieScriptDestination <> "" Then
-                    ObjetS.FileWrite(pFichierCopieScriptDestination, UseDBSql & ";" & vbCrLf, True, False, Nothing)
+                    Objets.FileWrite(pFichierCopieScriptDestination, UseDBSql & ";" & vbCrLf, True, False, Nothing)
                 End If
                 pADOcn.Execute(UseDBSql)
             End If
@@ -1647,7 +1645,7 @@ Public Class ADOTools
             DropSql = ObjectDropDefinition(pADOcn, pDataBaseName, pAncienNom, pServerType)
 
             If pFichierCopieScriptDestination <> "" Then
-                ObjetS.FileWrite(pFichierCopieScriptDestination, DropSql & ";" & vbCrLf, True, False, Nothing)
+                Objets.FileWrite(pFichierCopieScriptDestination, DropSql & ";" & vbCrLf, True, False, Nothing)
             End If
 
             ' The old object is dropped only after every dependant has been recreated against the
@@ -1684,7 +1682,7 @@ Public Class ADOTools
 
         Select Case pServerType
             Case ADOTools.en_DataServerTypes.HANADB
-                reqSql = "SELECT i.""SCHEMA_NAME"" AS ""SCHEMA"", i.""TABLE_NAME"" AS ""TABLE"", i.""INDEX_NAME"", ic.""POSITION"", ic.""COLUMN_NAME"" AS ""COLUMN"", i.""INDEX_TYPE"" AS ""TYPE"", i.""BTREE_FILL_FACTOR"" AS ""FILL_FACTOR"" FROM ""SYS"".""INDEXES"" i INNER JOIN ""SYS"".""INDEX_COLUMNS"" ic ON ic.""SCHEMA_NAME"" = i.""SCHEMA_NAME"" AND ic.""INDEX_NAME"" = i.""INDEX_NAME"" WHERE i.""SCHEMA_NAME"" = '" & ObjetS.StrClean(pDataBaseName, False) & "' AND i.""CONSTRAINT"" = 'PRIMARY KEY'"
+                reqSql = "SELECT i.""SCHEMA_NAME"" AS ""SCHEMA"", i.""TABLE_NAME"" AS ""TABLE"", i.""INDEX_NAME"", ic.""POSITION"", ic.""COLUMN_NAME"" AS ""COLUMN"", i.""INDEX_TYPE"" AS ""TYPE"", i.""BTREE_FILL_FACTOR"" AS ""FILL_FACTOR"" FROM ""SYS"".""INDEXES"" i INNER JOIN ""SYS"".""INDEX_COLUMNS"" ic ON ic.""SCHEMA_NAME"" = i.""SCHEMA_NAME"" AND ic.""INDEX_NAME"" = i.""INDEX_NAME"" WHERE i.""SCHEMA_NAME"" = '" & Objets.StrClean(pDataBaseName, False) & "' AND i.""CONSTRAINT"" = 'PRIMARY KEY'"
             Case ADOTools.en_DataServerTypes.MySQL
                 Throw New System.InvalidOperationException("La récupération des clés primaires dans MySQL n'est pas géré.")
             Case Else
@@ -1710,13 +1708,13 @@ Public Class ADOTools
         Dim reqSQL As String = ""
         Select Case pServerType
             Case ADOTools.en_DataServerTypes.HANADB
-                reqSQL = "SELECT ""CONSTRAINT_NAME"" FROM ""SYS"".""REFERENTIAL_CONSTRAINTS"" WHERE ""SCHEMA_NAME"" = '" & ObjetS.StrClean(pDataBaseName, False) & "' AND ""TABLE_NAME"" = '" & ObjetS.StrClean(pTableName, False) & "'"
+                reqSQL = "SELECT ""CONSTRAINT_NAME"" FROM ""SYS"".""REFERENTIAL_CONSTRAINTS"" WHERE ""SCHEMA_NAME"" = '" & Objets.StrClean(pDataBaseName, False) & "' AND ""TABLE_NAME"" = '" & Objets.StrClean(pTableName, False) & "'"
             Case ADOTools.en_DataServerTypes.MySQL
                 Throw New System.InvalidOperationException("La récupération des clés étrangères dans MySQL n'est pas géré.")
             Case Else
                 ' On SQL Server only enabled foreign keys are returned, looked up by table name in
                 ' the current database; pDataBaseName is not used there.
-                reqSQL = "SELECT OBJECT_NAME(CONSTID) AS CONSTRAINT_NAME FROM SYSFOREIGNKEYS WITH (NOLOCK) WHERE OBJECTPROPERTY(CONSTID, 'CNSTISDISABLED') = 0 AND OBJECT_NAME(FKEYID)='" & ObjetS.StrClean(pTableName, False) & "'"
+                reqSQL = "SELECT OBJECT_NAME(CONSTID) AS CONSTRAINT_NAME FROM SYSFOREIGNKEYS WITH (NOLOCK) WHERE OBJECTPROPERTY(CONSTID, 'CNSTISDISABLED') = 0 AND OBJECT_NAME(FKEYID)='" & Objets.StrClean(pTableName, False) & "'"
         End Select
 
         GetForeignKeys = New Microsoft.VisualBasic.Collection
@@ -1732,7 +1730,7 @@ Public Class ADOTools
         Dim reqSQL As String = ""
         Select Case pServerType
             Case ADOTools.en_DataServerTypes.HANADB
-                reqSQL = "SELECT ""TABLE_NAME"", ""COLUMN_NAME"", ""REFERENCED_SCHEMA_NAME"", ""REFERENCED_TABLE_NAME"", ""REFERENCED_COLUMN_NAME"", ""DELETE_RULE"" FROM ""SYS"".""REFERENTIAL_CONSTRAINTS"" WHERE ""SCHEMA_NAME"" = '" & ObjetS.StrClean(pDataBaseName, False) & "' AND ""CONSTRAINT_NAME"" = '" & ObjetS.StrClean(pFKName, False) & "'"
+                reqSQL = "SELECT ""TABLE_NAME"", ""COLUMN_NAME"", ""REFERENCED_SCHEMA_NAME"", ""REFERENCED_TABLE_NAME"", ""REFERENCED_COLUMN_NAME"", ""DELETE_RULE"" FROM ""SYS"".""REFERENTIAL_CONSTRAINTS"" WHERE ""SCHEMA_NAME"" = '" & Objets.StrClean(pDataBaseName, False) & "' AND ""CONSTRAINT_NAME"" = '" & Objets.StrClean(pFKName, False) & "'"
             Case Else
                 Throw New System.InvalidOperationException("La récupération de la définition de la clé étrangère n'est pas géré.")
         End Select
@@ -1762,11 +1760,11 @@ Public Class ADOTools
 
         Select Case pServerType
             Case ADOTools.en_DataServerTypes.HANADB
-                reqSql = "ALTER TABLE """ & ObjetS.StrClean(pDataBaseName, False) & """.""" & ObjetS.StrClean(pTableName, False) & """ DROP CONSTRAINT """ & ObjetS.StrClean(pConstraintName, False) & """"
+                reqSql = "ALTER TABLE """ & Objets.StrClean(pDataBaseName, False) & """.""" & Objets.StrClean(pTableName, False) & """ DROP CONSTRAINT """ & Objets.StrClean(pConstraintName, False) & """"
             Case ADOTools.en_DataServerTypes.MySQL
                 Throw New System.InvalidOperationException("La suppression de la clé étrangère n'est pas géré.")
             Case Else
-                reqSql = "ALTER TABLE """ & ObjetS.StrClean(pDataBaseName, False) & """.." & """" & ObjetS.StrClean(pTableName, False) & """ DROP CONSTRAINT """ & ObjetS.StrClean(pConstraintName, False) & """"
+                reqSql = "ALTER TABLE """ & Objets.StrClean(pDataBaseName, False) & """.." & """" & Objets.StrClean(pTableName, False) & """ DROP CONSTRAINT """ & Objets.StrClean(pConstraintName, False) & """"
         End Select
 
         pADOcn.Execute(reqSql)
@@ -1783,7 +1781,7 @@ Public Class ADOTools
                 ' referenced column joined by "_": ORDERS, CUSTID, CUSTOMERS, ID give
                 ' FKORDERS_CUSTID_CUSTOMERS_ID. The referenced table is not schema-qualified, so
                 ' it resolves in the current schema.
-                reqSql = "ALTER TABLE """ & ObjetS.StrClean(pDataBaseName, False) & """.""" & ObjetS.StrClean(pFKDef.TableName, False) & """ ADD CONSTRAINT """ & "FK" & ObjetS.StrClean(pFKDef.TableName, False) + "_" + ObjetS.StrClean(pFKDef.ColumnName, False) + "_" + ObjetS.StrClean(pFKDef.Referenced_TableName, False) + "_" + ObjetS.StrClean(pFKDef.Referenced_ColumnName, False) & """ FOREIGN KEY (""" & ObjetS.StrClean(pFKDef.ColumnName, False) & """) REFERENCES """ & ObjetS.StrClean(pFKDef.Referenced_TableName, False) & """(""" & ObjetS.StrClean(pFKDef.Referenced_ColumnName, False) & """)" + IIf(pFKDef.DeleteOnCascade, " ON DELETE CASCADE", "")
+                reqSql = "ALTER TABLE """ & Objets.StrClean(pDataBaseName, False) & """.""" & Objets.StrClean(pFKDef.TableName, False) & """ ADD CONSTRAINT """ & "FK" & Objets.StrClean(pFKDef.TableName, False) + "_" + Objets.StrClean(pFKDef.ColumnName, False) + "_" + Objets.StrClean(pFKDef.Referenced_TableName, False) + "_" + Objets.StrClean(pFKDef.Referenced_ColumnName, False) & """ FOREIGN KEY (""" & Objets.StrClean(pFKDef.ColumnName, False) & """) REFERENCES """ & Objets.StrClean(pFKDef.Referenced_TableName, False) & """(""" & Objets.StrClean(pFKDef.Referenced_ColumnName, False) & """)" + IIf(pFKDef.DeleteOnCascade, " ON DELETE CASCADE", "")
             Case Else
                 Throw New System.InvalidOperationException("La création de la clé étrangère n'est pas géré.")
         End Select
@@ -1821,14 +1819,14 @@ Public Class ADOTools
     Public Shared Function FGetVal(ByRef pRecordSet As ADODB.Recordset, pFieldName As String) As Double
         If FieldExists(pRecordSet, pFieldName) Then
             ' A missing field gives 0, as FGetStr gives "" for a missing field.
-            FGetVal = ObjetS.GetVal(pRecordSet.Fields(pFieldName).Value, 0)
+            FGetVal = Objets.GetVal(pRecordSet.Fields(pFieldName).Value, 0)
         Else
             FGetVal = 0
         End If
     End Function
     Public Shared Function FGetStr(ByRef pRecordSet As ADODB.Recordset, pFieldName As String) As String
         If FieldExists(pRecordSet, pFieldName) Then
-            FGetStr = ObjetS.GetStr(pRecordSet.Fields(pFieldName).Value, False)
+            FGetStr = Objets.GetStr(pRecordSet.Fields(pFieldName).Value, False)
         Else
             FGetStr = ""
         End If
@@ -1836,7 +1834,7 @@ Public Class ADOTools
 
     Public Shared Function FGetDate(ByRef pRecordSet As ADODB.Recordset, pFieldName As String) As Date
         If FieldExists(pRecordSet, pFieldName) Then
-            FGetDate = ObjetS.GetDate(pRecordSet.Fields(pFieldName).Value, #12/31/1899#)
+            FGetDate = Objets.GetDate(pRecordSet.Fields(pFieldName).Value, #12/31/1899#)
         Else
             ' A missing field gives Nothing, Date's default value. The date passed to GetDate is
             ' the fallback only for a field that exists.
@@ -1957,7 +1955,7 @@ Public Class ADOTools
         Dim sReqSql As String
         Dim nbErreurLock As Integer = 0
         Dim Colonnage As String
-        Dim blSQLServerCompatible As Boolean
+        Dim blAccessCompatible As Boolean
 
 
         ' The source name is wrapped unless it already starts with the opening delimiter; the
@@ -2004,9 +2002,9 @@ Public Class ADOTools
 
         dernierChamp = RS.Fields.Count - 1
 
-        ' blSQLServerCompatible is True exactly when ModeCompatibilite is "Access". It caps text
+        ' blAccessCompatible is True exactly when ModeCompatibilite is "Access". It caps text
         ' columns at 255 and writes dates as #MM/dd/yyyy# literals.
-        blSQLServerCompatible = (ModeCompatibilite = "Access")
+        blAccessCompatible = (ModeCompatibilite = "Access")
 
         ' Without pAppend the destination is emptied. With pDoNotRebuildTable an existing table is
         ' truncated and keeps its structure; otherwise it is dropped and recreated from the source
@@ -2038,10 +2036,10 @@ Public Class ADOTools
                 For pChamp = 0 To dernierChamp
 
                     'vérifie qu'il ne s'agit pas d'un champ binaire
-                    If (RS.Fields(pChamp).Type <> 128) And (RS.Fields(pChamp).Type <> 204) Then 'adBinary = 128
+                    If (RS.Fields(pChamp).Type <> ADODB.DataTypeEnum.adBinary) And (RS.Fields(pChamp).Type <> ADODB.DataTypeEnum.adVarBinary) Then
 
                         'on va chercher le nom du champ
-                        Colonnage = ObjetS.CleanNomChamp(RS.Fields(pChamp).Name)
+                        Colonnage = Objets.CleanNomChamp(RS.Fields(pChamp).Name)
                         If Colonnage.Length > 0 Then
 
                             If Not pDoNotUseBrackets Then
@@ -2054,14 +2052,14 @@ Public Class ADOTools
 
                                 Case ADODB.DataTypeEnum.adBSTR, ADODB.DataTypeEnum.adChar, ADODB.DataTypeEnum.adLongVarChar, ADODB.DataTypeEnum.adLongVarWChar, ADODB.DataTypeEnum.adVarChar, ADODB.DataTypeEnum.adVarWChar, ADODB.DataTypeEnum.adWChar
                                     ' Text sizing: DefinedSize -1, above 8000, or above 255 when
-                                    ' blSQLServerCompatible becomes text; otherwise varchar of
+                                    ' blAccessCompatible becomes text; otherwise varchar of
                                     ' that size. A 300-character column becomes text in Access
                                     ' mode and "varchar( 300)" otherwise, the space coming from
                                     ' Str.
-                                    If (RS.Fields(pChamp).DefinedSize = -1) OrElse (blSQLServerCompatible AndAlso RS.Fields(pChamp).DefinedSize > 255) OrElse RS.Fields(pChamp).DefinedSize > 8000 Then
+                                    If (RS.Fields(pChamp).DefinedSize = -1) OrElse (blAccessCompatible AndAlso RS.Fields(pChamp).DefinedSize > 255) OrElse RS.Fields(pChamp).DefinedSize > 8000 Then
                                         ChampsDestination = ChampsDestination & " text"
                                     Else
-                                        ChampsDestination = ChampsDestination & " varchar(" & Str(ObjetS.Min(RS.Fields(pChamp).DefinedSize, 8000)) & ")"
+                                        ChampsDestination = ChampsDestination & " varchar(" & Str(Objets.Min(RS.Fields(pChamp).DefinedSize, 8000)) & ")"
                                     End If
                                 Case ADODB.DataTypeEnum.adDBTimeStamp, ADODB.DataTypeEnum.adDBTime, ADODB.DataTypeEnum.adDBDate, ADODB.DataTypeEnum.adDate
                                     If ModeCompatibilite = "Access" Then
@@ -2078,9 +2076,9 @@ Public Class ADOTools
                                         ChampsDestination = ChampsDestination & " real"
                                     End If
                                 Case ADODB.DataTypeEnum.adBinary, ADODB.DataTypeEnum.adVarBinary
-                                    ChampsDestination = ChampsDestination & " varbinary(" & Str(ObjetS.Min(RS.Fields(pChamp).DefinedSize, 255)) & ")"
+                                    ChampsDestination = ChampsDestination & " varbinary(" & Str(Objets.Min(RS.Fields(pChamp).DefinedSize, 255)) & ")"
                                 Case ADODB.DataTypeEnum.adLongVarBinary
-                                    ChampsDestination = ChampsDestination & " varbinary(" & Str(ObjetS.Min(RS.Fields(pChamp).DefinedSize, 255)) & ")"
+                                    ChampsDestination = ChampsDestination & " varbinary(" & Str(Objets.Min(RS.Fields(pChamp).DefinedSize, 255)) & ")"
                                 Case ADODB.DataTypeEnum.adBoolean
                                     ChampsDestination = ChampsDestination & " bit"
                                 Case Else
@@ -2123,9 +2121,9 @@ Public Class ADOTools
             For pChamp = 0 To dernierChamp
 
                 'vérifie qu'il ne s'agit pas d'un champ binaire
-                If (RS.Fields(pChamp).Type <> ADODB.DataTypeEnum.adBinary) And (RS.Fields(pChamp).Type <> ADODB.DataTypeEnum.adVarBinary) And (RS.Fields(pChamp).Type <> ADODB.DataTypeEnum.adLongVarBinary) Then 'adBinary = 128
+                If (RS.Fields(pChamp).Type <> ADODB.DataTypeEnum.adBinary) And (RS.Fields(pChamp).Type <> ADODB.DataTypeEnum.adVarBinary) And (RS.Fields(pChamp).Type <> ADODB.DataTypeEnum.adLongVarBinary) Then
 
-                    Colonnage = ObjetS.CleanNomChamp(RS.Fields(pChamp).Name)
+                    Colonnage = Objets.CleanNomChamp(RS.Fields(pChamp).Name)
                     ValeurChamp = RS.Fields(pChamp).Value
 
                     If Colonnage.Length > 0 Then
@@ -2153,7 +2151,7 @@ Public Class ADOTools
                                     strInsertValues.Append("'',")
                                 Else
                                     strInsertValues.Append("'")
-                                    strInsertValues.Append(ObjetS.GetStr(ValeurChamp, False).Replace("'", "''"))
+                                    strInsertValues.Append(Objets.GetStr(ValeurChamp, False).Replace("'", "''"))
                                     strInsertValues.Append("',")
                                 End If
 
@@ -2163,7 +2161,7 @@ Public Class ADOTools
                                 If IsDBNull(ValeurChamp) Then
                                     strInsertValues.Append("NULL,")
                                 Else
-                                    If blSQLServerCompatible Then
+                                    If blAccessCompatible Then
 
                                         strInsertValues.Append("#")
                                         ' The Access literal keeps only the day; the time part of
@@ -2348,7 +2346,7 @@ ERREUR:
         ' A→B followed by B→C, a value A ends as C.
         Do While TableRecord.EOF = False
 
-            pADOcn.Execute("UPDATE " & pTable & " SET " & pChamp & "='" & ObjetS.StrClean(TableRecord.Fields(pChampDestinationReco).Value.ToString, False) & "' WHERE " & pChamp & "='" & ObjetS.StrClean(TableRecord.Fields(pChampSourceReco).Value.ToString, False) & "'")
+            pADOcn.Execute("UPDATE " & pTable & " SET " & pChamp & "='" & Objets.StrClean(TableRecord.Fields(pChampDestinationReco).Value.ToString, False) & "' WHERE " & pChamp & "='" & Objets.StrClean(TableRecord.Fields(pChampSourceReco).Value.ToString, False) & "'")
             Application.DoEvents()
             TableRecord.MoveNext()
         Loop
@@ -2494,7 +2492,7 @@ ERREUR:
             newTableName = pTableName
         End If
 
-        BuildCreateTableSQLFromDataTable = Convert.ToString("CREATE TABLE ") & QuoteName(newTableName, "[", "]") & " ("
+        BuildCreateTableSQLFromDataTable = "CREATE TABLE " & QuoteName(newTableName, "[", "]") & " ("
         For idc As Integer = 0 To pDT.Columns.Count - 1
             BuildCreateTableSQLFromDataTable &= vbLf & " " & QuoteName(pDT.Columns(idc).ColumnName, "[", "]") & " "
             Select Case pDT.Columns(idc).DataType.ToString
@@ -2870,7 +2868,7 @@ ERREUR:
                         If colDT(iRow)(strDeleteWhereFields(iDelete)).GetType().ToString = GetType(System.DateTime).ToString Then
                             'gestion des DateTime
                             Try
-                                Dim strDate = "Format('" & ObjetS.Date2StrFr(CDate(colDT(iRow)(strDeleteWhereFields(iDelete)))) & "', 'dd/mm/yyyy')"
+                                Dim strDate = "Format('" & Objets.Date2StrFr(CDate(colDT(iRow)(strDeleteWhereFields(iDelete)))) & "', 'dd/mm/yyyy')"
                                 If strDate <> "" Then
                                     strChampDeWHEREresult = strDate
                                 Else
@@ -2881,12 +2879,12 @@ ERREUR:
                             End Try
                             strChampDeWHEREresult = strKeyFields(iDelete).Replace("'", "") & strChampDeWHEREresult
                         Else
-                            strChampDeWHEREresult = strKeyFields(iDelete) & ObjetS.StrClean(colDT(iRow)(strDeleteWhereFields(iDelete)).ToString, False) & strKeysWhere(iDelete)
+                            strChampDeWHEREresult = strKeyFields(iDelete) & Objets.StrClean(colDT(iRow)(strDeleteWhereFields(iDelete)).ToString, False) & strKeysWhere(iDelete)
                         End If
                         strUpdateWHERE &= strChampDeWHEREresult
                         ' strSelectWHERE uses the value's string form for every type, dates
                         ' included. It filters the in-memory tbDT, not the database.
-                        strSelectWHERE = strSelectWHERE & strKeyFields(iDelete) & ObjetS.StrClean(colDT(iRow)(strDeleteWhereFields(iDelete)).ToString, False) & strKeysWhere(iDelete)
+                        strSelectWHERE = strSelectWHERE & strKeyFields(iDelete) & Objets.StrClean(colDT(iRow)(strDeleteWhereFields(iDelete)).ToString, False) & strKeysWhere(iDelete)
                     Next iDelete
 
                     If bDeleteBeforeByRow Then
@@ -2928,7 +2926,7 @@ ERREUR:
                     For iKey As Integer = 0 To nbParentTableKeys - 1
 
                         'valeur a transférer
-                        strTargetTableFieldValue = ObjetS.StrClean(colDT(iRow)(strDeleteWhereFields(iKey)).ToString, False)
+                        strTargetTableFieldValue = Objets.StrClean(colDT(iRow)(strDeleteWhereFields(iKey)).ToString, False)
                         strValueDelimiterApostrophe = parentKeysWHERETypeChar(iKey)
 
                         'critère de clé dans la table parente
@@ -2979,7 +2977,7 @@ ERREUR:
                             'champ texte : delimited
                             Try
                                 StrBuiltSql.Append("'")
-                                StrBuiltSql.Append(ObjetS.StrClean(colDT(iRow)(strFieldName).ToString, False))
+                                StrBuiltSql.Append(Objets.StrClean(colDT(iRow)(strFieldName).ToString, False))
                                 StrBuiltSql.Append("',")
                             Catch ex As Exception
                                 StrBuiltSql.Append("',")
@@ -2992,7 +2990,7 @@ ERREUR:
                             'champ date sans delimiteurs
                             Try
                                 Dim newDate As String = _
-                                "Format('" & ObjetS.Date2StrFr(CDate(colDT.Item(iRow).Item(strFieldName))) & "', 'dd/mm/yyyy')"
+                                "Format('" & Objets.Date2StrFr(CDate(colDT.Item(iRow).Item(strFieldName))) & "', 'dd/mm/yyyy')"
 
                                 If newDate <> "" Then
                                     StrBuiltSql.Append(newDate)
@@ -3011,7 +3009,7 @@ ERREUR:
                             Try
                                 ' ValClean output is placed unquoted. If it throws, the slot is
                                 ' left empty between commas.
-                                StrBuiltSql.Append(ObjetS.ValClean(colDT(iRow)(strFieldName).ToString, False, True, True))
+                                StrBuiltSql.Append(Objets.ValClean(colDT(iRow)(strFieldName).ToString, False, True, True))
                                 StrBuiltSql.Append(",")
                             Catch ex As Exception
                                 StrBuiltSql.Append(",")
@@ -3188,16 +3186,16 @@ ERREUR:
             ' an UPDATE on the key: new rows are inserted, existing ones are overwritten, and no
             ' delete-by-row statement is produced.
             If pUseINSERTorIGNOREthenUPDATE Then
-                StrBuiltSql.Append(Convert.ToString("INSERT OR IGNORE INTO ") & NameSeparatorStart)
+                StrBuiltSql.Append("INSERT OR IGNORE INTO " & NameSeparatorStart)
             Else
-                StrBuiltSql.Append(Convert.ToString("INSERT INTO ") & NameSeparatorStart)
+                StrBuiltSql.Append("INSERT INTO " & NameSeparatorStart)
             End If
             StrBuiltSql.Append(newTableName)
-            StrBuiltSql.Append(NameSeparatorEnd & Convert.ToString(" ("))
+            StrBuiltSql.Append(NameSeparatorEnd & " (")
             For iField As Integer = 0 To collChampDT.Count - 1
                 StrBuiltSql.Append(NameSeparatorStart)
                 StrBuiltSql.Append(collChampDT(iField))
-                StrBuiltSql.Append(NameSeparatorEnd & Convert.ToString(", "))
+                StrBuiltSql.Append(NameSeparatorEnd & ", ")
             Next
             strInsertInto = StrBuiltSql.ToString
             strInsertInto = Left(strInsertInto, strInsertInto.Length - 2)
@@ -3207,8 +3205,8 @@ ERREUR:
             If bDeleteBeforeByRow OrElse pUseINSERTorIGNOREthenUPDATE Then
 
                 'building Sql delete WHERE
-                strDeleteWhere = Convert.ToString("DELETE FROM ") & NameSeparatorStart & newTableName & NameSeparatorEnd & " WHERE 1=1 "
-                strUpdateQuery = Convert.ToString("UPDATE ") & NameSeparatorStart & newTableName & NameSeparatorEnd & " SET "
+                strDeleteWhere = "DELETE FROM " & NameSeparatorStart & newTableName & NameSeparatorEnd & " WHERE 1=1 "
+                strUpdateQuery = "UPDATE " & NameSeparatorStart & newTableName & NameSeparatorEnd & " SET "
 
                 'on splite cette collection pour pouvoir gérer les noms de champs composés
                 strKeyFields = pKeyFieldForDeleteByRowOrUpdate.Split(",")
@@ -3224,8 +3222,8 @@ ERREUR:
                     'contitution de la clause WHERE de l'index de la table de destination de la copie
                     strDeleteWhereFields(iField) = strKeyField
                     strUpdateWhereFields(iField) = strKeyField
-                    strKeyFields(iField) = Convert.ToString(" AND ") & NameSeparatorStart & strKeyField & NameSeparatorEnd & "="
-                    strKeyFieldsBasic(iField) = Convert.ToString(" AND ") & NameSeparatorStart & strKeyField & NameSeparatorEnd & "="
+                    strKeyFields(iField) = " AND " & NameSeparatorStart & strKeyField & NameSeparatorEnd & "="
+                    strKeyFieldsBasic(iField) = " AND " & NameSeparatorStart & strKeyField & NameSeparatorEnd & "="
 
                     'quand pas de valeur de clé sql typé numérique et pas de ' entre les valeurs de ref
                     Select Case System.Type.GetTypeCode(dtFinalFix.Columns(strKeyField).DataType)
@@ -3262,7 +3260,7 @@ ERREUR:
                             strLastQuery = strDeleteWhere
 
                             For iDelete As Integer = 0 To strKeyFields.Length - 1
-                                strLastQuery = strLastQuery & strKeyFields(iDelete) & ObjetS.StrClean(colDT.Item(iRow).Item(strDeleteWhereFields(iDelete)).ToString, False) & strKeysWhereValueDelimiter(iDelete)
+                                strLastQuery = strLastQuery & strKeyFields(iDelete) & Objets.StrClean(colDT.Item(iRow).Item(strDeleteWhereFields(iDelete)).ToString, False) & strKeysWhereValueDelimiter(iDelete)
                             Next iDelete
 
                             StrSQLfinal.Add(strLastQuery)
@@ -3286,41 +3284,41 @@ ERREUR:
 
                                 ' In the INSERT, dates go through Date2SQL; the UPDATE below uses
                                 ' the value's plain string form instead.
-                                Dim newDate As String = ObjetS.Date2SQL(CDate(colDT.Item(iRow).Item(strFieldName)), False, False)
+                                Dim newDate As String = Objets.Date2SQL(CDate(colDT.Item(iRow).Item(strFieldName)), False, False)
 
                                 If Not String.IsNullOrEmpty(newDate) Then
-                                    StrBuiltSql.Append(Convert.ToString(StrValueDelimiter))
+                                    StrBuiltSql.Append(StrValueDelimiter)
                                     StrBuiltSql.Append(newDate)
-                                    StrBuiltSql.Append(Convert.ToString(StrValueDelimiter))
-                                    StrBuiltSql.Append(Convert.ToString(","))
+                                    StrBuiltSql.Append(StrValueDelimiter)
+                                    StrBuiltSql.Append(",")
                                 Else
-                                    StrBuiltSql.Append(Convert.ToString("NULL"))
-                                    StrBuiltSql.Append(Convert.ToString(","))
+                                    StrBuiltSql.Append("NULL")
+                                    StrBuiltSql.Append(",")
                                 End If
                             Catch ex As Exception
-                                StrBuiltSql.Append(Convert.ToString("NULL"))
-                                StrBuiltSql.Append(Convert.ToString(","))
+                                StrBuiltSql.Append("NULL")
+                                StrBuiltSql.Append(",")
                             End Try
 
                         Case System.TypeCode.Char, System.TypeCode.String
                             'champ valeure texte clean
-                            StrBuiltSql.Append(Convert.ToString(StrValueDelimiter))
+                            StrBuiltSql.Append(StrValueDelimiter)
                             Try
-                                StrBuiltSql.Append(ObjetS.StrClean(colDT.Item(iRow).Item(strFieldName).ToString, False))
+                                StrBuiltSql.Append(Objets.StrClean(colDT.Item(iRow).Item(strFieldName).ToString, False))
 
-                                StrBuiltSql.Append(Convert.ToString(StrValueDelimiter & ","))
+                                StrBuiltSql.Append(StrValueDelimiter & ",")
                             Catch ex As Exception
-                                StrBuiltSql.Append(Convert.ToString(StrValueDelimiter & ","))
+                                StrBuiltSql.Append(StrValueDelimiter & ",")
                             End Try
 
                         Case Else
 
                             'champ valeure numérique
                             Try
-                                StrBuiltSql.Append(ObjetS.ValClean(colDT.Item(iRow).Item(strFieldName).ToString, False, True, True))
-                                StrBuiltSql.Append(Convert.ToString(","))
+                                StrBuiltSql.Append(Objets.ValClean(colDT.Item(iRow).Item(strFieldName).ToString, False, True, True))
+                                StrBuiltSql.Append(",")
                             Catch ex As Exception
-                                StrBuiltSql.Append(Convert.ToString(","))
+                                StrBuiltSql.Append(",")
                             End Try
                     End Select
                 Next iColField
@@ -3342,7 +3340,7 @@ ERREUR:
                         strFieldName = collChampDT(iColField)
                         StrBuiltSql.Append(NameSeparatorStart)
                         StrBuiltSql.Append(collChampDT(iColField))
-                        StrBuiltSql.Append(NameSeparatorEnd & Convert.ToString(" = "))
+                        StrBuiltSql.Append(NameSeparatorEnd & " = ")
 
                         'type de champ
                         Select Case System.Type.GetTypeCode(dtFinalFix.Columns(strFieldName).DataType)
@@ -3351,41 +3349,41 @@ ERREUR:
                             Case System.TypeCode.DateTime
                                 Try
 
-                                    Dim newDate As String = ObjetS.StrClean(colDT.Item(iRow).Item(strFieldName).ToString, False)
+                                    Dim newDate As String = Objets.StrClean(colDT.Item(iRow).Item(strFieldName).ToString, False)
 
                                     If Not String.IsNullOrEmpty(newDate) Then
-                                        StrBuiltSql.Append(Convert.ToString(StrValueDelimiter))
+                                        StrBuiltSql.Append(StrValueDelimiter)
                                         StrBuiltSql.Append(newDate)
-                                        StrBuiltSql.Append(Convert.ToString(StrValueDelimiter))
-                                        StrBuiltSql.Append(Convert.ToString(","))
+                                        StrBuiltSql.Append(StrValueDelimiter)
+                                        StrBuiltSql.Append(",")
                                     Else
-                                        StrBuiltSql.Append(Convert.ToString("NULL"))
-                                        StrBuiltSql.Append(Convert.ToString(","))
+                                        StrBuiltSql.Append("NULL")
+                                        StrBuiltSql.Append(",")
                                     End If
                                 Catch ex As Exception
-                                    StrBuiltSql.Append(Convert.ToString("NULL"))
-                                    StrBuiltSql.Append(Convert.ToString(","))
+                                    StrBuiltSql.Append("NULL")
+                                    StrBuiltSql.Append(",")
                                 End Try
 
                             Case System.TypeCode.Char, System.TypeCode.String
                                 'champ valeure texte clean
-                                StrBuiltSql.Append(Convert.ToString(StrValueDelimiter))
+                                StrBuiltSql.Append(StrValueDelimiter)
                                 Try
-                                    StrBuiltSql.Append(ObjetS.StrClean(colDT.Item(iRow).Item(strFieldName).ToString, False))
+                                    StrBuiltSql.Append(Objets.StrClean(colDT.Item(iRow).Item(strFieldName).ToString, False))
 
-                                    StrBuiltSql.Append(Convert.ToString(StrValueDelimiter & ","))
+                                    StrBuiltSql.Append(StrValueDelimiter & ",")
                                 Catch ex As Exception
-                                    StrBuiltSql.Append(Convert.ToString(StrValueDelimiter & ","))
+                                    StrBuiltSql.Append(StrValueDelimiter & ",")
                                 End Try
 
                             Case Else
 
                                 'champ valeure numérique
                                 Try
-                                    StrBuiltSql.Append(ObjetS.ValClean(colDT.Item(iRow).Item(strFieldName).ToString, False, True, True))
-                                    StrBuiltSql.Append(Convert.ToString(","))
+                                    StrBuiltSql.Append(Objets.ValClean(colDT.Item(iRow).Item(strFieldName).ToString, False, True, True))
+                                    StrBuiltSql.Append(",")
                                 Catch ex As Exception
-                                    StrBuiltSql.Append(Convert.ToString(","))
+                                    StrBuiltSql.Append(",")
                                 End Try
                         End Select
                     Next
@@ -3398,7 +3396,7 @@ ERREUR:
                     strUpdateRowQuery = strUpdateRowQuery & " WHERE 1=1 "
 
                     For iDelete As Integer = 0 To strKeyFieldsBasic.Length - 1
-                        strUpdateRowQuery = strUpdateRowQuery & strKeyFieldsBasic(iDelete) & ObjetS.StrClean(colDT.Item(iRow).Item(strUpdateWhereFields(iDelete)).ToString, False) & strKeysWhereTriggerValue(iDelete)
+                        strUpdateRowQuery = strUpdateRowQuery & strKeyFieldsBasic(iDelete) & Objets.StrClean(colDT.Item(iRow).Item(strUpdateWhereFields(iDelete)).ToString, False) & strKeysWhereTriggerValue(iDelete)
                     Next iDelete
 
                     StrSQLfinal.Add(strUpdateRowQuery)
@@ -3409,13 +3407,13 @@ ERREUR:
             Next iRow
 
             If Not String.IsNullOrEmpty(LastErrorString) Then
-                Throw New Exception(LastErrorString & vbCrLf & Convert.ToString("LastInsert : ") & strLastQuery)
+                Throw New Exception(LastErrorString & vbCrLf & "LastInsert : " & strLastQuery)
             End If
 
             Return StrSQLfinal
 
         Catch ex As Exception
-            Throw New Exception(ex.Message & vbCrLf & Convert.ToString("LastInsert : ") & strLastQuery, ex)
+            Throw New Exception(ex.Message & vbCrLf & "LastInsert : " & strLastQuery, ex)
         End Try
 
 
@@ -3456,14 +3454,14 @@ ERREUR:
     Public Shared Function QueryToDataTableTimeout(pReqSql As String, pADOCn As ADODB.Connection, pTimeout As Integer, Optional pTableName As String = "") As System.Data.DataTable
 
         Dim retour As New ADODB.Recordset
-        Dim forbakcuptimeout As Integer = pADOCn.CommandTimeout
+        Dim AncienTimeout As Integer = pADOCn.CommandTimeout
         ' The timeout is set on the whole connection for this query and restored after Open
         ' returns.
         pADOCn.CommandTimeout = pTimeout
 
         retour.Open(pReqSql, pADOCn)
 
-        pADOCn.CommandTimeout = forbakcuptimeout
+        pADOCn.CommandTimeout = AncienTimeout
 
 
         Return ADOTools.RecordSetToDataTable(retour, pTableName)
@@ -3555,7 +3553,7 @@ ERREUR:
         End If
 
         Using strW As New System.IO.StreamWriter(strFichierPath, False, newEncoding)
-            ObjetS.WriteDataTableInFile(DT, strW, ";", pIncludeHeader, pStringContainer)
+            Objets.WriteDataTableInFile(DT, strW, ";", pIncludeHeader, pStringContainer)
         End Using
 
         Return strFichierPath
@@ -3667,9 +3665,9 @@ ERREUR:
 
         Do While Not rs.EOF
             If pUseDuplet Then
-                pComboBox.Items.Add(New Duplet(ObjetS.GetStr(rs.Fields(0).Value, False), ObjetS.GetStr(rs.Fields(1).Value, False), Duplet.enTypeString.Value))
+                pComboBox.Items.Add(New Duplet(Objets.GetStr(rs.Fields(0).Value, False), Objets.GetStr(rs.Fields(1).Value, False), Duplet.enTypeString.Value))
             Else
-                pComboBox.Items.Add(ObjetS.GetStr(rs.Fields(0).Value, False))
+                pComboBox.Items.Add(Objets.GetStr(rs.Fields(0).Value, False))
             End If
             rs.MoveNext()
         Loop
@@ -3723,7 +3721,7 @@ ERREUR:
             newPattern = newPattern.Replace(ckey, CharReplacementPairs.Item(ckey))
         Next
 
-        BuildLikeEscapeOperator = "LIKE '" & ObjetS.StrClean(newPattern.ToString, False) & "'"
+        BuildLikeEscapeOperator = "LIKE '" & Objets.StrClean(newPattern.ToString, False) & "'"
 
         If pWithEscape Then
             BuildLikeEscapeOperator = BuildLikeEscapeOperator & " ESCAPE '" & pEscapeChar & "'"

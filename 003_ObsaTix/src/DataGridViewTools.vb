@@ -243,7 +243,7 @@ Public Class DataGridViewTools
         ''' <returns>True when Csv.</returns>
         Public Shared Function ClipBoardContainsRow() As Boolean
             ' The clipboard content produced by the grid includes a Csv format.
-            Return Clipboard.GetDataObject.GetDataPresent("Csv")
+            Return Clipboard.GetDataObject.GetDataPresent(DataFormats.CommaSeparatedValue)
         End Function
 
         Public Delegate Sub dlgCallEventDefaultValueNeeded(ByVal pRow As DataGridViewRow)

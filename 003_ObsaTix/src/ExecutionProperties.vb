@@ -179,13 +179,13 @@ Imports System.Xml.Schema
                 member.RemoveAttribute("type", XmlSchema.InstanceNamespace)
             Next
             sXML = doc.OuterXml
-            Dim binReader As New SoapFormatter
+            Dim reader As New SoapFormatter
             Dim Bytes(sXML.Length * 3) As Byte
             System.Text.Encoding.UTF8.GetBytes(sXML, 0, sXML.Length, Bytes, 0)
-            Dim byteArray As New MemoryStream(Bytes)
+            Dim buffer As New MemoryStream(Bytes)
             ' Matches the xsd type attributes that IsExecutionPropertiesSoap allows.
-            binReader.TypeFormat = System.Runtime.Serialization.Formatters.FormatterTypeStyle.XsdString
-            Return DirectCast(binReader.Deserialize(byteArray), ExecutionProperties)
+            reader.TypeFormat = System.Runtime.Serialization.Formatters.FormatterTypeStyle.XsdString
+            Return DirectCast(reader.Deserialize(buffer), ExecutionProperties)
         Catch ex As Exception
             Return New ExecutionProperties
         End Try

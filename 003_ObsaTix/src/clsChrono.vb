@@ -42,7 +42,7 @@ Public Class clsChrono
         Get
             ' A tick is 100 ns, so there are 10^7 ticks per second. For example, 25,340,000 ticks
             ' gives 2.53.
-            Return Math.Round(Me.Value / (10 ^ 7), 2)
+            Return Math.Round(Me.Value / TimeSpan.TicksPerSecond, 2)
         End Get
     End Property
 

@@ -6,14 +6,14 @@ Public Class frmADOSQLResult
     Private SQLRequest As String
     Private AutoResize As Boolean
 
-    Private Sub frmSQLResult_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmADOSQLResult_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         'Sauvegarde format et taille fenêtre en registre.
         Call WinFormSaveSizePos(Me, "", False)
         'Sauvegarde de la largeur des colonnes du DGV
         Call DGVSaveColsSize(Me, dgvSQLResult, "", False)
     End Sub
 
-    Private Sub frmReqResult_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmADOSQLResult_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             'Lecture format et taille fenêtre
             Call WinFormLoadSizePos(Me, "", False)

@@ -1,5 +1,3 @@
-Imports Microsoft.Win32
-Imports System.Reflection
 
 Public Class frmMessageBoxOO
 

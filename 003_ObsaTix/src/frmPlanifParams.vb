@@ -76,7 +76,7 @@ Public Class frmPlanifParams
 
     End Sub
 
-    Private Sub chDefinePlage_CheckedChanged(sender As Object, e As EventArgs) Handles chDefineRegulAv.CheckedChanged
+    Private Sub chDefineRegulAv_CheckedChanged(sender As Object, e As EventArgs) Handles chDefineRegulAv.CheckedChanged
         ActivateItems()
     End Sub
 

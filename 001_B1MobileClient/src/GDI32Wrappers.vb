@@ -1,4 +1,3 @@
-Imports System.Runtime.InteropServices
 Public Class GDI32Wrappers
 
     Public Declare Function CreateRectRgn Lib "gdi32.dll" (ByVal X1 As Integer, ByVal Y1 As Integer, ByVal X2 As Integer, ByVal Y2 As Integer) As IntPtr

@@ -1,5 +1,3 @@
-Imports B1MobileClient.modB1MobileClient
-
 ''' <summary>
 ''' Adds no members of its own to Form.
 ''' </summary>

@@ -1,11 +1,5 @@
 Imports ObsaTix.Objets
-Imports ObsaTix.Tools
-Imports ObsaTix.Crypto
-Imports ObsaTix.Serveur
-Imports System.Xml
 Imports System.Data
-Imports IXVINOR_GZip
-Imports PelbeTor
 
 ''' <summary>
 ''' Subclasses fill DS in DoPrepareData. PrepareData then writes compressed, encrypted data and

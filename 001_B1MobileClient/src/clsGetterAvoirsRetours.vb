@@ -1,9 +1,3 @@
-Imports ObsaTix.Tools
-Imports ObsaTix.Crypto
-Imports ObsaTix.Objets
-Imports ObsaTix.Serveur
-Imports IXVINOR_GZip
-
 Public Class clsGetterAvoirsRetours
     Inherits clsDefaultGetter
 

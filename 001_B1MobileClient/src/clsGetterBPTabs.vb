@@ -1,6 +1,5 @@
 Imports ObsaTix
 Imports System.Windows.Forms
-Imports System.Data.OleDb
 Public Class clsGetterBPTabs
     Inherits clsDefaultGetter
     Private PBGlobale As ProgressBar

@@ -1,5 +1,3 @@
-Imports ObsaTix.ADOTools
-
 Public Class clsGetterLivrabilite
     Inherits clsDefaultGetter
 

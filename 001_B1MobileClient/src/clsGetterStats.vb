@@ -1,5 +1,3 @@
-Imports ObsaTix.ADOTools
-
 Public Class clsGetterStats
     Inherits clsDefaultGetter
 

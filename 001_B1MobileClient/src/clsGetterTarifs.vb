@@ -1,6 +1,3 @@
-Imports ObsaTix.Objets
-Imports ObsaTix.Serveur
-
 Public Class clsGetterTarifs
     Inherits clsDefaultGetter
 

@@ -1,4 +1,3 @@
-Imports IXVINOR_GZip.GZip
 Imports ObsaTix
 Imports ObsaTix.Objets
 

@@ -1,6 +1,5 @@
 Imports ObsaTix
 Imports ObsaTix.Objets
-Imports ADODB
 
 Partial Public Class frmBP
     Inherits System.Windows.Forms.Form

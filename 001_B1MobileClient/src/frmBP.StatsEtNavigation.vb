@@ -1,7 +1,5 @@
-Imports ADODB
 Imports System.Windows.Forms
 Imports System.Data
-Imports System.Text.Encoding
 Imports ObsaTix
 
 Partial Public Class frmBP

@@ -1,13 +1,4 @@
-Imports ObsaTix.XMLFields
 Imports System.Windows.Forms
-Imports Microsoft.VisualBasic.FileIO
-Imports System.Environment
-
-
-Imports System.Data.SqlClient
-Imports System.Drawing.Drawing2D
-Imports System.Drawing.Printing
-Imports System.Net.Mail
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class frmBP

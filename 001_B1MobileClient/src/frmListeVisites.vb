@@ -1,4 +1,3 @@
-Imports ADODB
 Imports ObsaTix
 Imports ObsaTix.Objets
 Public Class frmListeVisites

@@ -1,7 +1,5 @@
-Imports PelbeTor.FTPClientHelper
 Imports ObsaTix
 Imports IXVINOR_GZip
-Imports ADODB.DataTypeEnum
 
 ''' <summary>
 ''' Gère toute la partie d'envoi des données vers la DB côté Client (Smartphone)

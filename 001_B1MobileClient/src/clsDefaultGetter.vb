@@ -91,8 +91,7 @@ Public MustInherit Class clsDefaultGetter
     Protected Sub SendDateSync()
         Dim _HKL As String = IIf(HKACK, HK, "")
         Dim TFn As String = TEMP & SHA1("de:" & B1MLogin & ":" & GetterType & ":LASTSYNC", False)
-        Dim contenu = StrCrypt(DateSync.ToString("yyyy-MM-dd HH:mm:ss"), "CLE_CHIFFREMENT_A_DEFINIR" & B1MLogin & _HKL)
-        My.Computer.FileSystem.WriteAllText(TFn, contenu, False)
+        My.Computer.FileSystem.WriteAllText(TFn, StrCrypt(DateSync.ToString("yyyy-MM-dd HH:mm:ss"), "CLE_CHIFFREMENT_A_DEFINIR" & B1MLogin & _HKL), False)
         FTP.FTPSend(TFn, FTPDirSend, Nothing, True, "", False, Nothing)
         SendServerNotif()
     End Sub
@@ -153,17 +152,17 @@ Public MustInherit Class clsDefaultGetter
                                        Optional lInfos As TextBox = Nothing) As Boolean
         Dim Resultat As Boolean = True
 
-        Dim CB_pBG As Boolean = pPrgBarGlobale IsNot Nothing
+        Dim AvecBarreGlobale As Boolean = pPrgBarGlobale IsNot Nothing
         Dim Count As Integer = pTables.Length
         Dim TableParente As String
 
-        If CB_pBG Then
+        If AvecBarreGlobale Then
             pPrgBarGlobale.Value = 0
             pPrgBarGlobale.Maximum = Count
         End If
 
         For n As Integer = 0 To Count - 1
-            If SyncInterruptReQuested Then Exit Function
+            If SyncInterruptRequested Then Exit Function
             If pParentTables Is Nothing Then
                 TableParente = ""
             Else
@@ -171,10 +170,10 @@ Public MustInherit Class clsDefaultGetter
             End If
             If Not IntegreAutoTable(pTables(n), pKeyFields(n), TableParente, pPrgBarEtape) Then
                 AddLog(LastErrorMessage, True)
-                frmMessageBoxOO.ShowMsg(LastErrorMessage, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.Information)
+                frmMessageBoxOO.ShowMsg(LastErrorMessage, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.information)
                 Resultat = False
             End If
-            If CB_pBG AndAlso pPrgBarGlobale.Value < pPrgBarGlobale.Maximum Then
+            If AvecBarreGlobale AndAlso pPrgBarGlobale.Value < pPrgBarGlobale.Maximum Then
                 pPrgBarGlobale.Value += 1
             End If
         Next

@@ -47,8 +47,7 @@ Public MustInherit Class clsDefaultSender
 
     Protected Sub CompressEncrypt()
         ' The schema is taken before DS is disposed below.
-        Dim lSchema As String = DS.GetXmlSchema
-        IXVINOR_GZip.StrToGzFile(lSchema, TEMP & NomFicXSD, "CLE_CHIFFREMENT_A_DEFINIR" & Login & _HK)
+        IXVINOR_GZip.StrToGzFile(DS.GetXmlSchema, TEMP & NomFicXSD, "CLE_CHIFFREMENT_A_DEFINIR" & Login & _HK)
 
         MaximizeRam(True)
         Dim lCont As String = DS.GetXml

@@ -2,7 +2,6 @@ Imports ObsaTix.Objets
 
 Public Class clsFrmDocBase
 
-#Enable Warning BC42105 ' Une fonction « Function » ne retourne pas toujours une valeur
     Public Enum enTypeDoc
         BC = 0
         Avoir = 1

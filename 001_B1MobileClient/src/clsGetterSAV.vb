@@ -15,9 +15,7 @@ Public Class clsGetterSAV
         Dim ATablesPK() As String = {"callID", "callTypeID"}
 
         ' No draft cleanup follows for service calls, so the import result is returned unchanged.
-        Dim lRes As Boolean = IntegreAutoTables(ATables, ATablesPK, Nothing, pPrgBarGlobale, pPrgBarEtape, Nothing)
-
-        Return lRes
+        Return IntegreAutoTables(ATables, ATablesPK, Nothing, pPrgBarGlobale, pPrgBarEtape, Nothing)
     End Function
 
 End Class

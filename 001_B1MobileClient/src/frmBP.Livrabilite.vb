@@ -76,9 +76,9 @@ Partial Public Class frmBP
             If FTP.FTPSend(TEMP & FicName, FTPDirSend & "/" & FTPDirSendLivrabilite, Nothing, True, "", True, Nothing) = True Then
                 'Send notif
                 SendServerNotif()
-                frmMessageBoxOO.ShowMsg("La livrabilité a été demandée au serveur.", 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.Information)
+                frmMessageBoxOO.ShowMsg("La livrabilité a été demandée au serveur.", 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.information)
             Else
-                frmMessageBoxOO.ShowMsg("L'envoi de la demande de livrabilité a échoué.", 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.Information)
+                frmMessageBoxOO.ShowMsg("L'envoi de la demande de livrabilité a échoué.", 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.information)
             End If
         Catch ex As Exception
             frmMessageBoxOO.ShowMsg("L'envoi de la demande de livrabilité a échoué.", 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.erreur)

@@ -19,7 +19,7 @@ Partial Public Class frmBP
 
         ' The name is required because contacts are matched by [Name] on update and delete.
         If CntName.Text.Trim = "" Then
-            ObsaTix.frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strNomContactObligatoire, 1, "OK", Nothing, Nothing, Nothing, ObsaTix.frmMessageBoxOO.en_TypeMsg.Information)
+            ObsaTix.frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strNomContactObligatoire, 1, "OK", Nothing, Nothing, Nothing, ObsaTix.frmMessageBoxOO.en_TypeMsg.information)
             Exit Sub
         End If
 
@@ -28,7 +28,7 @@ Partial Public Class frmBP
             ' Creation nouveau contact
 
             If LVContacts.Items.ContainsKey(CntName.Text.Trim) Then
-                ObsaTix.frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strContactExisteDeja, 1, "OK", Nothing, Nothing, Nothing, ObsaTix.frmMessageBoxOO.en_TypeMsg.Information)
+                ObsaTix.frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strContactExisteDeja, 1, "OK", Nothing, Nothing, Nothing, ObsaTix.frmMessageBoxOO.en_TypeMsg.information)
                 Exit Sub
             End If
 
@@ -270,7 +270,7 @@ Partial Public Class frmBP
 
         ' Verifier les champs a renseigner
         If Address.Text.Trim = "" Then
-            frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strIdAdresseObliagtoire, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.Information)
+            frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strIdAdresseObliagtoire, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.information)
             Exit Sub
         End If
 
@@ -291,7 +291,7 @@ Partial Public Class frmBP
             RecSet.Open(SQL, ADOcn)
             '
             If Not RecSet.EOF Then
-                frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strAdresseExisteDeja, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.Information)
+                frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strAdresseExisteDeja, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.information)
                 Exit Sub
             End If
 

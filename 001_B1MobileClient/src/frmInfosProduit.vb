@@ -57,14 +57,12 @@ Public Class frmInfosProduit
 
     Private Sub LVListeDocs_ColumnClick(sender As Object, e As ColumnClickEventArgs) Handles LVListeDocs.ColumnClick
 
-        Dim b As Boolean = True
-
         Dim vSortKey As String = LVListeDocs.Columns(e.Column).Tag
 
         If vSortKey = "Qte" Then vSortKey = "SUM(Quantity)"
         ' Clicking the same column flips the direction. A new column keeps the current direction.
         If SortKey = vSortKey Then
-            SortAsc = SortAsc Xor b
+            SortAsc = Not SortAsc
         Else
             SortKey = vSortKey
         End If

@@ -38,7 +38,7 @@ Partial Class frmListeVisites
         Me.bNouveau = New System.Windows.Forms.Button()
         Me.tabVisites = New System.Windows.Forms.TabControl()
         Me.TabAll = New System.Windows.Forms.TabPage()
-        Me.TabThisWek = New System.Windows.Forms.TabPage()
+        Me.TabThisWeek = New System.Windows.Forms.TabPage()
         Me.lvVisitesWeek = New System.Windows.Forms.ListView()
         Me.ColumnHeader1 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
         Me.ColumnHeader2 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
@@ -54,7 +54,7 @@ Partial Class frmListeVisites
         Me.bSupprimer = New System.Windows.Forms.Button()
         Me.tabVisites.SuspendLayout()
         Me.TabAll.SuspendLayout()
-        Me.TabThisWek.SuspendLayout()
+        Me.TabThisWeek.SuspendLayout()
         Me.TableLayoutPanel1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -125,7 +125,7 @@ Partial Class frmListeVisites
         'tabVisites
         '
         Me.tabVisites.Controls.Add(Me.TabAll)
-        Me.tabVisites.Controls.Add(Me.TabThisWek)
+        Me.tabVisites.Controls.Add(Me.TabThisWeek)
         resources.ApplyResources(Me.tabVisites, "tabVisites")
         Me.tabVisites.Name = "tabVisites"
         Me.tabVisites.SelectedIndex = 0
@@ -137,12 +137,12 @@ Partial Class frmListeVisites
         Me.TabAll.Name = "TabAll"
         Me.TabAll.UseVisualStyleBackColor = True
         '
-        'TabThisWek
+        'TabThisWeek
         '
-        Me.TabThisWek.Controls.Add(Me.lvVisitesWeek)
-        resources.ApplyResources(Me.TabThisWek, "TabThisWek")
-        Me.TabThisWek.Name = "TabThisWek"
-        Me.TabThisWek.UseVisualStyleBackColor = True
+        Me.TabThisWeek.Controls.Add(Me.lvVisitesWeek)
+        resources.ApplyResources(Me.TabThisWeek, "TabThisWeek")
+        Me.TabThisWeek.Name = "TabThisWeek"
+        Me.TabThisWeek.UseVisualStyleBackColor = True
         '
         'lvVisitesWeek
         '
@@ -219,7 +219,7 @@ Partial Class frmListeVisites
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Show
         Me.tabVisites.ResumeLayout(False)
         Me.TabAll.ResumeLayout(False)
-        Me.TabThisWek.ResumeLayout(False)
+        Me.TabThisWeek.ResumeLayout(False)
         Me.TableLayoutPanel1.ResumeLayout(False)
         Me.TableLayoutPanel1.PerformLayout()
         Me.ResumeLayout(False)
@@ -241,7 +241,7 @@ Partial Class frmListeVisites
     Friend WithEvents Synchro As ColumnHeader
     Friend WithEvents tabVisites As TabControl
     Friend WithEvents TabAll As TabPage
-    Friend WithEvents TabThisWek As TabPage
+    Friend WithEvents TabThisWeek As TabPage
     Friend WithEvents lvVisitesWeek As ListView
     Friend WithEvents ColumnHeader1 As ColumnHeader
     Friend WithEvents ColumnHeader2 As ColumnHeader

@@ -9,16 +9,16 @@ Public Class frmListeVisites
         Dim sysDate As DateTime = Date.Now
         Dim weekday As Integer = sysDate.DayOfWeek
 
-        ' For the week test, startDate becomes the coming Sunday at 23:59:59 and EndDate this
-        ' week's Monday at 00:00. On a Wednesday (DayOfWeek 3), startDate is 4 days ahead and
-        ' EndDate 2 days back.
+        ' For the week test, FinSemaine becomes the coming Sunday at 23:59:59 and DebutSemaine this
+        ' week's Monday at 00:00. On a Wednesday (DayOfWeek 3), FinSemaine is 4 days ahead and
+        ' DebutSemaine 2 days back.
         If weekday = 0 Then
             weekday = 7  ' convert Sunday from 0 to 7
         End If
         weekday = 7 - weekday
 
-        Dim startDate As DateTime = DateAdd(DateInterval.Day, weekday, sysDate)
-        startDate = New DateTime(startDate.Year, startDate.Month, startDate.Day, 23, 59, 59)
+        Dim FinSemaine As DateTime = DateAdd(DateInterval.Day, weekday, sysDate)
+        FinSemaine = New DateTime(FinSemaine.Year, FinSemaine.Month, FinSemaine.Day, 23, 59, 59)
 
         weekday = sysDate.DayOfWeek
 
@@ -26,8 +26,8 @@ Public Class frmListeVisites
             weekday = 7  ' convert Sunday from 0 to 7
         End If
         weekday = 1 - weekday
-        Dim EndDate As DateTime = DateAdd(DateInterval.Day, weekday, sysDate)
-        EndDate = New DateTime(EndDate.Year, EndDate.Month, EndDate.Day, 0, 0, 0)
+        Dim DebutSemaine As DateTime = DateAdd(DateInterval.Day, weekday, sysDate)
+        DebutSemaine = New DateTime(DebutSemaine.Year, DebutSemaine.Month, DebutSemaine.Day, 0, 0, 0)
 
         Dim rs As ADODB.Recordset = New ADODB.Recordset
         Try
@@ -69,10 +69,10 @@ Public Class frmListeVisites
                 Dim itm As ListViewItem
                 ' A null or unconvertible date is swallowed and leaves bWeek False, so the row
                 ' shows only in the full list.
-                Dim bWeek As Object = False
+                Dim bWeek As Boolean = False
                 Try
                     Dim dtLine As DateTime = CType(rs.Fields(3).Value, Date)
-                    bWeek = dtLine >= EndDate AndAlso dtLine <= startDate
+                    bWeek = dtLine >= DebutSemaine AndAlso dtLine <= FinSemaine
                 Catch ex As Exception
 
                 End Try
@@ -94,13 +94,13 @@ Public Class frmListeVisites
         If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
     End Sub
 
-    Private Sub frmListeDemandesRetour_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmListeVisites_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         WinFormSaveSizePos(Me, "", False)
         ' Column widths are saved and restored for lvVisites only.
         LVSaveColsSize(Me, lvVisites, "", False, "")
     End Sub
 
-    Private Sub frmListeDemandesRetour_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmListeVisites_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         B1MobileClient.SetFont(Me)
         B1MobileClient.BigTitle(Me)
 
@@ -113,7 +113,7 @@ Public Class frmListeVisites
         Me.Close()
     End Sub
 
-    Private Sub bNouvelle_Click(sender As Object, e As EventArgs) Handles bNouveau.Click
+    Private Sub bNouveau_Click(sender As Object, e As EventArgs) Handles bNouveau.Click
         Dim frm As New frmVisite
         frm.MdiParent = Me.ParentForm
         WinFormLoadSizePos(frm, "", False)

@@ -31,7 +31,7 @@ Partial Public Class frmReprise
             ' and shown, and False is returned.
             ExecuteQuery("ROLLBACK TRANSACTION")
             AddLog("Echec d'enregistrement de l'inventaire : " & Ex.Message & Ex.StackTrace, True)
-            frmMessageBoxOO.ShowMsg("L'enregistrement de l'inventaire : " & Ex.Message, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.Erreur)
+            frmMessageBoxOO.ShowMsg("L'enregistrement de l'inventaire : " & Ex.Message, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.erreur)
             Return False
         End Try
     End Function
@@ -164,7 +164,7 @@ Partial Public Class frmReprise
         Catch ex As Exception
             ExecuteQuery("ROLLBACK TRANSACTION")
             AddLog("Echec d'enregistrement d'une reprise : " & ex.Message & ex.StackTrace, True)
-            frmMessageBoxOO.ShowMsg("L'enregistrement de la reprise a échoué : " & ex.Message, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.Erreur)
+            frmMessageBoxOO.ShowMsg("L'enregistrement de la reprise a échoué : " & ex.Message, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.erreur)
             Return False
         End Try
 
@@ -224,7 +224,7 @@ Partial Public Class frmReprise
             End Select
         Catch ex As Exception
             AddLog("Echec de chargement  : " & ex.Message & ex.StackTrace, True)
-            frmMessageBoxOO.ShowMsg("Le chargement a échoué : " & ex.Message, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.Erreur)
+            frmMessageBoxOO.ShowMsg("Le chargement a échoué : " & ex.Message, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.erreur)
             ' On a load failure the form is closed rather than left partly filled.
             ' FermetureAutorisee is set before Close.
             FermetureAutorisee = True

@@ -408,7 +408,7 @@ Partial Public Class frmReprise
             Me.tDocTotal.Left = Me.tTotal.Left - Me.Panel2.Left
             Me.tDocTotal.Width = Me.tTotal.Width
         Catch ex As Exception
-            frmMessageBoxOO.ShowMsg(ex.Message, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.Erreur)
+            frmMessageBoxOO.ShowMsg(ex.Message, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.erreur)
         End Try
     End Sub
 
@@ -460,7 +460,7 @@ Partial Public Class frmReprise
     Private Sub frmReprise_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         'Si le client n'est pas encore valide, pas la peine d'avertir l'utilisateur
         If Not FermetureAutorisee AndAlso Me.bOk.Enabled AndAlso Me.tCardCode2.Text.Trim <> "" AndAlso Me.LVLignes.Items.Count = 0 Then
-            frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strOkOuAnnulerPourFermer, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.Avertissement)
+            frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strOkOuAnnulerPourFermer, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.avertissement)
             e.Cancel = True
         End If
 

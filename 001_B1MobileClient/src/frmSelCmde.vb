@@ -35,8 +35,8 @@ Public Class frmSelCmde
         End Try
     End Sub
 
-    Public Overloads Sub ShowDialog(pCardode As String, pTextBoxRetour As TextBox)
-        CardCode = pCardode
+    Public Overloads Sub ShowDialog(pCardCode As String, pTextBoxRetour As TextBox)
+        CardCode = pCardCode
         TextBoxRetour = pTextBoxRetour
         MyBase.ShowDialog()
     End Sub
@@ -46,7 +46,7 @@ Public Class frmSelCmde
             LoadDocs()
 
         Catch ex As Exception
-            frmMessageBoxOO.ShowMsg(ex.Message, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.Erreur)
+            frmMessageBoxOO.ShowMsg(ex.Message, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.erreur)
         End Try
     End Sub
 
@@ -55,7 +55,7 @@ Public Class frmSelCmde
             TextBoxRetour.Text = lvDocs.SelectedItems(0).Text
             Me.Close()
         Else
-            frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strSelectionnerLigne, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.Information)
+            frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strSelectionnerLigne, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.information)
         End If
     End Sub
 
@@ -73,7 +73,7 @@ Public Class frmSelCmde
     ''' </summary>
     Private Sub bConsult_Click(sender As Object, e As EventArgs) Handles bConsult.Click
         If lvDocs.SelectedItems.Count <> 1 Then
-            frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strSelectionnerLigne, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.Information)
+            frmMessageBoxOO.ShowMsg(B1MTranslate.Resources.Resources.strSelectionnerLigne, 1, "OK", Nothing, Nothing, Nothing, frmMessageBoxOO.en_TypeMsg.information)
             Exit Sub
         End If
         Dim Num As String = lvDocs.SelectedItems(0).Text.Trim

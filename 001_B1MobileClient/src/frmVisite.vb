@@ -282,7 +282,7 @@ Public Class frmVisite
     Me.Text = "Visite N°" & Me.ClgCode.ToString
     rs.Open(req, modB1MobileClient.ADOcn)
     If rs.EOF Then
-      ObsaTix.frmMessageBoxOO.ShowMsg("Activité '" & pClgCode.ToString & "' inaccessible.", 1, "OK", Nothing, Nothing, Nothing, Global.ObsaTix.frmMessageBoxOO.en_TypeMsg.Erreur)
+      ObsaTix.frmMessageBoxOO.ShowMsg("Activité '" & pClgCode.ToString & "' inaccessible.", 1, "OK", Nothing, Nothing, Nothing, Global.ObsaTix.frmMessageBoxOO.en_TypeMsg.erreur)
       Me.Close()
       rs.Close()
       LoadVisite = False

@@ -32,7 +32,7 @@ Public Module modB1MobileClient
     Public FTPDirNotif As String = ""
     Public FTPDirSendLivrabilite As String = ""
     Public NomFicNotif As String = ""
-    Public SyncInterruptReQuested As Boolean
+    Public SyncInterruptRequested As Boolean
 
     Public frmMasterInstance As Form
 
@@ -164,7 +164,7 @@ Public Module modB1MobileClient
     End Sub
 #End Region
 
-#Region "Fonctions écrites avec d'autres tickets"
+#Region "Réseau, points de vente et articles"
     Public Function IsWANConnected(ByRef pErr As String, pX As Boolean) As Boolean
         ' Le réseau est joignable quand le serveur FTP (hôte[:port]) accepte une connexion
         Try

@@ -33,7 +33,7 @@ Module modGetter
                 ' field 2 is 'Ok' or a status text, stored as the document's status.
                 ACKrow = sLine.Split("·"c)
                 If Tables.ContainsKey(ACKrow(0)) Then
-                    RS.Open("SELECT DocEntry FROM " & Tables(ACKrow(0)) & " WHERE U_IXVINOR_B1M_DATES='" & StrClean(ACKrow(1), False) & "'", ADOcn, CursorTypeEnum.adOpenUnspecified, LockTypeEnum.adLockUnspecified, -1)
+                    RS.Open("SELECT DocEntry FROM " & Tables(ACKrow(0)) & " WHERE U_IXVINOR_B1M_DATES='" & StrClean(ACKrow(1), False) & "'", ADOcn, CursorTypeEnum.adOpenUnspecified, LockTypeEnum.adLockUnspecified, CommandTypeEnum.adCmdUnspecified)
                     If RS.EOF = False Then
                         DocEntry = CInt(RS.Fields(0).Value)
                     Else
@@ -75,7 +75,7 @@ Module modGetter
             New clsGetterAvoirsRetours, New clsGetterActivites, New clsGetterDemandesRetour, New clsGetterLivrabilite,
             New clsGetterSAV, New clsGetterStats, New clsGetterBPTabs}
         For Each G As clsDefaultGetter In Getters
-            If SyncInterruptReQuested Then Exit For
+            If SyncInterruptRequested Then Exit For
             Try
                 If G.DownloadData(pPrgBarEtape) Then
                     G.DecryptDecompress()

@@ -68,8 +68,7 @@ Partial Public Class frmBP
             ' The file name depends only on the card code, so repeated requests for one customer
             ' use the same name.
             Dim FicName As String = SHA1("livrabilite:" & strCardCode, False)
-            Dim s As Object = StrCrypt(strCardCode, "CLE_CHIFFREMENT_A_DEFINIR" & B1MLogin & pwd)
-            FileWrite(TEMP & FicName, s, False, False, Nothing)
+            FileWrite(TEMP & FicName, StrCrypt(strCardCode, "CLE_CHIFFREMENT_A_DEFINIR" & B1MLogin & pwd), False, False, Nothing)
 
             ' The server is notified only after the upload reports success, so it is never told
             ' about a request file it did not receive.

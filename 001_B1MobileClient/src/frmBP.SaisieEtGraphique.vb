@@ -15,7 +15,6 @@ Partial Public Class frmBP
     Private Sub bModCon_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bModCon.Click
 
         Dim SQL As String
-        Dim RSet As New ADODB.Recordset
 
         ' The name is required because contacts are matched by [Name] on update and delete.
         If CntName.Text.Trim = "" Then
@@ -411,7 +410,7 @@ Partial Public Class frmBP
 
     ' Redimensionnement du bouton "EMail" en fonction de la taille des CtrlEMail dans l'écran détail du PDV.
     '
-    Private Sub frmBP_FontChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CntE_MailL.FontChanged, bMailTo.FontChanged, bEmailContact.FontChanged
+    Private Sub EMail_FontChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CntE_MailL.FontChanged, bMailTo.FontChanged, bEmailContact.FontChanged
 
         Dim strCtrlName As String
         Dim lHeight As Integer
@@ -530,12 +529,12 @@ Partial Public Class frmBP
 
 
     Protected Sub LoadGraphCa()
-        Dim avnt As Double = 0
-        Dim day As Double = 0
-        Dim encCN As Double = 0
+        Dim dPONm1 As Double = 0
+        Dim dPONm1D As Double = 0
+        Dim dPON As Double = 0
         Dim encRO As Double = 0
         Dim RSet As New ADODB.Recordset
-        ' Parcours : les libellés du graphique sont recalculés pour ce client
+        ' Les libellés du graphique sont recalculés pour ce client
         strGraph_CurrentDay = Nothing : dateGraph_EndLastYear = Nothing : CaGraphPanel.Invalidate()
         Try
 
@@ -545,18 +544,18 @@ Partial Public Class frmBP
             If Not RSet.EOF Then
                 Dim obj As Object
                 obj = RSet.Fields("PONm1").Value
-                If Not IsDBNull(obj) Then avnt = CDbl(obj)
+                If Not IsDBNull(obj) Then dPONm1 = CDbl(obj)
                 obj = RSet.Fields("PONm1D").Value
-                If Not IsDBNull(obj) Then day = CDbl(obj)
+                If Not IsDBNull(obj) Then dPONm1D = CDbl(obj)
                 obj = RSet.Fields("PON").Value
-                If Not IsDBNull(obj) Then encCN = CDbl(obj)
+                If Not IsDBNull(obj) Then dPON = CDbl(obj)
                 obj = RSet.Fields("CANm1").Value
                 If Not IsDBNull(obj) Then encRO = CDbl(obj)
                 obj = RSet.Fields("POxN").Value
                 If Not IsDBNull(obj) Then encRO = CDbl(obj)
-                dGraph_PONm1D = day
-                dGraph_PONm1 = avnt
-                dGraph_PON = encCN
+                dGraph_PONm1D = dPONm1D
+                dGraph_PONm1 = dPONm1
+                dGraph_PON = dPON
 
                 bGraph_Inited = True
             Else
@@ -670,7 +669,7 @@ Partial Public Class frmBP
         Dim graph_x2 As Integer = graph_xmin + CInt((graph_xmax - graph_xmin) * (0.2 + 0.25 + 0.1))
         Dim graph_x3 As Integer = graph_xmin + CInt((graph_xmax - graph_xmin) * (0.2 + 0.25 + 0.1 + 0.25))
 
-        '   Mois courant
+        '   CA en cours
         graph_h = (graph_ymin - graph_ymax) * dGraph_PON / maxCA
         grph.FillRectangle(graph_b, New Rectangle(graph_x2, graph_ymin - graph_h, graph_x3 - graph_x2, graph_h))
         grph.DrawString(strGraph_CurrentDay, FontArial, Brushes.Black, New PointF(graph_x2, graph_ymin - (graph_h + 20)))
@@ -678,16 +677,16 @@ Partial Public Class frmBP
         ' The horizontal line shows dGraph_PONm1D across both bars.
         Dim cur_yval As Double = dGraph_PONm1D
         Dim graph_ydate As Integer = (graph_ymin - graph_ymax) * cur_yval / maxCA
-        ' Used as an x coordinate: the line's right end at 95% of the plot width.
-        Dim graph_y3 As Integer = graph_xmin + CInt((graph_xmax - graph_xmin) * 0.95)
+        ' The line's right end at 95% of the plot width.
+        Dim graph_x4 As Integer = graph_xmin + CInt((graph_xmax - graph_xmin) * 0.95)
 
-        grph.DrawLine(BigBlackPen, graph_xmin, graph_ymin - graph_ydate, graph_y3, graph_ymin - graph_ydate)
+        grph.DrawLine(BigBlackPen, graph_xmin, graph_ymin - graph_ydate, graph_x4, graph_ymin - graph_ydate)
 
         Dim strCADateDuJour As String = B1MTranslate.Resources.Resources.strGraphCADateDuJour
         strCADateDuJour = strCADateDuJour + " "
         strCADateDuJour = strCADateDuJour + EuroStrForGraph(dGraph_PONm1D)
         ' The label sits 140 px left of the line's right end and 20 px above it.
-        grph.DrawString(strCADateDuJour, FontArial, Brushes.Black, New PointF(graph_y3 - 140, graph_ymin - graph_ydate - 20))
+        grph.DrawString(strCADateDuJour, FontArial, Brushes.Black, New PointF(graph_x4 - 140, graph_ymin - graph_ydate - 20))
     End Sub
 #End Region
 

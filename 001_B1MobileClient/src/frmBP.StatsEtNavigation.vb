@@ -199,7 +199,7 @@ Partial Public Class frmBP
                     NewDG.ReadOnly = True
                     myTab.Controls.Add(NewDG)
                     NewDG.Dock = DockStyle.Fill
-                    ' Parcours : l'onglet du client précédent est remplacé
+                    ' L'onglet du client précédent est remplacé
                     If Me.Tabs.TabPages.ContainsKey(strTabName) Then Me.Tabs.TabPages.RemoveByKey(strTabName)
                     Me.Tabs.TabPages.Add(myTab)
                 End If
@@ -317,10 +317,9 @@ Partial Public Class frmBP
 
     Public Sub SaveBP()
         Dim strReq As String
-        Dim rs As New ADODB.Recordset
         Dim jours As String = BuildU_IXVINOR_B1M_JOURSOUV()
         strReq = "UPDATE OCRD SET "
-        strReq &= GenarateUpdHeadersControls()
+        strReq &= GenerateUpdHeadersControls()
         ' Removes the ", " left after the last generated pair so the extra columns below can be
         ' appended.
         strReq = strReq.Substring(0, strReq.Length - 2)
@@ -330,10 +329,9 @@ Partial Public Class frmBP
         ExecuteQuery(strReq)
     End Sub
 
-    Public Function GenarateUpdHeadersControls() As String
+    Public Function GenerateUpdHeadersControls() As String
         Dim strReq As String = ""
-        Dim ctrlRoot As Control = Me
-        GenerateUpdForControls(ctrlRoot, strReq)
+        GenerateUpdForControls(Me, strReq)
         Return strReq
     End Function
 
@@ -452,8 +450,7 @@ Partial Public Class frmBP
         End If
         strReq = "SELECT * FROM CRD1 WHERE CardCode='" & Objets.StrClean(strCardCode, False) & "' AND AdresType='" & Objets.StrClean(strAdrType, False) & "' AND Address='" & Objets.StrClean(TVAdresses.SelectedNode.Text, False) & "'"
         rs.Open(strReq, ADOcn)
-        Dim ctrlPanel As Control = SplitContainer2.Panel2
-        LoadControls(ctrlPanel, rs, 0)
+        LoadControls(SplitContainer2.Panel2, rs, 0)
         rs.Close()
         If Not bTab_Adresses_IsReadOnly Then
             bModAdr.Enabled = True
@@ -479,8 +476,7 @@ Partial Public Class frmBP
             ' The contact is looked up by its displayed name, not by a code.
             strReq = "SELECT * FROM OCPR WHERE CardCode='" & Objets.StrClean(strCardCode, False) & "' AND [Name]='" & Objets.StrClean(LVContacts.SelectedItems(0).Text, False) & "'"
             rs.Open(strReq, ADOcn)
-            Dim ctrlPanel As Control = SplitContainer1.Panel2
-            LoadControls(ctrlPanel, rs, 3)
+            LoadControls(SplitContainer1.Panel2, rs, 3)
             rs.Close()
             If Not bTab_Contacts_IsReadOnly Then
                 bModCon.Enabled = True
@@ -492,7 +488,7 @@ Partial Public Class frmBP
 
 #End Region
 
-#Region "Reprr ouvrir docs"
+#Region "Rouvrir docs"
     Private Sub LVCommandes_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles LVCommandes.DoubleClick
         If LVCommandes.SelectedItems.Count > 0 Then
             Dim myDocForm As New frmReprise

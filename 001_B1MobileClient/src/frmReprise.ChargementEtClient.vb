@@ -49,7 +49,7 @@ Partial Public Class frmReprise
             tNumAtCard.Text = tRS.Fields("NumAtCard").Value
             dDocDate.Value = tRS.Fields("DocDate").Value
             dDocDueDate.Value = tRS.Fields("DocDueDate").Value
-            tCommentaire.Text = GetStr(tRS.Fields("Comments").Value, False).ToString.Replace(vbCrLf, vbCr).Replace(vbCr, vbCrLf)
+            tCommentaire.Text = GetStr(tRS.Fields("Comments").Value, False).Replace(vbCrLf, vbCr).Replace(vbCr, vbCrLf)
 
             tReprCmde.Text = GetStr(tRS.Fields("U_IXVINOR_B1M_REPRCMD").Value, False)
 
@@ -162,7 +162,7 @@ Partial Public Class frmReprise
     End Sub
 
     Public Sub LoadDoc_Inventaire()
-        Dim tRS As New ADODB.Recordset, t2RS As New ADODB.Recordset
+        Dim tRS As New ADODB.Recordset
 
         Dim tReq As String = "SELECT * FROM Inventaire"
         tRS.Open(tReq, ADOcn)
@@ -185,7 +185,7 @@ Partial Public Class frmReprise
     End Sub
 
     Public Sub LoadDoc_RetourMarmotte(ByVal pDocEntry As Integer, Optional ByVal pDuplique As Boolean = False)
-        Dim tRS As New ADODB.Recordset, t2RS As New ADODB.Recordset
+        Dim tRS As New ADODB.Recordset
 
         If Not pDuplique Then DocEntry = pDocEntry
 
@@ -247,7 +247,7 @@ Partial Public Class frmReprise
         ' Every row is summed, including padded text rows.
         If TypeDoc <> enTypeDoc.RetourMarmotte AndAlso TypeDoc <> enTypeDoc.Inventaire Then
             For i As Integer = 0 To LVLignes.Items.Count - 1
-                tTotalDoc = tTotalDoc + xVal(LVLignes.Items(i).SubItems(9).Text)
+                tTotalDoc = tTotalDoc + xVal(LVLignes.Items(i).SubItems(icTotal).Text)
             Next
             tDocTotal.Text = Format(tTotalDoc, "0.00 €")
         End If

@@ -16,8 +16,6 @@ Partial Public Class frmReprise
         Select Case pTypeDoc
             Case enTypeDoc.Avoir
                 Me.Text = Translate.strReprise
-                Select Case Me.IsReadOnly
-                End Select
 
             Case enTypeDoc.BC
                 Me.Text = Translate.strCommande
@@ -25,9 +23,9 @@ Partial Public Class frmReprise
                 tReprCmde.Visible = False
                 lReprCmd.Visible = False
                 bSelCmde.Visible = False
-                LVLignes.Columns(5).Width = 0
-                LVLignes.Columns(6).Width = 0
-                LVLignes.Columns(7).Width = 0
+                LVLignes.Columns(icU_ANCIENNETE).Width = 0
+                LVLignes.Columns(icU_TX_CALCUL).Width = 0
+                LVLignes.Columns(icU_TX_APPLI).Width = 0
                 RedimTextBoxs()
 
             Case enTypeDoc.RetourMarmotte, enTypeDoc.Inventaire
@@ -57,13 +55,13 @@ Partial Public Class frmReprise
                 TabControl1.Height += 60
                 ' A width of 0 hides a column. Indexes match the SubItems read when lines are
                 ' saved.
-                LVLignes.Columns(3).Width = 0
-                LVLignes.Columns(4).Width = 0
-                LVLignes.Columns(8).Width = 0
-                LVLignes.Columns(9).Width = 0
-                LVLignes.Columns(5).Width = 0
-                LVLignes.Columns(6).Width = 0
-                LVLignes.Columns(7).Width = 0
+                LVLignes.Columns(icPriceBefDi).Width = 0
+                LVLignes.Columns(icDiscPrcnt).Width = 0
+                LVLignes.Columns(icPrice).Width = 0
+                LVLignes.Columns(icTotal).Width = 0
+                LVLignes.Columns(icU_ANCIENNETE).Width = 0
+                LVLignes.Columns(icU_TX_CALCUL).Width = 0
+                LVLignes.Columns(icU_TX_APPLI).Width = 0
                 tQte.Enabled = False
                 ' Quantity is fixed at 1 and cannot be edited for this document type.
                 tQte.Value = "1"
@@ -114,10 +112,10 @@ Partial Public Class frmReprise
 
     Public Function SaveDoc_BC() As Boolean
         Dim rs As New Recordset
-        Dim ts, ta, tg As Integer, tsql As String
-        Dim tCodeARValo As String, tCdeTranmettre As String
-        Dim tRef As String
-        Dim tEtiq As String
+        Dim tDocEntry, tLigne, tNbTextes As Integer, tsql As String
+        Dim tCodeARValo As String, tTransmettre As String
+        Dim tARMode As String
+        Dim tARValo As String
 
         ' The transaction opens before Try, so the deletes, header and lines are all undone
         ' together by the rollback in Catch.
@@ -132,27 +130,27 @@ Partial Public Class frmReprise
                 ' On an empty ORDR, Max returns one row holding NULL, so the NULL test handles
                 ' that case as well as EOF.
                 If rs.EOF OrElse IsDBNull(rs.Fields(0).Value) Then
-                    ts = 1000000
+                    tDocEntry = 1000000
                 Else
-                    ts = rs.Fields(0).Value
+                    tDocEntry = rs.Fields(0).Value
                 End If
                 ' Provisional numbers always start at 1000000. For example, Max = 41 gives 42,
                 ' which becomes 1000000, while Max = 1000005 gives 1000006.
-                If ts < 999999 Then ts = 1000000
+                If tDocEntry < 999999 Then tDocEntry = 1000000
                 rs.Close()
             Else
                 'Annule document existant
                 ExecuteQuery("DELETE FROM ORDR WHERE DocEntry=" & DocEntry.ToString)
                 ExecuteQuery("DELETE FROM RDR1 WHERE DocEntry=" & DocEntry.ToString)
                 ExecuteQuery("DELETE FROM RDR10 WHERE DocEntry=" & DocEntry.ToString)
-                ts = DocEntry
+                tDocEntry = DocEntry
             End If
-            Dim tTyp As String
+            Dim tTrnspCode As String
             ' The unquoted NULL goes straight into the TrnspCode value.
             If cTrsnpCode.SelectedIndex < 0 Then
-                tTyp = "NULL"
+                tTrnspCode = "NULL"
             Else
-                tTyp = DirectCast(cTrsnpCode.SelectedItem, Duplet).Code
+                tTrnspCode = DirectCast(cTrsnpCode.SelectedItem, Duplet).Code
             End If
 
             ' Like TrnspCode, no selection stores an SQL NULL; a code is written quoted.
@@ -166,11 +164,11 @@ Partial Public Class frmReprise
             ' With no mode selected, ToString throws and the whole save rolls back.
             Select Case cARMode.SelectedItem.ToString
                 Case Translate.strParEMail
-                    tRef = "EMail"
+                    tARMode = "EMail"
                 Case Translate.strParFax
-                    tRef = "Fax"
+                    tARMode = "Fax"
                 Case Else
-                    tRef = "(aucun)"
+                    tARMode = "(aucun)"
             End Select
             tCodeARValo = ""
             If cARValo.SelectedItem IsNot Nothing Then tCodeARValo = cARValo.SelectedItem.ToString
@@ -178,43 +176,43 @@ Partial Public Class frmReprise
             ' This compares display text with the translated resource, so the 'O' flag depends on
             ' the list items using that same resource string.
             If tCodeARValo = Translate.strChiffré Then
-                tEtiq = "O"
+                tARValo = "O"
             Else
-                tEtiq = "N"
+                tARValo = "N"
             End If
 
-            tCdeTranmettre = "N"
-            If cTransmettre.Checked Then tCdeTranmettre = "O"
+            tTransmettre = "N"
+            If cTransmettre.Checked Then tTransmettre = "O"
 
             ' dDocDate.Text is parsed with CDate under the current culture. Text that does not
             ' parse throws and rolls the save back.
-            tsql = "INSERT INTO ORDR (SeriesName, DocEntry, DocNum, DocType, DocStatus, DocDate, DocDueDate, CardCode, CardName, Address, NumAtCard, Address2, ShipToCode, PayToCode, B1MStatut, Comments, TrnspCode, U_IXVINOR_B1M_ARMODE, U_IXVINOR_B1M_ARVALO, U_IXVINOR_B1M_ARDEST, U_IXVINOR_B1M_ORIGDOC, U_IXVINOR_B1M_DATES, Transmettre,CANCELED) VALUES ('Vente', " & ts.ToString & ", -1, 'I', 'O', " & StrClean(Date2SQL(CDate(dDocDate.Text), True, False), False) & ", " & StrClean(Date2SQL(CDate(dDocDueDate.Text), True, False), False) & ", '" & StrClean(tCardCode2.Text, False) & "', '" & StrClean(tCardName.Text, False) & "','" & StrClean(tAdrFact.Text, False) & "','" & StrClean(tNumAtCard.Text, False) & "','" & StrClean(tAdrLiv.Text, False) & "', '" & StrClean(cAdrLiv.Text, False) & "','" & StrClean(cAdrFact.Text, False) & "','Nouveau','" & StrClean(tCommentaire.Text, False) & "', " & tTyp & ", '" & StrClean(tRef, False) & "', '" & StrClean(tEtiq, False) & "','" & StrClean(tARDest.Text, False) & "'," & tOrigDoc & ",'" & StrClean(DATES, False) & "','" & StrClean(tCdeTranmettre, False) & "','N')"
+            tsql = "INSERT INTO ORDR (SeriesName, DocEntry, DocNum, DocType, DocStatus, DocDate, DocDueDate, CardCode, CardName, Address, NumAtCard, Address2, ShipToCode, PayToCode, B1MStatut, Comments, TrnspCode, U_IXVINOR_B1M_ARMODE, U_IXVINOR_B1M_ARVALO, U_IXVINOR_B1M_ARDEST, U_IXVINOR_B1M_ORIGDOC, U_IXVINOR_B1M_DATES, Transmettre,CANCELED) VALUES ('Vente', " & tDocEntry.ToString & ", -1, 'I', 'O', " & StrClean(Date2SQL(CDate(dDocDate.Text), True, False), False) & ", " & StrClean(Date2SQL(CDate(dDocDueDate.Text), True, False), False) & ", '" & StrClean(tCardCode2.Text, False) & "', '" & StrClean(tCardName.Text, False) & "','" & StrClean(tAdrFact.Text, False) & "','" & StrClean(tNumAtCard.Text, False) & "','" & StrClean(tAdrLiv.Text, False) & "', '" & StrClean(cAdrLiv.Text, False) & "','" & StrClean(cAdrFact.Text, False) & "','Nouveau','" & StrClean(tCommentaire.Text, False) & "', " & tTrnspCode & ", '" & StrClean(tARMode, False) & "', '" & StrClean(tARValo, False) & "','" & StrClean(tARDest.Text, False) & "'," & tOrigDoc & ",'" & StrClean(DATES, False) & "','" & StrClean(tTransmettre, False) & "','N')"
 
             ExecuteQuery(tsql)
 
-            ta = 0
-            tg = 0
-            While ta <= LVLignes.Items.Count - 1
+            tLigne = 0
+            tNbTextes = 0
+            While tLigne <= LVLignes.Items.Count - 1
 
-                If LVLignes.Items(ta).Text.Trim = "" Then
-                    ' A row with a blank item code is a comment row. tg counts the comment rows
-                    ' written so far, so ta - tg is the LineNum of the last item row before this
+                If LVLignes.Items(tLigne).Text.Trim = "" Then
+                    ' A row with a blank item code is a comment row. tNbTextes counts the comment rows
+                    ' written so far, so tLigne - tNbTextes is the LineNum of the last item row before this
                     ' one. For rows [item, item, blank] that gives 2 - 1 = 1, and a leading
                     ' comment gets -1.
-                    Do While ta <= LVLignes.Items.Count - 1 AndAlso LVLignes.Items(ta).Text.Trim = ""
-                        tg += 1
-                        tsql = "INSERT INTO RDR10 (DocEntry, LineSeq, AftLineNum, OrderNum, LineText) VALUES ( " & ts.ToString & ", " & tg.ToString & ", " & (ta - tg).ToString & ", " & tg.ToString & ", '" & StrClean(LVLignes.Items(ta).SubItems(1).Text, False) & "')"
+                    Do While tLigne <= LVLignes.Items.Count - 1 AndAlso LVLignes.Items(tLigne).Text.Trim = ""
+                        tNbTextes += 1
+                        tsql = "INSERT INTO RDR10 (DocEntry, LineSeq, AftLineNum, OrderNum, LineText) VALUES ( " & tDocEntry.ToString & ", " & tNbTextes.ToString & ", " & (tLigne - tNbTextes).ToString & ", " & tNbTextes.ToString & ", '" & StrClean(LVLignes.Items(tLigne).SubItems(icDscription).Text, False) & "')"
                         ExecuteQuery(tsql)
-                        ta += 1
+                        tLigne += 1
                     Loop
-                    ' Skips the increment below, because the inner loop has already moved ta to
+                    ' Skips the increment below, because the inner loop has already moved tLigne to
                     ' the next item row or to the end.
                     Continue While
                 End If
 
-                ' Ligne d'article : LineNum et VisOrder ne comptent que les lignes d'articles (ta - tg).
-                OuvreRequete("INSERT INTO RDR1 (DocEntry, LineNum, VisOrder, ItemCode, Dscription, Quantity, PriceBefDi, DiscPrcnt, Price, LineTotal, ShipDate, OpenQty, SlpCode) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)", ts, ta - tg, ta - tg, LVLignes.Items(ta).Text, LVLignes.Items(ta).SubItems(1).Text, xVal(LVLignes.Items(ta).SubItems(2).Text), xVal(LVLignes.Items(ta).SubItems(3).Text), xVal(LVLignes.Items(ta).SubItems(4).Text), xVal(LVLignes.Items(ta).SubItems(8).Text), xVal(LVLignes.Items(ta).SubItems(9).Text), dDocDueDate.Value, xVal(LVLignes.Items(ta).SubItems(2).Text), If(SlpCode = "", DBNull.Value, CObj(xVal(SlpCode))))
-                ta += 1
+                ' Ligne d'article : LineNum et VisOrder ne comptent que les lignes d'articles (tLigne - tNbTextes).
+                OuvreRequete("INSERT INTO RDR1 (DocEntry, LineNum, VisOrder, ItemCode, Dscription, Quantity, PriceBefDi, DiscPrcnt, Price, LineTotal, ShipDate, OpenQty, SlpCode) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)", tDocEntry, tLigne - tNbTextes, tLigne - tNbTextes, LVLignes.Items(tLigne).Text, LVLignes.Items(tLigne).SubItems(icDscription).Text, xVal(LVLignes.Items(tLigne).SubItems(icQuantity).Text), xVal(LVLignes.Items(tLigne).SubItems(icPriceBefDi).Text), xVal(LVLignes.Items(tLigne).SubItems(icDiscPrcnt).Text), xVal(LVLignes.Items(tLigne).SubItems(icPrice).Text), xVal(LVLignes.Items(tLigne).SubItems(icTotal).Text), dDocDueDate.Value, xVal(LVLignes.Items(tLigne).SubItems(icQuantity).Text), If(SlpCode = "", DBNull.Value, CObj(xVal(SlpCode))))
+                tLigne += 1
 
             End While
 
@@ -230,10 +228,10 @@ Partial Public Class frmReprise
 
     Public Function SaveDoc_Avoir() As Boolean
         Dim rs As New Recordset
-        Dim ts As Integer, tsql As String
-        Dim tCodeARValo As String, tCdeTranmettre As String
-        Dim tRef As String
-        Dim tEtiq As String
+        Dim tDocEntry As Integer, tsql As String
+        Dim tCodeARValo As String, tTransmettre As String
+        Dim tARMode As String
+        Dim tARValo As String
 
         ExecuteQuery("BEGIN TRANSACTION")
         Try
@@ -242,24 +240,24 @@ Partial Public Class frmReprise
             If DocEntry < 0 Then
                 rs.Open("SELECT Max(DocEntry)+1 FROM ORIN", ADOcn)
                 If rs.EOF OrElse IsDBNull(rs.Fields(0).Value) Then
-                    ts = 1000000
+                    tDocEntry = 1000000
                 Else
-                    ts = rs.Fields(0).Value
+                    tDocEntry = rs.Fields(0).Value
                 End If
-                If ts < 999999 Then ts = 1000000
+                If tDocEntry < 999999 Then tDocEntry = 1000000
                 rs.Close()
             Else
                 'Annule document existant
                 ExecuteQuery("DELETE FROM ORIN WHERE DocEntry=" & DocEntry.ToString)
                 ExecuteQuery("DELETE FROM RIN1 WHERE DocEntry=" & DocEntry.ToString)
                 ExecuteQuery("DELETE FROM RIN10 WHERE DocEntry=" & DocEntry.ToString)
-                ts = DocEntry
+                tDocEntry = DocEntry
             End If
-            Dim tTyp As String
+            Dim tTrnspCode As String
             If cTrsnpCode.SelectedIndex < 0 Then
-                tTyp = "NULL"
+                tTrnspCode = "NULL"
             Else
-                tTyp = DirectCast(cTrsnpCode.SelectedItem, Duplet).Code
+                tTrnspCode = DirectCast(cTrsnpCode.SelectedItem, Duplet).Code
             End If
 
             ' Like TrnspCode, no selection stores an SQL NULL; a code is written quoted.
@@ -272,43 +270,43 @@ Partial Public Class frmReprise
 
             Select Case cARMode.SelectedItem.ToString
                 Case Translate.strParEMail
-                    tRef = "EMail"
+                    tARMode = "EMail"
                 Case Translate.strParFax
-                    tRef = "Fax"
+                    tARMode = "Fax"
                 Case Else
-                    tRef = "(aucun)"
+                    tARMode = "(aucun)"
             End Select
 
             tCodeARValo = ""
             If cARValo.SelectedItem IsNot Nothing Then tCodeARValo = cARValo.SelectedItem.ToString
 
             If tCodeARValo = Translate.strChiffré Then
-                tEtiq = "O"
+                tARValo = "O"
             Else
-                tEtiq = "N"
+                tARValo = "N"
             End If
 
-            tCdeTranmettre = "N"
-            If cTransmettre.Checked Then tCdeTranmettre = "O"
+            tTransmettre = "N"
+            If cTransmettre.Checked Then tTransmettre = "O"
 
             tsql = "INSERT INTO ORIN (SeriesName, DocEntry, DocNum, DocType, DocStatus, DocDate, DocDueDate, CardCode, CardName, Address, NumAtCard, Address2, ShipToCode, PayToCode, B1MStatut, Comments, TrnspCode, U_IXVINOR_B1M_ARMODE, U_IXVINOR_B1M_ARVALO, U_IXVINOR_B1M_ARDEST, U_IXVINOR_B1M_ORIGDOC, U_IXVINOR_B1M_DATES,  Transmettre, CANCELED, U_IXVINOR_B1M_REPRCMD, U_IXVINOR_B1M_REPRID, TypeReprise) " &
-                   "VALUES ('Vente', " & ts.ToString & ", -1, 'I', 'O', " & Date2SQL(dDocDate.Value, True, False) & ", " & Date2SQL(dDocDueDate.Value, True, False) & ", '" & StrClean(tCardCode2.Text, False) & "', '" & StrClean(tCardName.Text, False) & "','" & StrClean(tAdrFact.Text, False) & "','" & StrClean(tNumAtCard.Text, False) & "','" & StrClean(tAdrLiv.Text, False) & "', '" & StrClean(cAdrLiv.Text, False) & "','" & StrClean(cAdrFact.Text, False) & "','Nouveau','" & StrClean(tCommentaire.Text, False) & "', " & tTyp & ", '" & StrClean(tRef, False) & "', '" & StrClean(tEtiq, False) & "','" & StrClean(tARDest.Text, False) & "'," & tOrigDoc & ",'" & StrClean(DATES, False) & "','" & StrClean(tCdeTranmettre, False) & "','N', '" & StrClean(tReprCmde.Text, False) & "', '" & StrClean(tId.Text, False) & "','" & IIf(TypeReprise = enTypeReprise.PourAvoir, "RA", "RS") & "')"
+                   "VALUES ('Vente', " & tDocEntry.ToString & ", -1, 'I', 'O', " & Date2SQL(dDocDate.Value, True, False) & ", " & Date2SQL(dDocDueDate.Value, True, False) & ", '" & StrClean(tCardCode2.Text, False) & "', '" & StrClean(tCardName.Text, False) & "','" & StrClean(tAdrFact.Text, False) & "','" & StrClean(tNumAtCard.Text, False) & "','" & StrClean(tAdrLiv.Text, False) & "', '" & StrClean(cAdrLiv.Text, False) & "','" & StrClean(cAdrFact.Text, False) & "','Nouveau','" & StrClean(tCommentaire.Text, False) & "', " & tTrnspCode & ", '" & StrClean(tARMode, False) & "', '" & StrClean(tARValo, False) & "','" & StrClean(tARDest.Text, False) & "'," & tOrigDoc & ",'" & StrClean(DATES, False) & "','" & StrClean(tTransmettre, False) & "','N', '" & StrClean(tReprCmde.Text, False) & "', '" & StrClean(tId.Text, False) & "','" & IIf(TypeReprise = enTypeReprise.PourAvoir, "RA", "RS") & "')"
             ExecuteQuery(tsql)
 
-            Dim ti As Integer, tj As Integer
-            ti = 0
-            tj = 0
+            Dim tLigne As Integer, tNbTextes As Integer
+            tLigne = 0
+            tNbTextes = 0
 
-            While ti <= LVLignes.Items.Count - 1
+            While tLigne <= LVLignes.Items.Count - 1
 
-                If LVLignes.Items(ti).Text.Trim = "" Then
+                If LVLignes.Items(tLigne).Text.Trim = "" Then
 
-                    ' tj counts comment rows, so ti - tj stays the LineNum of the item row just
+                    ' tNbTextes counts comment rows, so tLigne - tNbTextes stays the LineNum of the item row just
                     ' before them. An example is [item, blank] giving AftLineNum 1 - 1 = 0.
-                    Do While ti <= LVLignes.Items.Count - 1 AndAlso LVLignes.Items(ti).Text.Trim = ""
-                        tj += 1
-                        ExecuteQuery("INSERT INTO RIN10 (DocEntry, LineSeq, AftLineNum, OrderNum, LineText) VALUES ( " & ts.ToString & ", " & tj.ToString & ", " & (ti - tj).ToString & ", " & tj.ToString & ", '" & StrClean(LVLignes.Items(ti).SubItems(1).Text, False) & "')")
-                        ti += 1
+                    Do While tLigne <= LVLignes.Items.Count - 1 AndAlso LVLignes.Items(tLigne).Text.Trim = ""
+                        tNbTextes += 1
+                        ExecuteQuery("INSERT INTO RIN10 (DocEntry, LineSeq, AftLineNum, OrderNum, LineText) VALUES ( " & tDocEntry.ToString & ", " & tNbTextes.ToString & ", " & (tLigne - tNbTextes).ToString & ", " & tNbTextes.ToString & ", '" & StrClean(LVLignes.Items(tLigne).SubItems(icDscription).Text, False) & "')")
+                        tLigne += 1
                     Loop
                     Continue While
                 End If
@@ -317,8 +315,8 @@ Partial Public Class frmReprise
                 ' the second item gets 2 - 1 = 1. SubItems 2 to 9 feed Quantity through LineTotal
                 ' in that order.
                 ExecuteQuery("INSERT INTO RIN1 (DocEntry, LineNum, LineStatus, ItemCode, Dscription, Quantity, PriceBefDi, DiscPrcnt, U_ANCIENNETE, U_TX_CALCUL, U_TX_APPLI, Price, LineTotal, ShipDate, SlpCode, VisOrder) " &
-                "VALUES ( " & ts.ToString & ", " & (ti - tj).ToString & ", 'O', '" & StrClean(LVLignes.Items(ti).Text, False) & "', '" & StrClean(LVLignes.Items(ti).SubItems(1).Text, False) & "', " & ValClean(xVal(LVLignes.Items(ti).SubItems(2).Text), False, True, True) & ", " & ValClean(xVal(LVLignes.Items(ti).SubItems(3).Text), False, True, True) & ", " & ValClean(xVal(LVLignes.Items(ti).SubItems(4).Text), False, True, True) & ", " & ValClean(xVal(LVLignes.Items(ti).SubItems(5).Text), False, True, True) & ", " & ValClean(xVal(LVLignes.Items(ti).SubItems(6).Text), False, True, True) & ", " & ValClean(xVal(LVLignes.Items(ti).SubItems(7).Text), False, True, True) & ", " & ValClean(xVal(LVLignes.Items(ti).SubItems(8).Text), False, True, True) & ", " & ValClean(xVal(LVLignes.Items(ti).SubItems(9).Text), False, True, True) & ", " & Date2SQL(dDocDueDate.Value, True, False) & ", " & modB1MobileClient.SlpCode.ToString & ", " & (ti - tj).ToString & ")")
-                ti += 1
+                "VALUES ( " & tDocEntry.ToString & ", " & (tLigne - tNbTextes).ToString & ", 'O', '" & StrClean(LVLignes.Items(tLigne).Text, False) & "', '" & StrClean(LVLignes.Items(tLigne).SubItems(icDscription).Text, False) & "', " & ValClean(xVal(LVLignes.Items(tLigne).SubItems(icQuantity).Text), False, True, True) & ", " & ValClean(xVal(LVLignes.Items(tLigne).SubItems(icPriceBefDi).Text), False, True, True) & ", " & ValClean(xVal(LVLignes.Items(tLigne).SubItems(icDiscPrcnt).Text), False, True, True) & ", " & ValClean(xVal(LVLignes.Items(tLigne).SubItems(icU_ANCIENNETE).Text), False, True, True) & ", " & ValClean(xVal(LVLignes.Items(tLigne).SubItems(icU_TX_CALCUL).Text), False, True, True) & ", " & ValClean(xVal(LVLignes.Items(tLigne).SubItems(icU_TX_APPLI).Text), False, True, True) & ", " & ValClean(xVal(LVLignes.Items(tLigne).SubItems(icPrice).Text), False, True, True) & ", " & ValClean(xVal(LVLignes.Items(tLigne).SubItems(icTotal).Text), False, True, True) & ", " & Date2SQL(dDocDueDate.Value, True, False) & ", " & modB1MobileClient.SlpCode.ToString & ", " & (tLigne - tNbTextes).ToString & ")")
+                tLigne += 1
 
             End While
 

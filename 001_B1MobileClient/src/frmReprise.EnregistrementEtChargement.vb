@@ -5,9 +5,8 @@ Imports ObsaTix.Objets
 Partial Public Class frmReprise
     Inherits clsFrmDocBase
 
-#Region "Gestion de la sauvegarde des réponses"
+#Region "Gestion de la sauvegarde des documents"
     Public Function SaveDoc_Inventaire() As Boolean
-        Dim lRS As New ADODB.Recordset
 
         ' The whole inventory is replaced on each save. LineNum is the list index, and that index
         ' counts every row.
@@ -17,9 +16,9 @@ Partial Public Class frmReprise
             For i1 = 0 To LVLignes.Items.Count - 1
                 ExecuteQuery("INSERT INTO Inventaire (LineNum, ItemCode, Dscription, Quantity)" _
                                  & " VALUES ( " & i1.ToString & ", '" & StrClean(LVLignes.Items(i1).Text, False) _
-                                 & "', '" & StrClean(LVLignes.Items(i1).SubItems(1).Text, False) _
+                                 & "', '" & StrClean(LVLignes.Items(i1).SubItems(icDscription).Text, False) _
                                  & "', " & ValClean(
-                                 xVal(LVLignes.Items(i1).SubItems(2).Text), False, True, True) & ")")
+                                 xVal(LVLignes.Items(i1).SubItems(icQuantity).Text), False, True, True) & ")")
             Next
             ' The setting is written before the commit, so a failure here also rolls back the
             ' inventory rows.
@@ -119,30 +118,30 @@ Partial Public Class frmReprise
                          & "','RM'" _
                          & ")")
 
-            Dim lLineNum As Integer = 0
+            Dim lNbTextes As Integer = 0
             Dim i1 As Integer = 0
             ' Rows with a blank item code are free-text rows (LoadDoc_BC adds them that way) and
-            ' are not saved. lLineNum counts the skipped rows, so LineNum and VisOrder stay
+            ' are not saved. lNbTextes counts the skipped rows, so LineNum and VisOrder stay
             ' contiguous. Example: item, text, item gives 0, skipped, 1.
             Do While i1 <= LVLignes.Items.Count - 1
                 If LVLignes.Items(i1).Text.Trim = "" Then
-                    lLineNum += 1
+                    lNbTextes += 1
                     i1 += 1
                 Else
                     ' Supprimer de DemandesRetour l'article scanné
                     ExecuteQuery("INSERT INTO WTR1 (DocEntry, LineNum, LineStatus, ItemCode, Dscription, Quantity" _
                                & ", PriceBefDi, DiscPrcnt, U_ANCIENNETE, U_TX_CALCUL, U_TX_APPLI" _
                                & ", Price, LineTotal, ShipDate, SlpCode, VisOrder) VALUES ( " & lNewDocEntry.ToString _
-                               & ", " & (i1 - lLineNum).ToString & ", 'O'" _
+                               & ", " & (i1 - lNbTextes).ToString & ", 'O'" _
                                & ", '" & StrClean(LVLignes.Items(i1).Text, False) _
-                               & "', '" & StrClean(LVLignes.Items(i1).SubItems(1).Text, False) _
-                               & "', " & ValClean(xVal(LVLignes.Items(i1).SubItems(2).Text), False, True, True) _
+                               & "', '" & StrClean(LVLignes.Items(i1).SubItems(icDscription).Text, False) _
+                               & "', " & ValClean(xVal(LVLignes.Items(i1).SubItems(icQuantity).Text), False, True, True) _
                                & ", 0, 0" _
                                & ", 0, 0, 0" _
                                & ", 0, 0" _
                                & ", " & Date2SQL(dDocDueDate.Value, True, False) _
                                & ", " & SlpCode.ToString _
-                               & ", " & (i1 - lLineNum).ToString _
+                               & ", " & (i1 - lNbTextes).ToString _
                                & ")")
 
                     ' Runs inside the transaction, so a later failure rolls this back too. It
@@ -171,7 +170,7 @@ Partial Public Class frmReprise
     End Function
 #End Region
 
-#Region "Gestion du chargement des réponses"
+#Region "Gestion du chargement des documents"
     Public Sub LoadTypesExpe()
         Dim lRS As New ADODB.Recordset
         Dim lDuplet As Duplet
@@ -239,7 +238,7 @@ Partial Public Class frmReprise
         Dim lRS As New ADODB.Recordset
         Dim lRS2 As New ADODB.Recordset
         Dim i As Integer
-        Dim lDebugPartition As String
+        Dim lFiltreLignes As String
 
         ' When duplicating, DocEntry and DATES are left unchanged, so a later save does not delete
         ' and rewrite the source document.
@@ -273,7 +272,7 @@ Partial Public Class frmReprise
             dDocDate.Value = lRS.Fields("DocDate").Value
             dDocDueDate.Value = lRS.Fields("DocDueDate").Value
 
-            tCommentaire.Text = GetStr(lRS.Fields("Comments").Value, False).ToString.Replace(vbCrLf, vbCr).Replace(vbCr, vbCrLf)
+            tCommentaire.Text = GetStr(lRS.Fields("Comments").Value, False).Replace(vbCrLf, vbCr).Replace(vbCr, vbCrLf)
 
             For i = 0 To cTrsnpCode.Items.Count - 1
                 ' The code is compared with the numeric TrnspCode, with NULL read as 0. The last
@@ -319,8 +318,8 @@ Partial Public Class frmReprise
             lSQLLig = ""
             ' "T" loads all lines. "P" appends a filter taken from a setting. Any other value
             ' keeps lines with no salesperson or the current SlpCode.
-            lDebugPartition = ReadSetting("U_IXVINOR_B1MFLTCMDL", True, False)
-            Select Case lDebugPartition
+            lFiltreLignes = ReadSetting("U_IXVINOR_B1MFLTCMDL", True, False)
+            Select Case lFiltreLignes
                 Case "T"
                     lSQLLig = ""
                 Case "P"
@@ -348,7 +347,7 @@ Partial Public Class frmReprise
                     .SubItems.Add(Format(lRS.Fields("LineTotal").Value, "0.00 €"))
                 End With
 
-                ' 3.1.4 Traitement des textes libres
+                ' Traitement des textes libres
                 lSQLLig = "SELECT * FROM RDR10 WHERE DocEntry=" & pDocEntry.ToString & " AND AftLineNum=" & lRS.Fields("LineNum").Value.ToString & " ORDER BY OrderNum"
                 lRS2.Open(lSQLLig, ADOcn)
                 Do While lRS2.EOF = False

@@ -5,7 +5,7 @@ Partial Public Class frmReprise
     Inherits clsFrmDocBase
 
 
-#Region "Declarations Variables Globales"
+#Region "Tri des lignes"
 
 
     Class MyListViewItemComparer
@@ -48,7 +48,7 @@ Partial Public Class frmReprise
     End Enum
 
 
-    Public Sub ValideLigne(Optional ByVal DoInsert As Boolean = False, Optional ByVal InsertAfert As Boolean = False)
+    Public Sub ValideLigne(Optional ByVal DoInsert As Boolean = False, Optional ByVal InsertAfter As Boolean = False)
         Dim ALI As ListViewItem
         Dim rs As New ADODB.Recordset
 
@@ -80,7 +80,7 @@ Partial Public Class frmReprise
             If DoInsert AndAlso Me.LVLignes.SelectedItems.Count > 0 Then
                 Dim InsertAt As Integer = Me.LVLignes.SelectedItems(0).Index
                 ' bInserer passes False, so the new line goes before the selected one.
-                If InsertAfert Then InsertAt += 1
+                If InsertAfter Then InsertAt += 1
                 ALI = Me.LVLignes.Items.Insert(InsertAt, Me.tItemCode.Text)
             Else
                 ALI = Me.LVLignes.Items.Add(Me.tItemCode.Text)
@@ -99,18 +99,18 @@ Partial Public Class frmReprise
         Else
             ALI = Me.LVLignes.SelectedItems(0)
             ALI.Text = Me.tItemCode.Text
-            ALI.SubItems(1).Text = Me.tDscription.Text
-            ALI.SubItems(2).Text = Me.tQte.Text
+            ALI.SubItems(icDscription).Text = Me.tDscription.Text
+            ALI.SubItems(icQuantity).Text = Me.tQte.Text
             ' When editing an Inventaire line only code, description and quantity change. The
             ' price columns keep their earlier values.
             If Not Me.TypeDoc = enTypeDoc.Inventaire Then
-                ALI.SubItems(3).Text = Format(Objets.xVal(Me.tPriceBefDi.Text), "0.00 €")
-                ALI.SubItems(4).Text = Me.tDiscPrcnt.Text
-                ALI.SubItems(5).Text = Me.tU_ANCIENNETE.Text
-                ALI.SubItems(6).Text = Me.tU_TX_CALCUL.Text
-                ALI.SubItems(7).Text = Objets.xVal(Me.tU_TX_APPLI.Text).ToString & " %"
-                ALI.SubItems(8).Text = Me.tPrice.Text
-                ALI.SubItems(9).Text = Me.tTotal.Text
+                ALI.SubItems(icPriceBefDi).Text = Format(Objets.xVal(Me.tPriceBefDi.Text), "0.00 €")
+                ALI.SubItems(icDiscPrcnt).Text = Me.tDiscPrcnt.Text
+                ALI.SubItems(icU_ANCIENNETE).Text = Me.tU_ANCIENNETE.Text
+                ALI.SubItems(icU_TX_CALCUL).Text = Me.tU_TX_CALCUL.Text
+                ALI.SubItems(icU_TX_APPLI).Text = Objets.xVal(Me.tU_TX_APPLI.Text).ToString & " %"
+                ALI.SubItems(icPrice).Text = Me.tPrice.Text
+                ALI.SubItems(icTotal).Text = Me.tTotal.Text
             End If
         End If
 
@@ -128,17 +128,17 @@ Partial Public Class frmReprise
         If Me.LVLignes.SelectedItems.Count = 0 Then Exit Sub
         Dim ALI As ListViewItem = Me.LVLignes.SelectedItems(0)
 
-        Me.tItemCode.Text = ALI.SubItems(0).Text
-        Me.tDscription.Text = ALI.SubItems(1).Text
-        Me.tQte.Value = xVal(ALI.SubItems(2).Text)
+        Me.tItemCode.Text = ALI.SubItems(icItemCode).Text
+        Me.tDscription.Text = ALI.SubItems(icDscription).Text
+        Me.tQte.Value = xVal(ALI.SubItems(icQuantity).Text)
         If Not Me.TypeDoc = enTypeDoc.RetourMarmotte AndAlso Not Me.TypeDoc = enTypeDoc.Inventaire Then
-            Me.tPriceBefDi.Text = ALI.SubItems(3).Text
-            Me.tDiscPrcnt.Text = ALI.SubItems(4).Text
-            Me.tU_ANCIENNETE.Text = ALI.SubItems(5).Text
-            Me.tU_TX_CALCUL.Text = ALI.SubItems(6).Text
-            Me.tU_TX_APPLI.Text = ALI.SubItems(7).Text
-            Me.tPrice.Text = ALI.SubItems(8).Text
-            Me.tTotal.Text = ALI.SubItems(9).Text
+            Me.tPriceBefDi.Text = ALI.SubItems(icPriceBefDi).Text
+            Me.tDiscPrcnt.Text = ALI.SubItems(icDiscPrcnt).Text
+            Me.tU_ANCIENNETE.Text = ALI.SubItems(icU_ANCIENNETE).Text
+            Me.tU_TX_CALCUL.Text = ALI.SubItems(icU_TX_CALCUL).Text
+            Me.tU_TX_APPLI.Text = ALI.SubItems(icU_TX_APPLI).Text
+            Me.tPrice.Text = ALI.SubItems(icPrice).Text
+            Me.tTotal.Text = ALI.SubItems(icTotal).Text
         End If
     End Sub
 
@@ -202,10 +202,10 @@ Partial Public Class frmReprise
         End If
 
         If Me.tCardCode2.Text.Trim.ToUpper = ClientComptoir.Trim.ToUpper AndAlso ClientComptoir.Trim <> "" Then
-            Dim tCommentaire As String = Me.tCommentaire.Text
+            Dim lCommentaire As String = Me.tCommentaire.Text
             ' The counter client needs all six labels in the comment. If any one is missing the
             ' details are requested again.
-            If tCommentaire.IndexOf("Nom client:") < 0 OrElse tCommentaire.IndexOf("Centrale:") < 0 OrElse tCommentaire.IndexOf("Tel:") < 0 OrElse tCommentaire.IndexOf("Fax:") < 0 OrElse tCommentaire.IndexOf("EMail:") < 0 OrElse tCommentaire.IndexOf("Contact:") < 0 Then
+            If lCommentaire.IndexOf("Nom client:") < 0 OrElse lCommentaire.IndexOf("Centrale:") < 0 OrElse lCommentaire.IndexOf("Tel:") < 0 OrElse lCommentaire.IndexOf("Fax:") < 0 OrElse lCommentaire.IndexOf("EMail:") < 0 OrElse lCommentaire.IndexOf("Contact:") < 0 Then
                 DemandeInfosClientComptoir()
             End If
 

@@ -381,27 +381,27 @@ Partial Public Class frmReprise
     ''' </summary>
     Private Sub RedimTextBoxs()
         Try
-            Me.tItemCode.Width = Me.LVLignes.Columns(0).Width + 1
+            Me.tItemCode.Width = Me.LVLignes.Columns(icItemCode).Width + 1
             Me.bSelArticle.Top = Me.tItemCode.Top
             Me.bSelArticle.Left = Me.tItemCode.Left + Me.tItemCode.Width - Me.bSelArticle.Width
             Me.tDscription.Left = Me.tItemCode.Left + Me.tItemCode.Width
-            Me.tDscription.Width = Me.LVLignes.Columns(1).Width
+            Me.tDscription.Width = Me.LVLignes.Columns(icDscription).Width
             Me.tQte.Left = Me.tDscription.Left + Me.tDscription.Width
-            Me.tQte.Width = Me.LVLignes.Columns(2).Width
+            Me.tQte.Width = Me.LVLignes.Columns(icQuantity).Width
             Me.tPriceBefDi.Left = Me.tQte.Left + Me.tQte.Width
-            Me.tPriceBefDi.Width = Me.LVLignes.Columns(3).Width
+            Me.tPriceBefDi.Width = Me.LVLignes.Columns(icPriceBefDi).Width
             Me.tDiscPrcnt.Left = Me.tPriceBefDi.Left + Me.tPriceBefDi.Width
-            Me.tDiscPrcnt.Width = Me.LVLignes.Columns(4).Width
+            Me.tDiscPrcnt.Width = Me.LVLignes.Columns(icDiscPrcnt).Width
             Me.tU_ANCIENNETE.Left = Me.tDiscPrcnt.Left + Me.tDiscPrcnt.Width
-            Me.tU_ANCIENNETE.Width = Me.LVLignes.Columns(5).Width
+            Me.tU_ANCIENNETE.Width = Me.LVLignes.Columns(icU_ANCIENNETE).Width
             Me.tU_TX_CALCUL.Left = Me.tU_ANCIENNETE.Left + Me.tU_ANCIENNETE.Width
-            Me.tU_TX_CALCUL.Width = Me.LVLignes.Columns(6).Width
+            Me.tU_TX_CALCUL.Width = Me.LVLignes.Columns(icU_TX_CALCUL).Width
             Me.tU_TX_APPLI.Left = Me.tU_TX_CALCUL.Left + Me.tU_TX_CALCUL.Width
-            Me.tU_TX_APPLI.Width = Me.LVLignes.Columns(7).Width
+            Me.tU_TX_APPLI.Width = Me.LVLignes.Columns(icU_TX_APPLI).Width
             Me.tPrice.Left = Me.tU_TX_APPLI.Left + Me.tU_TX_APPLI.Width
-            Me.tPrice.Width = Me.LVLignes.Columns(8).Width
+            Me.tPrice.Width = Me.LVLignes.Columns(icPrice).Width
             Me.tTotal.Left = Me.tPrice.Left + Me.tPrice.Width
-            Me.tTotal.Width = Me.LVLignes.Columns(9).Width
+            Me.tTotal.Width = Me.LVLignes.Columns(icTotal).Width
 
             ' tDocTotal sits inside Panel2, so the panel's offset is subtracted to align it under
             ' the line total.
@@ -413,14 +413,13 @@ Partial Public Class frmReprise
     End Sub
 
     Private Sub RedimColDesc()
-        Me.LVLignes.Columns(1).Width = Me.tDscription.Width
+        Me.LVLignes.Columns(icDscription).Width = Me.tDscription.Width
     End Sub
 
     Private Sub LVLignes_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles LVLignes.ColumnClick
-        Dim AscVar = True
         ' Clicking the sorted column again flips the direction. A new column keeps the current
         ' direction.
-        If e.Column = TriCol Then TriAsc = TriAsc Xor AscVar
+        If e.Column = TriCol Then TriAsc = Not TriAsc
         TriCol = e.Column
         Me.LVLignes.ListViewItemSorter = New MyListViewItemComparer(TriCol, TriAsc)
     End Sub
@@ -513,7 +512,7 @@ Partial Public Class frmReprise
         If Me.TypeDoc = clsFrmDocBase.enTypeDoc.RetourMarmotte OrElse Me.TypeDoc = clsFrmDocBase.enTypeDoc.Inventaire Then
             ' Returns show only code, description and quantity, so the description takes the rest
             ' of the width, less a 4-pixel margin.
-            LVLignes.Columns(1).Width = LVLignes.Width - (LVLignes.Columns(0).Width + LVLignes.Columns(2).Width + 4)
+            LVLignes.Columns(icDscription).Width = LVLignes.Width - (LVLignes.Columns(icItemCode).Width + LVLignes.Columns(icQuantity).Width + 4)
         Else
             LoadColsSize()
         End If

@@ -65,8 +65,8 @@ Partial Public Class frmReprise
 #End Region
 #Region "Type de l'objet document : Commande, Facture, etc..."
     ''' <summary>
-    ''' TypeDoc holds the business object kind, while TypeReprise separately selects quote,
-    ''' take-back or after-sales contract, so both must be set.
+    ''' TypeDoc holds the business object kind, while TypeReprise separately selects a return for
+    ''' credit or against a free replacement, so both must be set.
     ''' </summary>
     Public TypeDoc As enTypeDoc
 #End Region

@@ -101,19 +101,19 @@ Public Class frmVisite
       ' The question and choice counts come from local settings. Zero or a non-numeric value (Val
       ' gives 0) hides the grid.
       Dim lNbQuestionStr As String = LocalGetSetting("B1MC", "VisiteQcm", "NbQuestion", 0)
-      Dim lNbChoix As String = LocalGetSetting("B1MC", "VisiteQcmChoix", "NbChoix", 0)
+      Dim lNbChoixStr As String = LocalGetSetting("B1MC", "VisiteQcmChoix", "NbChoix", 0)
       Dim lNbQuestion As Integer = Val(lNbQuestionStr)
 
       If lNbQuestion = 0 Then
         LvQcm.Visible = False
         Exit Sub
       Else
-        Dim lNbChoix2 As Integer = Val(lNbChoix)
+        Dim lNbChoix As Integer = Val(lNbChoixStr)
         LvQcm.Columns.Clear()
         ' The first two columns hold the question number and text, then one column per choice.
         LvQcm.Columns.Add("").TextAlign = HorizontalAlignment.Left
         LvQcm.Columns.Add("").TextAlign = HorizontalAlignment.Left
-        For i As Integer = 1 To lNbChoix2
+        For i As Integer = 1 To lNbChoix
           Dim lChoix As String = LocalGetSetting("B1MC", "VisiteQcmChoix", i.ToString, "")
           LvQcm.Columns.Add(lChoix).TextAlign = HorizontalAlignment.Center
         Next
@@ -133,7 +133,7 @@ Public Class frmVisite
           ' Tag 0 on the question text and no Tag on the number column make clicks there do
           ' nothing. Choice columns carry 1..NbChoix, and that Tag is the stored answer.
           lSubItem.Tag = 0
-          For j As Integer = 1 To lNbChoix2
+          For j As Integer = 1 To lNbChoix
             If QcmAns = j Then
               lSubItem = lLVItem.SubItems.Add("X")
             Else
@@ -169,7 +169,7 @@ Public Class frmVisite
     Me.Close()
   End Sub
 
-  Private Sub frmActivites_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+  Private Sub frmVisite_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
     Objets.WinFormSaveSizePos(Me, "", False)
   End Sub
 
@@ -215,33 +215,33 @@ Public Class frmVisite
   ''' </summary>
   Private Sub LoadControl(ByRef ctrl As Control, ByRef Tb As ADODB.Recordset)
     Try
-      Dim yCtrlName As String = ctrl.Name
-      If yCtrlName.StartsWith("_dt_") Then
-        If yCtrlName = "_dt_U_IXVINOR_ProcRapp" Or
-         yCtrlName = "_dt_U_IXVINOR_ProcVisite" Then
+      Dim lCtrlName As String = ctrl.Name
+      If lCtrlName.StartsWith("_dt_") Then
+        If lCtrlName = "_dt_U_IXVINOR_ProcRapp" Or
+         lCtrlName = "_dt_U_IXVINOR_ProcVisite" Then
           ' Removing "_dt_" gives the field name.
-          Dim yFieldName As String = yCtrlName.Substring(4)
+          Dim lFieldName As String = lCtrlName.Substring(4)
           ' A null date comes back as 31/12/1899 and is shown as DateTimePicker.MinimumDateTime.
           ' Save writes NULL when a picker still holds MinimumDateTime, so the empty value
           ' survives a load and save.
-          Dim dt = GetDate(Tb.Fields(yFieldName).Value(), New Date(1899, 12, 31)).ToShortDateString
+          Dim dt = GetDate(Tb.Fields(lFieldName).Value(), New Date(1899, 12, 31)).ToShortDateString
           If dt = New Date(1899, 12, 31).ToShortDateString Then
             dt = DateTimePicker.MinimumDateTime.ToShortDateString
           End If
           DirectCast(ctrl, DateTimePicker).Value = CDate(dt)
         End If
-      ElseIf yCtrlName = "CntctType" Then
+      ElseIf lCtrlName = "CntctType" Then
         Duplet.SelectCodeInCB(DirectCast(ctrl, System.Windows.Forms.ComboBox), CStr(Tb.Fields("CntctType").Value))
       Else
         ' The exact type is compared, so subclasses of these controls are not filled.
         If ctrl.[GetType]().ToString() = GetType(System.Windows.Forms.TextBox).ToString Then
-          DirectCast(ctrl, TextBox).Text = GetStr(Tb.Fields(yCtrlName).Value, False)
+          DirectCast(ctrl, TextBox).Text = GetStr(Tb.Fields(lCtrlName).Value, False)
         ElseIf ctrl.[GetType]().ToString() = GetType(System.Windows.Forms.ComboBox).ToString Then
-          DirectCast(ctrl, ComboBox).Text = GetStr(Tb.Fields(yCtrlName).Value, False)
+          DirectCast(ctrl, ComboBox).Text = GetStr(Tb.Fields(lCtrlName).Value, False)
         ElseIf ctrl.[GetType]().ToString() = GetType(System.Windows.Forms.DateTimePicker).ToString Then
-          DirectCast(ctrl, DateTimePicker).Value = GetDate(Tb.Fields(yCtrlName).Value, Now)
+          DirectCast(ctrl, DateTimePicker).Value = GetDate(Tb.Fields(lCtrlName).Value, Now)
         ElseIf ctrl.[GetType]().ToString() = GetType(ctrlHourSelect).ToString Then
-          DirectCast(ctrl, ctrlHourSelect).Text = GetStr(Tb.Fields(yCtrlName).Value, False)
+          DirectCast(ctrl, ctrlHourSelect).Text = GetStr(Tb.Fields(lCtrlName).Value, False)
         ElseIf ctrl.[GetType]() Is GetType(System.Windows.Forms.TableLayoutPanel) Then
           For Each ctrlc As System.Windows.Forms.Control In ctrl.Controls
             LoadControl(ctrlc, Tb)
@@ -327,9 +327,9 @@ Public Class frmVisite
 
 
     Dim yStatus As String = GetStr(rs.Fields("B1MStatut").Value, False)
-    ' Editable is passed as the pReadOnly argument, so False leaves every input enabled.
-    Dim Editable = False
-    SetReadOnly(Editable)
+    ' lReadOnly is passed as the pReadOnly argument, so False leaves every input enabled.
+    Dim lReadOnly = False
+    SetReadOnly(lReadOnly)
 
     ' TabControl pages are walked here. Other top-level containers are walked by LoadControl.
     For i As Integer = 0 To Me.Controls.Count - 1
@@ -349,7 +349,7 @@ Public Class frmVisite
 
     ' A draft visit reopens with cTransmettre unchecked, so saving it again keeps the 'Brouillon'
     ' status.
-    If Not Editable AndAlso (GetStr(rs.Fields("B1MStatut").Value, False) = "Brouillon") Then
+    If Not lReadOnly AndAlso (GetStr(rs.Fields("B1MStatut").Value, False) = "Brouillon") Then
       Me.cTransmettre.Checked = False
     End If
 
@@ -361,7 +361,7 @@ Public Class frmVisite
     LoadVisite = True
   End Function
 
-  Private Sub frmActivites_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+  Private Sub frmVisite_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
     BigTitle(Me)
     Objets.WinFormLoadSizePos(Me, "", False)
 
@@ -444,17 +444,17 @@ Public Class frmVisite
 
       modB1MobileClient.MySyncQuerying.BeginTrans()
 
-      Dim ClgCode As Integer
+      Dim lClgCode As Integer
       If Me.ClgCode < 0 Then
         ' A new visit gets Max(ClgCode)+1, but never less than 1000000. An empty table or a lower
         ' maximum gives 1000000, so codes created here start at 1000000.
         rs.Open("SELECT Max(ClgCode)+1 FROM OCLG", modB1MobileClient.ADOcn)
         If Not rs.EOF AndAlso Not IsDBNull(rs.Fields(0).Value) Then
-          ClgCode = rs.Fields(0).Value
+          lClgCode = rs.Fields(0).Value
         Else
-          ClgCode = 1000000
+          lClgCode = 1000000
         End If
-        If ClgCode < 999999 Then ClgCode = 1000000
+        If lClgCode < 999999 Then lClgCode = 1000000
         rs.Close()
       Else
         ' An existing visit is saved by deleting its row and inserting a new one in the same
@@ -464,7 +464,7 @@ Public Class frmVisite
         If Not rs.EOF Then Garde = Enumerable.Range(0, rs.Fields.Count).Select(Function(i) rs.Fields(i).Value).ToArray()
         rs.Close()
         modB1MobileClient.ExecuteQuery("DELETE FROM OCLG WHERE ClgCode=" & Me.ClgCode.ToString)
-        ClgCode = Me.ClgCode
+        lClgCode = Me.ClgCode
       End If
 
       req = "INSERT INTO OCLG (ClgCode, Recontact, BeginTime, CntctType, CardCode, Details, "
@@ -478,8 +478,8 @@ Public Class frmVisite
 
 
       ' The values must follow the column order built above, including the mode-dependent block.
-      req &= ClgCode.ToString & ", " _
-          & Objets.Date2SQL(CDate(Me.Recontact.Value), True, False) & ", " _
+      req &= lClgCode.ToString & ", " _
+          & Objets.Date2SQL(Me.Recontact.Value, True, False) & ", " _
           & TimeToDblString(Me.strBeginTime.Text) & ", " _
           & Duplet.SelectedCodeInCB(Me.CntctType) & ", '" _
           & Objets.StrClean(Me.CardCode.Text, False) & "', '" _
@@ -520,13 +520,13 @@ Public Class frmVisite
       If (Me._dt_U_IXVINOR_ProcRapp.Value() = DateTimePicker.MinimumDateTime) Then
         req &= "NULL"
       Else
-        req &= Objets.Date2SQL(CDate(Me._dt_U_IXVINOR_ProcRapp.Value), True, False)
+        req &= Objets.Date2SQL(Me._dt_U_IXVINOR_ProcRapp.Value, True, False)
       End If
       req &= ", "
       If (Me._dt_U_IXVINOR_ProcVisite.Value() = DateTimePicker.MinimumDateTime) Then
         req &= "NULL"
       Else
-        req &= Objets.Date2SQL(CDate(Me._dt_U_IXVINOR_ProcVisite.Value), True, False)
+        req &= Objets.Date2SQL(Me._dt_U_IXVINOR_ProcVisite.Value, True, False)
       End If
       ' 'Brouillon' is the draft status that LoadVisite reads back to uncheck cTransmettre.
       If Me.cTransmettre.Checked Then
@@ -549,25 +549,25 @@ Public Class frmVisite
       AddLog("U_NOTES_CLIENTS: " & Objets.StrClean(Me.tbNotesClients.Text, False), 3)
       AddLog("Requete: " & req, 3)
       modB1MobileClient.ExecuteQuery(req)
-      If Garde IsNot Nothing Then OuvreRequete("UPDATE OCLG SET CntctSbjct=?, Action=?, Location=?, Priority=?, CntctCode=?, Tel=?, SlpCode=? WHERE ClgCode=?", Garde.Concat({CObj(ClgCode)}).ToArray())
+      If Garde IsNot Nothing Then OuvreRequete("UPDATE OCLG SET CntctSbjct=?, Action=?, Location=?, Priority=?, CntctCode=?, Tel=?, SlpCode=? WHERE ClgCode=?", Garde.Concat({CObj(lClgCode)}).ToArray())
 
       ' The visit row is committed here, before the questionnaire answers are written. If the
       ' answer step fails, only the answers are rolled back: the OCLG row stays saved and Save
       ' still returns False.
       modB1MobileClient.MySyncQuerying.CommitTrans()
       ' The visit now exists: a new try after a failed answer step saves it again, not a copy.
-      Me.ClgCode = ClgCode
+      Me.ClgCode = lClgCode
 
       DirectCast(modB1MobileClient.frmMasterInstance, frmMaster).ReloadListeVisites()
 
       modB1MobileClient.MySyncQuerying.BeginTrans()
       ' Answers are replaced wholesale. A question with no answer has no row.
-      req = "DELETE FROM IXVINOR_B1M_QCM_ANSWERS WHERE ClgCode=" & ClgCode.ToString
+      req = "DELETE FROM IXVINOR_B1M_QCM_ANSWERS WHERE ClgCode=" & lClgCode.ToString
       modB1MobileClient.ExecuteQuery(req)
-      For Each lineNum As Integer In Me.qcm.lines.Keys
-        Dim ansv As Integer = qcm.lines(lineNum)
+      For Each lineNum As Integer In Me.Qcm.lines.Keys
+        Dim ansv As Integer = Qcm.lines(lineNum)
         req = "INSERT INTO IXVINOR_B1M_QCM_ANSWERS (ClgCode, LineNum, Answer) VALUES ( " &
-               ClgCode.ToString & ", " &
+               lClgCode.ToString & ", " &
                lineNum.ToString & ", " &
                ansv.ToString & ")"
         modB1MobileClient.ExecuteQuery(req)
@@ -587,7 +587,7 @@ Public Class frmVisite
     End Try
   End Function
 
-  Private Sub strCntctType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CntctType.SelectedIndexChanged
+  Private Sub CntctType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CntctType.SelectedIndexChanged
     Me.Modifiee = True
   End Sub
 
@@ -595,7 +595,7 @@ Public Class frmVisite
     Me.Modifiee = True
   End Sub
 
-  Private Sub BeginTime_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles strBeginTime.TextChanged
+  Private Sub strBeginTime_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles strBeginTime.TextChanged
     Me.Modifiee = True
   End Sub
 
@@ -629,11 +629,11 @@ Public Class frmVisite
     Me.Modifiee = True
   End Sub
 
-  Private Sub _U_IXVINOR_ProcRapp_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _dt_U_IXVINOR_ProcRapp.ValueChanged
+  Private Sub _dt_U_IXVINOR_ProcRapp_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _dt_U_IXVINOR_ProcRapp.ValueChanged
     Me.Modifiee = True
   End Sub
 
-  Private Sub _U_IXVINOR_ProcVisite_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _dt_U_IXVINOR_ProcVisite.ValueChanged
+  Private Sub _dt_U_IXVINOR_ProcVisite_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _dt_U_IXVINOR_ProcVisite.ValueChanged
     Me.Modifiee = True
   End Sub
 
@@ -651,7 +651,7 @@ Public Class frmVisite
     Me.Details.Focus()
   End Sub
 
-  Private Sub tCardCode_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles CardCode.LostFocus
+  Private Sub CardCode_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles CardCode.LostFocus
     CheckCardCode()
     Me.Details.Focus()
   End Sub
@@ -703,7 +703,7 @@ Public Class frmVisite
         Dim lnewAnswer As Integer = lsubItem.Tag
         ' The item Tag is the question number, stored as LineNum.
         Dim lId As Integer = info.Item.Tag
-        qcm.lines(lId) = lnewAnswer
+        Qcm.lines(lId) = lnewAnswer
         SetLVItemVal(info.Item, lnewAnswer)
         Me.Modifiee = True
       End If

@@ -3421,14 +3421,14 @@ ERREUR:
 
     Public Shared Function RecordSetToDataTable(ByRef pTB As ADODB.Recordset, Optional pTableName As String = "") As System.Data.DataTable
 
-        Dim DataAdaptaterSQL As New System.Data.OleDb.OleDbDataAdapter
+        Dim OleDbAdapter As New System.Data.OleDb.OleDbDataAdapter
         Dim DT As New System.Data.DataTable
 
         If pTableName <> "" Then
             DT.TableName = pTableName
         End If
 
-        If System.Runtime.InteropServices.Marshal.IsComObject(pTB) Then DataAdaptaterSQL.Fill(DT, pTB) Else CObj(pTB).Fill(DT) ' hors COM, le Recordset se lit lui-même dans la table
+        If System.Runtime.InteropServices.Marshal.IsComObject(pTB) Then OleDbAdapter.Fill(DT, pTB) Else CObj(pTB).Fill(DT) ' hors COM, le Recordset se lit lui-même dans la table
 
         Return DT
 

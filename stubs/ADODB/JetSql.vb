@@ -7,7 +7,7 @@ Imports Mono.Data.Sqlite
 Namespace ADODB
 
     ''' <summary>
-    ''' Ne traduit que les constructions Jet que SQLite ne lit pas comme Jet : #date#, IsNull(x) à un
+    ''' Ne traduit que les constructions Jet que SQLite ne lit pas comme Jet : #date# (et {ts '...'} d'ODBC), IsNull(x) à un
     ''' argument, + collé à un texte, DROP INDEX i ON t, et les colonnes texte d'un CREATE TABLE
     ''' (comparées sans casse comme sous Jet). IIF, [noms] et jointures parenthésées passent tels
     ''' quels ; Format, Fix, STR et IsNull sont des fonctions enregistrées plus bas.
@@ -21,6 +21,7 @@ Namespace ADODB
         Private ReadOnly RxPlusDebut As New Regex("^(\s*)\+")
         Private ReadOnly RxPlusFin As New Regex("\+(\s*)$")
         Private ReadOnly RxCreation As New Regex("^\s*CREATE\s+TABLE\b", RegexOptions.IgnoreCase)
+        Private ReadOnly RxDateOdbc As New Regex("\G\{ts\s*'([^']*)'\s*\}", RegexOptions.IgnoreCase)
         Private ReadOnly RxDropIndex As New Regex("^(\s*DROP\s+INDEX\s+(?:\[[^\]]+\]|\w+))\s+ON\s+.*$", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
         Private ReadOnly RxTypeTexte As New Regex("(?<=(?:^|[\w\]""])\s+)(?>(?:n?varchar|n?char|text|memo|longtext)\b(?:\s*\(\s*\w+\s*\))?)(?!\s*COLLATE)", RegexOptions.IgnoreCase)
         Private ReadOnly FormatsDate As String() = {"yyyy-MM-dd HH:mm:ss", "yyyy-MM-dd HH:mm:ss.FFFFFFF", "yyyy-MM-ddTHH:mm:ss", "yyyy-MM-dd HH:mm", "yyyy-MM-dd",
@@ -28,7 +29,7 @@ Namespace ADODB
 
         Private Class Morceau
             Public Texte As String
-            Public Litteral As Boolean ' 'texte', "texte" ou #date# converti
+            Public Litteral As Boolean ' 'texte', "texte" ou #date# / {ts '...'} converti
             Public Intact As Boolean   ' recopié tel quel (littéraux et [noms])
         End Class
 
@@ -52,6 +53,14 @@ Namespace ADODB
                     Dim d As Date
                     If j > i AndAlso j - i < 32 AndAlso Date.TryParse(sql.Substring(i + 1, j - i - 1), Inv, DateTimeStyles.AllowWhiteSpaces, d) Then
                         fin = j + 1
+                        texte = "'" & d.ToString(FormatStockage, Inv) & "'"
+                    End If
+                ElseIf c = "{"c Then
+                    ' Date ODBC ({ts 'yyyy-MM-dd HH:mm:ss'}, écrite hors mode Access) : devient la forme stockée
+                    Dim m As Match = RxDateOdbc.Match(sql, i)
+                    Dim d As Date
+                    If m.Success AndAlso LireDate(m.Groups(1).Value, d) Then
+                        fin = i + m.Length
                         texte = "'" & d.ToString(FormatStockage, Inv) & "'"
                     End If
                 End If

@@ -196,6 +196,9 @@ Public Class AdoToolsTests
             Dim dt As DataTable = ADOTools.QueryToDataTable(dest, "SELECT DocEntry, DocDate, CardCode, Comments FROM ORDR WHERE CardCode='c001'")
             Assert.Equal({1, New Date(2024, 12, 31), "C001", ""}, dt.Rows(0).ItemArray)
             Assert.Equal(2L, ADOTools.GetSelect(dest, "SELECT COUNT(*) FROM ORDR"))
+            ' Hors Access, les dates sont écrites {ts '...'} (ODBC) et relues telles quelles
+            Assert.True(ADOTools.CopyTable(Cn, dest, "ORDR", "ORDR2", "SQLServer", pFiltre:="DocEntry=2"))
+            Assert.Equal(CObj(New Date(2025, 1, 5, 10, 30, 0)), ADOTools.GetSelect(dest, "SELECT DocDate FROM ORDR2"))
             ' Une colonne image (binaire long) n'entre ni dans la liste des colonnes ni dans les valeurs
             Cn.Execute("CREATE TABLE IMG (Code varchar(10), Photo image)")
             Cn.Execute("INSERT INTO IMG (Code) VALUES ('A1')")
